@@ -1,0 +1,57 @@
+Partial Class frm_DepoSevkTlpTaslak
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnlButton As System.Windows.Forms.Panel
+    Friend WithEvents btnYazdir As System.Windows.Forms.Button
+    Friend WithEvents btnCikis As System.Windows.Forms.Button
+    Friend WithEvents btnYeni As System.Windows.Forms.Button
+    Friend WithEvents btnSakla As System.Windows.Forms.Button
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents tbPgEvrak As System.Windows.Forms.TabPage
+    Friend WithEvents pnlEvrak As System.Windows.Forms.Panel
+    Friend WithEvents lblEvrakNo As System.Windows.Forms.Label
+    Friend WithEvents cmbHedefDepo As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbKaynakDepo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents dtpTarih As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txtBelgeNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents tbPgListe As System.Windows.Forms.TabPage
+    Friend WithEvents pnlListeyeEkle As System.Windows.Forms.Panel
+    Friend WithEvents grdListe As System.Windows.Forms.DataGrid
+    Friend WithEvents pnlMiktar As System.Windows.Forms.Panel
+    Friend WithEvents txtMiktar As System.Windows.Forms.TextBox
+    Friend WithEvents btnEkle As System.Windows.Forms.Button
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtParti As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Private WithEvents pnlBarkod As System.Windows.Forms.Panel
+    Friend WithEvents txtBarkod As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Private WithEvents pnlPartiLot As System.Windows.Forms.Panel
+    Friend WithEvents inputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
+    Friend WithEvents btnSatirSil As System.Windows.Forms.Button
+    Friend WithEvents pnlEvrakSil As System.Windows.Forms.Panel
+    Friend WithEvents btnEvrakSil As System.Windows.Forms.Button
+    Friend WithEvents lblDurum As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents cmbBirim As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtTalepNo As System.Windows.Forms.TextBox
+    Friend WithEvents pnlNeden As System.Windows.Forms.Panel
+    Friend WithEvents cmbNeden As System.Windows.Forms.ComboBox
+    Friend WithEvents lblNeden As System.Windows.Forms.Label
+    Friend WithEvents lblTxtEvrakNo As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents btnEvrakDüzelt As System.Windows.Forms.Button
+    Private WithEvents pnlRaf As System.Windows.Forms.Panel
+    Friend WithEvents txtRaf As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents btnParti As System.Windows.Forms.Button
+    Friend WithEvents chkMiktar As System.Windows.Forms.CheckBox
+    Friend WithEvents btnRaf As System.Windows.Forms.Button
+    Friend WithEvents grdTableStyle As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents btnTalepNo As System.Windows.Forms.Button
+End Class

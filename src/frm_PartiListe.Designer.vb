@@ -1,0 +1,97 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frm_PartiListe
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.pnlButton = New System.Windows.Forms.Panel()
+        Me.btnSec = New System.Windows.Forms.Button()
+        Me.btnCikis = New System.Windows.Forms.Button()
+        Me.grdListe = New System.Windows.Forms.DataGrid()
+        Me.grdTableStyle = New System.Windows.Forms.DataGridTableStyle()
+        Me.pnlButton.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'pnlButton
+        '
+        Me.pnlButton.BackColor = System.Drawing.Color.White
+        Me.pnlButton.Controls.Add(Me.btnSec)
+        Me.pnlButton.Controls.Add(Me.btnCikis)
+        Me.pnlButton.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlButton.Location = New System.Drawing.Point(0, 271)
+        Me.pnlButton.Name = "pnlButton"
+        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        '
+        'btnSec
+        '
+        Me.btnSec.BackColor = System.Drawing.SystemColors.ActiveCaption
+        Me.btnSec.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
+        Me.btnSec.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.btnSec.Location = New System.Drawing.Point(146, 1)
+        Me.btnSec.Name = "btnSec"
+        Me.btnSec.Size = New System.Drawing.Size(47, 21)
+        Me.btnSec.TabIndex = 5
+        Me.btnSec.TabStop = False
+        Me.btnSec.Text = "Seç"
+        '
+        'btnCikis
+        '
+        Me.btnCikis.BackColor = System.Drawing.SystemColors.ActiveCaption
+        Me.btnCikis.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
+        Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.btnCikis.Location = New System.Drawing.Point(194, 1)
+        Me.btnCikis.Name = "btnCikis"
+        Me.btnCikis.Size = New System.Drawing.Size(45, 21)
+        Me.btnCikis.TabIndex = 3
+        Me.btnCikis.TabStop = False
+        Me.btnCikis.Text = "Çıkış"
+        '
+        'grdListe
+        '
+        Me.grdListe.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.grdListe.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grdListe.Location = New System.Drawing.Point(0, 0)
+        Me.grdListe.Name = "grdListe"
+        Me.grdListe.Size = New System.Drawing.Size(240, 271)
+        Me.grdListe.TabIndex = 7
+        Me.grdListe.TableStyles.Add(Me.grdTableStyle)
+        '
+        'frm_PartiListe
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(240, 294)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.grdListe)
+        Me.Controls.Add(Me.pnlButton)
+        Me.KeyPreview = True
+        Me.MinimizeBox = False
+        Me.Name = "frm_PartiListe"
+        Me.Text = "Parti Listesi"
+        Me.TopMost = True
+        Me.pnlButton.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents pnlButton As System.Windows.Forms.Panel
+    Friend WithEvents btnSec As System.Windows.Forms.Button
+    Friend WithEvents btnCikis As System.Windows.Forms.Button
+    Friend WithEvents grdListe As System.Windows.Forms.DataGrid
+    Friend WithEvents grdTableStyle As System.Windows.Forms.DataGridTableStyle
+End Class
