@@ -1,4 +1,8 @@
 Public Class frm_DepoSevkKontrolGirisPLR
+    ' The list that "..." opens, and the mode of the check screen; frm_DepoSevkKontrolGirisPLR2
+    ' sets them for finished goods.
+    Protected mstrEvrakTur As String = "Stok Nakli"
+    Protected mblnBitmisUrunMu As Boolean = False
 
     Private Sub frm_DepoSevkKontrolGiris_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' KeyPreview is on, so F3 closes the form even while the text box has focus.
@@ -25,6 +29,7 @@ Public Class frm_DepoSevkKontrolGirisPLR
                 Else
                     f_frm_DepoSevkKontrol.pstrEvrakNo = txtEvrakNo.Text
                 End If
+                f_frm_DepoSevkKontrol.pblnBitmisUrunMu = mblnBitmisUrunMu
                 f_frm_DepoSevkKontrol.Show()
                 Cursor.Current = Cursors.Default
                 Me.Close()
@@ -50,7 +55,7 @@ Public Class frm_DepoSevkKontrolGirisPLR
 
         ' Evrak Listesini Açınız (Açık Beleş listesini aç)
         Using f_EvrakListe As New frm_EvrakListe
-            f_EvrakListe.pstrEvrakTur = "Stok Nakli"
+            f_EvrakListe.pstrEvrakTur = mstrEvrakTur
             f_EvrakListe.Owner = Me
             intIndex = f_EvrakListe.ShowDialog()
 
@@ -65,7 +70,7 @@ Public Class frm_DepoSevkKontrolGirisPLR
                     f_DepoSevkKontrolGiris.pintEvrakId = f_EvrakListe.pintEvrakId
                     f_DepoSevkKontrolGiris.pstrKaynakDepo = f_EvrakListe.pstrDepoNo
                     f_DepoSevkKontrolGiris.pstrHedefDepo = f_EvrakListe.pstrKarsiDepoNo
-                    f_DepoSevkKontrolGiris.pblnBitmisUrunMu = False
+                    f_DepoSevkKontrolGiris.pblnBitmisUrunMu = mblnBitmisUrunMu
                     f_DepoSevkKontrolGiris.Show()
                     Cursor.Current = Cursors.Default
                     Me.Close()

@@ -415,9 +415,9 @@ Module mod_Genel
         Next
         DigitSum = 10 - (WorkDouble Mod 10)
         If DigitSum = 10 Then DigitSum = 0
-        CheckSum = Chr$(48 + DigitSum)
-        EanWord = CStr(Chr$(Asc(Mid$(str12, 1, 1)) - 15)) + _
-        CStr(Chr$(Asc(Mid$(str12, 2, 1)) + 17)) + _
+        CheckSum = Chr(48 + DigitSum)
+        EanWord = CStr(Chr(Asc(Mid$(str12, 1, 1)) - 15)) + _
+        CStr(Chr(Asc(Mid$(str12, 2, 1)) + 17)) + _
         EanDataA + "|" + _
         EanDataB + _
         CheckSum + "]"
@@ -443,7 +443,7 @@ Module mod_Genel
             DigitSum = 10 - (WorkInteger Mod 10)
 
             If DigitSum = 10 Then DigitSum = 0
-            CheckSum = Chr$(48 + DigitSum)
+            CheckSum = Chr(48 + DigitSum)
             EanWithCheckSum = str12 & CheckSum
         Catch ex As Exception
             EanWithCheckSum = str12 & "9"
@@ -517,7 +517,7 @@ Module mod_Genel
             Case Else
                 bcharposition = 0
         End Select
-        getAB = Chr$(Asc(Mid$(datachar, 1, 1)) + bcharposition)
+        getAB = Chr(Asc(Mid$(datachar, 1, 1)) + bcharposition)
     End Function
     '#######################################################################
     '#######################################################################
@@ -1006,7 +1006,7 @@ Module mod_Genel
     End Sub
     '#######################################################################
     '#######################################################################
-    Public Function WebServisIslem(ByVal bytTur As Byte, ByVal strSpName As String, ByVal strParamName As String, ByVal objParam() As Object) As DataSet
+    Public Function WebServisIslem(ByVal bytTur As Byte, ByVal strSpName As String, ByVal strParamName As String, ByVal ParamArray objParam() As Object) As DataSet
         Dim ds As DataSet
         Dim strError As String = ""
         Try
