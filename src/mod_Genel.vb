@@ -1116,7 +1116,7 @@ Module mod_Genel
 
                 WebServiceTanimla()
                 Try
-                    strError = FenbedorWebService.SAP_Record_Process(pstrSLGETViewPath & strPath, strVerb, ds, strHeaderKey, strHeaderValue, strBody)
+                    strError = FenbedorWebService.SAP_Record_Process(strPath, strVerb, ds, strHeaderKey, strHeaderValue, strBody)
                     If strError.StartsWith("Hata") Then
                         Return strError
                     Else

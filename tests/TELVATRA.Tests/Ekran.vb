@@ -11,7 +11,7 @@ Public Module Ekran
 
     ''' <summary>The open form of type T, or Nothing.</summary>
     Public Function Form(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T)().LastOrDefault()
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) Not f.IsDisposed)
     End Function
 
     Public Function Alan(ByVal frm As Object, ByVal strAd As String) As Object
@@ -26,36 +26,54 @@ Public Module Ekran
         Throw New MissingMemberException(frm.GetType().Name, strAd)
     End Function
 
+    ' The actions below are posted to the control's message queue, so that a message box or a
+    ' dialog that they open runs its own loop while the test's timer goes on.
+
     ''' <summary>Types text into a box and presses a key on it, as the scanner does.</summary>
     Public Sub Yaz(ByVal frm As Object, ByVal strKutu As String, ByVal strMetin As String, Optional ByVal tusKodu As Keys = Keys.Enter)
         Dim txt As Control = Alan(frm, strKutu)
-        txt.Focus()
-        txt.Text = strMetin
-        Tus(txt, tusKodu)
+        txt.BeginInvoke(New MethodInvoker(Sub()
+                                              txt.Focus()
+                                              txt.Text = strMetin
+                                              TusaBas(txt, tusKodu)
+                                          End Sub))
     End Sub
 
     Public Sub Tus(ByVal ctl As Control, ByVal tus As Keys)
+        ctl.BeginInvoke(New MethodInvoker(Sub() TusaBas(ctl, tus)))
+    End Sub
+
+    Private Sub TusaBas(ByVal ctl As Control, ByVal tus As Keys)
         Dim m = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         m.Invoke(ctl, New Object() {New KeyEventArgs(tus)})
     End Sub
 
-    Public Sub Tikla(ByVal frm As Object, ByVal strDugme As String)
-        CType(Alan(frm, strDugme), Button).PerformClick()
-    End Sub
+    ''' <summary>Clicks the button once it is enabled; False while it is not.</summary>
+    Public Function Tikla(ByVal frm As Object, ByVal strDugme As String) As Boolean
+        Dim btn As Button = Alan(frm, strDugme)
+        If Not btn.Enabled Then Return False
+        btn.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
+        Return True
+    End Function
+
+    ''' <summary>True once the program has closed all its windows (Application.Exit).</summary>
+    Public Function PencereKalmadi() As Boolean
+        Return Application.OpenForms.Cast(Of Form).All(Function(f) Not f.Visible)
+    End Function
 
     Private Function MesajKutusu() As Form
         Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
     End Function
 
-    Private Sub MesajlariKapat()
+    ''' <summary>Records and closes the open message box; False when there was none.</summary>
+    Private Function MesajlariKapat() As Boolean
         Dim frm As Form = MesajKutusu()
-        While frm IsNot Nothing
-            Mesajlar.Add(CStr(Alan(frm, "msgbox_text")))
-            frm.DialogResult = DialogResult.Yes
-            frm.Close()
-            frm = Nothing
-        End While
-    End Sub
+        If frm Is Nothing Then Return False
+        Mesajlar.Add(CStr(Alan(frm, "msgbox_text")))
+        frm.DialogResult = DialogResult.Yes
+        frm.Close()
+        Return True
+    End Function
 
     ''' <summary>
     ''' Starts the program's code with baslat on a new UI thread, then runs each step on a timer
@@ -65,36 +83,59 @@ Public Module Ekran
         Mesajlar.Clear()
         Dim hata As Exception = Nothing
         Dim intAdim As Integer = 0
+        Dim objBitti As New ManualResetEvent(False)
         Dim th As New Thread(
             Sub()
                 Dim tmr As New Windows.Forms.Timer With {.Interval = 150}
                 Dim dBitis As Date = Now.AddSeconds(90)
                 AddHandler tmr.Tick,
                     Sub()
+                        ' A step runs only on a tick that found no message box open.
+                        If intAdim < adimlar.Length AndAlso MesajlariKapat() Then Return
                         Try
-                            MesajlariKapat()
-                            If intAdim < adimlar.Length AndAlso MesajKutusu() Is Nothing AndAlso adimlar(intAdim)() Then intAdim += 1
+                            If intAdim < adimlar.Length AndAlso adimlar(intAdim)() Then intAdim += 1
                         Catch ex As Exception
                             hata = ex
                             intAdim = adimlar.Length
                         End Try
+                        ' At the end the forms are closed one a tick, the last opened first, since
+                        ' Application.Exit does not end the modal loops of dialogs here. Where the
+                        ' program's own Application.Exit came from a dialog, the loop of its main
+                        ' window never ends under Mono: the test stops waiting for it then.
                         If intAdim >= adimlar.Length OrElse Now > dBitis Then
-                            tmr.Stop()
-                            Application.Exit()
+                            Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault()
+                            If frm Is Nothing Then
+                                tmr.Stop()
+                                Application.Exit()
+                                objBitti.Set()
+                            ElseIf frm.Visible Then
+                                frm.Close()
+                            Else
+                                frm.Dispose()
+                            End If
                         End If
                     End Sub
                 tmr.Start()
+                ' Each test runs on a thread of its own, as the program on its own process: the
+                ' module's busy screens are made anew on it.
+                TELVATRA.mod_Genel.frmStatusMessage = New TELVATRA.frm_Status
+                TELVATRA.mod_Genel.frmStatusMessage2 = New TELVATRA.frm_Status2
                 Try
                     baslat()
-                    If tmr.Enabled Then Application.Run()
+                    If intAdim < adimlar.Length Then Application.Run()
                 Catch ex As Exception
                     hata = ex
                 End Try
-            End Sub)
+                objBitti.Set()
+            End Sub) With {.IsBackground = True}
         th.SetApartmentState(ApartmentState.STA)
-        th.Start()
-        th.Join()
-        If hata IsNot Nothing Then Throw New Exception("The program failed at step " & intAdim, hata)
+        ' The test runner's synchronization context must not reach the program's thread, where it
+        ' would hold up the web service calls.
+        Using ExecutionContext.SuppressFlow()
+            th.Start()
+        End Using
+        objBitti.WaitOne()
+        If hata IsNot Nothing Then Throw New Exception("The program failed at step " & intAdim & "; messages: " & String.Join(" | ", Mesajlar), hata)
         Assert.True(intAdim >= adimlar.Length, "Step " & intAdim & " did not finish; messages: " & String.Join(" | ", Mesajlar))
     End Sub
 End Module

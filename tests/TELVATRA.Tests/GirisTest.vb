@@ -1,0 +1,75 @@
+Imports System.IO
+
+Public Class GirisTest
+    Private Shared ReadOnly MenuAdlari As String() = {"Stok Nakli", "Stok Nakli Numune", "Stok Nakli Kabul Kontrol", "Bitmiş Ürün Kabul Kontrol", "Stok Nakli Talep Karşılama",
+        "Stok Nakli Toplu Talep Karşılama", "Stok Nakli Talebi", "Sayım", "Teslimat", "Barkod Kontrol", "Miktar Kontrol"}
+
+    Private Shared Function MenudekiAdlar() As String()
+        Dim frm = Ekran.Form(Of TELVATRA.frm_Main1)()
+        Return MenuAdlari.Where(Function(s) frm.Controls.Find(s, True).Length > 0).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub GuncelleyiciIndirilirGirisMenuyuKurarCikisYeniGirisIster()
+        Ortam.Hazirla()
+        Dim strGuncelleyici As String = TELVATRA.mod_Genel.GetCurrentDirectory() & "\SAP_B1_UPDATE.exe"
+        File.Delete(strGuncelleyici)
+        Dim strIlkMenu() As String = Nothing
+        Dim strKullanici As String = ""
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
+                       Ortam.Giris(),
+                       Function()
+                           strIlkMenu = MenudekiAdlar()
+                           If strIlkMenu.Length = 0 Then Return False
+                           Return Ekran.Tikla(Ekran.Form(Of TELVATRA.frm_Main1)(), "btnCikis")
+                       End Function,
+                       Ortam.Giris(),
+                       Function()
+                           strKullanici = CType(Ekran.Alan(Ekran.Form(Of TELVATRA.frm_Main1)(), "lblKullanici"), Label).Text
+                           Return MenudekiAdlar().Length = MenuAdlari.Length
+                       End Function)
+        Assert.Equal(MenuAdlari, strIlkMenu)
+        Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "files", "SAP_B1_UPDATE.exe")), File.ReadAllBytes(strGuncelleyici))
+        Assert.Equal("Kullanıcı : Ali Yılmaz", strKullanici)
+    End Sub
+
+    <Fact>
+    Public Sub YanlisSifreReddedilir()
+        Ortam.Hazirla()
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
+                       Ortam.Giris("ali", "9999"),
+                       Function() Ekran.Mesajlar.Count > 0)
+        Assert.Equal({"Hatalı şifre!"}, Ekran.Mesajlar)
+        Assert.Equal(0, TELVATRA.mod_Genel.pintUserId)
+    End Sub
+
+    <Fact>
+    Public Sub YoneticiSifresiyleProgramKapanir()
+        Ortam.Hazirla()
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
+                       Function()
+                           Dim frm = Ekran.Form(Of TELVATRA.frm_Giris)()
+                           If frm Is Nothing OrElse Not frm.Visible Then Return False
+                           Ekran.Tus(frm, Keys.F3)
+                           Return True
+                       End Function,
+                       Function()
+                           Dim frm = Ekran.Form(Of TELVATRA.frm_Password)()
+                           If frm Is Nothing Then Return False
+                           Ekran.Yaz(frm, "txtPassword", "yanlis")
+                           Ekran.Yaz(frm, "txtPassword", "admin")
+                           Return True
+                       End Function,
+                       AddressOf Ekran.PencereKalmadi)
+        Assert.Equal({"Yanlış şifre!", "Programdan çıkılsın mı?"}, Ekran.Mesajlar)
+    End Sub
+
+    <Fact>
+    Public Sub YeniSurumVarsaProgramBitipGuncelleyiciyiBaslatir()
+        Ortam.Hazirla(Sub(v) v.Tablo("Versions").Rows(0)("Version") = "1.0.1")
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
+                       Ortam.Giris(),
+                       AddressOf Ekran.PencereKalmadi)
+        Assert.Equal({"Güncelleme yapılacaktır."}, Ekran.Mesajlar)
+    End Sub
+End Class
