@@ -1503,6 +1503,7 @@ Public Class frm_DepoSevkPLR
     Private Sub txtParti_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtParti.KeyDown
 
         If e.KeyCode = Keys.Enter Then
+            mstrPartiKodu = txtParti.Text
             StokPartiGetir()
         End If
 

@@ -39,6 +39,11 @@ Public Module Ekran
                                           End Sub))
     End Sub
 
+    ''' <summary>Does what a user does on a control, such as picking an entry or a tab.</summary>
+    Public Sub Yap(ByVal ctl As Control, ByVal islem As MethodInvoker)
+        ctl.BeginInvoke(islem)
+    End Sub
+
     Public Sub Tus(ByVal ctl As Control, ByVal tus As Keys)
         ctl.BeginInvoke(New MethodInvoker(Sub() TusaBas(ctl, tus)))
     End Sub
