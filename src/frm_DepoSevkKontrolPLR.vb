@@ -1064,16 +1064,16 @@ Public Class frm_DepoSevkKontrolPLR
                     Dim strParti As String
                     Dim strKodu As String = grdGelenListe.Item(intRowID, 1)
 
-                    strParti = grdGelenListe.Item(intRowID, 5)
-                    intSatir = grdGelenListe.Item(intRowID, 6)
-                    lrowFazla = New Object() {strParti, intSatir}
+                    strParti = grdGelenListe.Item(intRowID, 3)
                     oDr = Nothing
                     Try
-                        oDr = mdsListe.Tables(0).Rows.Find(lrowFazla)
-                        ' Only OKUTULAN is reset after confirmation; a lookup that fails shows a
-                        ' warning instead.
+                        ' Only OKUTULAN is reset after confirmation, on every line of the grouped
+                        ' row; a failure shows a warning instead.
                         If MsgBox(strKodu & " için okutulan miktar sıfırlansın mı?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Miktar Sıfırla") = vbYes Then
-                            oDr("OKUTULAN") = 0.0
+                            For Each oDr In mdsListe.Tables(0).Select("KODU = '" & strKodu.Replace("'", "''") & "' AND PARTI = '" & strParti.Replace("'", "''") & "'")
+                                oDr("OKUTULAN") = 0.0
+                            Next
+                            GridGrupGuncelle()
                         End If
                     Catch ex As Exception
                         MsgBox(strKodu & " için okutulan miktar sıfırlanamadı!", MsgBoxStyle.Exclamation, "UYARI")
@@ -1114,8 +1114,7 @@ Public Class frm_DepoSevkKontrolPLR
                 Dim strKodu As String = grdFazlaListe.Item(intRowID, 1)
 
                 strParti = grdFazlaListe.Item(intRowID, 4)
-                intSatir = grdFazlaListe.Item(intRowID, 5)
-                lrowFazla = New Object() {strParti, intSatir}
+                lrowFazla = New Object() {strBarkod, strKodu, strParti}
                 oDr = Nothing
                 Try
                     ' Backspace removes the selected surplus row; a row that cannot be found shows

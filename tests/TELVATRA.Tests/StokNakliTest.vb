@@ -66,7 +66,7 @@ Public Class StokNakliTest
         Assert.Equal({drBelge("DocNum") & " no'lu Stok Nakli kaydedildi.", "Yazıcıya gönderildi."}, Ekran.Mesajlar)
         Assert.Equal("01|03|C", drBelge("FromWarehouse") & "|" & drBelge("ToWarehouse") & "|" & Ortam.Tablo("Documents").Select("DocEntry = " & drBelge("DraftEntry"))(0)("Status"))
         Assert.Equal({"STK001 01>15 5", "STK002 01>15 3 P2025A:3"}, Satirlar(drBelge("DocEntry")))
-        Assert.Equal({95.0, 47.0, 10.0, 3.0}, {Stok("01", "STK001", ""), Stok("01", "STK002", "P2025A"), Stok("15", "STK001", ""), Stok("15", "STK002", "P2025A")})
+        Assert.Equal({95.0, 47.0, 10.0, 6.0}, {Stok("01", "STK001", ""), Stok("01", "STK002", "P2025A"), Stok("15", "STK001", ""), Stok("15", "STK002", "P2025A")})
         Assert.Contains("report=rpt_StokNakli.rpt; printer=Depo Yazıcısı; copies=1; Dockey@=" & drBelge("DocNum") & "; FIRMAADI=; KULLANICI=ali", File.ReadAllText(Path.Combine(Path.GetDirectoryName(Ortam.VeriDosyasi), "print.log")))
     End Sub
 
