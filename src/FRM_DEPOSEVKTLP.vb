@@ -1427,6 +1427,7 @@ Public Class frm_DepoSevkTlp
     Private Sub txtParti_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtParti.KeyDown
         Select Case (e.KeyCode)
             Case Keys.Enter
+                mstrPartiKodu = txtParti.Text
                 StokPartiGetir()
         End Select
     End Sub
@@ -1528,7 +1529,7 @@ Public Class frm_DepoSevkTlp
             ' Parameter names are joined with "|". Their order must match the indexes in
             ' objCrParamValues.
             strCrPrmName = "DOC_NUM"
-            objCrParamValues(0) = txtBelgeNo.Text
+            objCrParamValues(0) = lblTxtEvrakNo.Text
             strCrPrmName &= "|EANEVRAK"
             ' The document number is also passed in EAN-13 form for the slip barcode.
             objCrParamValues(1) = EAN13(objCrParamValues(0))

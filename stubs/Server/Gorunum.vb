@@ -4,7 +4,7 @@ Public Class Gorunum
     Private ReadOnly mobjVeri As Veri
 
     Private Const BaslikKolonlari As String = "ID:Int32,EVRAK_NO:Int32,ACIKLAMA,TARIH:DateTime,KAYNAK_DEPO_NO,KAYNAK_DEPO_ADI,HEDEF_DEPO_NO,HEDEF_DEPO_ADI,OLUSTURAN,OLUSTURAN_ADI,GONDEREN,KAYNAK_DEPO,HEDEF_DEPO,MIKTAR:Double,SIPARIS_NO,TESLIM_TARIHI:DateTime,MUSTERI,TEMSILCI,DEPO_NO"
-    Private Const SatirKolonlari As String = "ID:Int32,EVRAK_NO:Int32,TARIH:DateTime,KAYNAK_DEPO_NO,HEDEF_DEPO_NO,SATIR:Int32,SATIR_NO:Int32,BARKOD,KODU,ADI,BIRIM,BIRIM_PNTR:Int32,SATIR_TALEP:Double,PARTISIZ,PARTI,PARTI_TALEP:Double,MIKTAR:Double,OKUTULAN:Double,T_MIKTAR:Double,P_MIKTAR:Double"
+    Private Const SatirKolonlari As String = "ID:Int32,EVRAK_NO:Int32,TARIH:DateTime,KAYNAK_DEPO_NO,HEDEF_DEPO_NO,SATIR:Int32,SATIR_NO:Int32,BARKOD,KODU,ADI,BIRIM,BIRIM_PNTR:Int32,SATIR_TALEP:Double,PARTISIZ,PARTI,PARTI_TALEP:Double,MIKTAR:Double,OKUTULAN:Double,T_MIKTAR:Double,P_MIKTAR:Double,KARSILANAN:Double"
 
     Public Sub New(ByVal objVeri As Veri)
         mobjVeri = objVeri
@@ -53,6 +53,10 @@ Public Class Gorunum
                     dt.Rows.Add(dr("DocNum"), dr("DraftEntry"))
                 Next
                 Return dt
+            Case "EBYS_CAL_STK_TRF_REQ_LIST"
+                Return Basliklar("InventoryTransferRequests", Function(dr) True)
+            Case "EBYS_CAL_STK_TRF_REQ_DTL"
+                Return Satirlar("InventoryTransferRequests")
             Case "EBYS_CAL_DEL_DRF_LIST"
                 Return Basliklar("Drafts", Function(dr) dr("Status") = "O")
             Case "EBYS_CAL_DEL_DRF_DTL"
@@ -105,7 +109,9 @@ Public Class Gorunum
     ''' <summary>
     ''' One row a line and batch of the documents of a type (one row with PARTI "" for a line with
     ''' no batch): SATIR_TALEP and T_MIKTAR the line's quantity, MIKTAR and PARTI_TALEP the batch's
-    ''' (the line's when it has none), P_MIKTAR what the batch holds.
+    ''' (the line's when it has none), P_MIKTAR what the batch holds. A request's MIKTAR is what
+    ''' the fulfilling transfer gives, 0 at first, and KARSILANAN what transfers based on the line
+    ''' have given.
     ''' </summary>
     Private Function Satirlar(ByVal strTur As String) As DataTable
         Dim dt As DataTable = Veri.Yeni("value", SatirKolonlari)
@@ -118,9 +124,10 @@ Public Class Gorunum
                 If lstParti.Count = 0 Then lstParti.Add(New KeyValuePair(Of String, Double)("", Double.NaN))
                 For Each kv In lstParti
                     Dim dblParti As Double = If(Double.IsNaN(kv.Value), dblSatir, kv.Value)
+                    Dim dblKarsilanan As Double = mobjVeri.Tablo("Lines").Select("BaseEntry = " & drBelge("DocEntry") & " AND BaseLine = " & drSatir("LineNum")).Sum(Function(l) CDbl(l("Quantity")))
                     dt.Rows.Add(drBelge("DocEntry"), drBelge("DocNum"), drBelge("DocDate"), drBelge("FromWarehouse"), drBelge("ToWarehouse"), drSatir("LineNum"), drSatir("LineNum"),
-                                drStok("BarCode"), drSatir("ItemCode"), drStok("ItemName"), drStok("Unit1"), 1, dblSatir, "", kv.Key, dblParti, dblParti, 0,
-                                dblSatir, If(Double.IsNaN(kv.Value), 0, kv.Value))
+                                drStok("BarCode"), drSatir("ItemCode"), drStok("ItemName"), drStok("Unit1"), 1, dblSatir, "", kv.Key, If(lstParti.Count = 1 And kv.Key = "" And strTur = "InventoryTransferRequests", 0, dblParti),
+                                If(strTur = "InventoryTransferRequests", 0, dblParti), 0, dblSatir, If(Double.IsNaN(kv.Value), 0, kv.Value), dblKarsilanan)
                 Next
             Next
         Next

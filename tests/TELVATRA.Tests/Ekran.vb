@@ -55,6 +55,7 @@ Public Module Ekran
 
     ''' <summary>Clicks the button once it is enabled; False while it is not.</summary>
     Public Function Tikla(ByVal frm As Object, ByVal strDugme As String) As Boolean
+        If frm Is Nothing Then Return False
         Dim btn As Button = Alan(frm, strDugme)
         If Not btn.Enabled Then Return False
         btn.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
@@ -143,4 +144,67 @@ Public Module Ekran
         If hata IsNot Nothing Then Throw New Exception("The program failed at step " & intAdim & "; messages: " & String.Join(" | ", Mesajlar), hata)
         Assert.True(intAdim >= adimlar.Length, "Step " & intAdim & " did not finish; messages: " & String.Join(" | ", Mesajlar))
     End Sub
+
+    ' Steps on the open form of type T, for the screens that share these controls.
+
+    ''' <summary>Picks an entry of a combo box: a warehouse, or the unit of the scanned item.</summary>
+    Public Function Sec(Of T As Form)(ByVal strKutu As String, ByVal objDeger As Object) As Func(Of Boolean)
+        Return Function()
+                   Dim frm = Form(Of T)()
+                   If frm Is Nothing OrElse Not frm.Visible Then Return False
+                   Dim cmb As ComboBox = Alan(frm, strKutu)
+                   Yap(cmb, Sub() cmb.SelectedValue = objDeger)
+                   Return True
+               End Function
+    End Function
+
+    Public Function Sekme(Of T As Form)(ByVal intSekme As Integer) As Func(Of Boolean)
+        Return Function()
+                   Dim tab As TabControl = Alan(Form(Of T)(), "TabControl1")
+                   Yap(tab, Sub() tab.SelectedIndex = intSekme)
+                   Return True
+               End Function
+    End Function
+
+    Public Function Yazilir(Of T As Form)(ByVal strKutu As String, ByVal strMetin As String) As Func(Of Boolean)
+        Return Function()
+                   Yaz(Form(Of T)(), strKutu, strMetin)
+                   Return True
+               End Function
+    End Function
+
+    Public Function Tiklanir(Of T As Form)(ByVal strDugme As String) As Func(Of Boolean)
+        Return Function() Tikla(Form(Of T)(), strDugme)
+    End Function
+
+    ''' <summary>Picks the first document of the list (frm_EvrakListe) that is open.</summary>
+    Public Function Listeden() As Func(Of Boolean)
+        Return Function()
+                   Dim frm = Form(Of TELVATRA.frm_EvrakListe)()
+                   If frm Is Nothing OrElse CType(Alan(frm, "grdListe"), DataGrid).CurrentRowIndex < 0 Then Return False
+                   Return Tikla(frm, "btnSec")
+               End Function
+    End Function
+
+    Public Function Stok(ByVal strDepo As String, ByVal strKod As String, ByVal strParti As String) As Double
+        Return Ortam.Tablo("Stock").Select(String.Format("WarehouseCode = '{0}' AND ItemCode = '{1}' AND BatchNumber = '{2}'", strDepo, strKod, strParti)).Sum(Function(dr) CDbl(dr("Quantity")))
+    End Function
+
+    ''' <summary>The lines of a document of the stand-in as "item from>to quantity batch:quantity".</summary>
+    Public Function Satirlar(ByVal intBelge As Integer) As String()
+        Dim lst As New List(Of String)
+        For Each dr As DataRow In Ortam.Tablo("Lines").Select("DocEntry = " & intBelge, "LineNum")
+            Dim strPartiler = Ortam.Tablo("LineBatches").Select("DocEntry = " & intBelge & " AND LineNum = " & dr("LineNum")).Select(Function(p) p("BatchNumber") & ":" & p("Quantity"))
+            lst.Add(String.Format("{0} {1}>{2} {3} {4}", dr("ItemCode"), dr("FromWarehouseCode"), dr("WarehouseCode"), dr("Quantity"), String.Join(",", strPartiler)).Trim())
+        Next
+        Return lst.ToArray()
+    End Function
+
+    Public Function SonBelge(ByVal strTur As String) As DataRow
+        Return Ortam.Tablo("Documents").Select("ObjType = '" & strTur & "'", "DocEntry DESC")(0)
+    End Function
+
+    Public Function YaziciKaydi() As String
+        Return IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(Ortam.VeriDosyasi), "print.log"))
+    End Function
 End Module

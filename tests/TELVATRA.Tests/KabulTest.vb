@@ -3,18 +3,8 @@ Public Class KabulTest
         Return Ekran.Form(Of TELVATRA.frm_DepoSevkKontrolPLR)()
     End Function
 
-    ''' <summary>Picks the document of the list that "..." opens on the entry screen.</summary>
     Private Shared Function Listeden(Of T As Form)() As Func(Of Boolean)()
-        Return {Function()
-                    Dim frm = Ekran.Form(Of T)()
-                    If frm Is Nothing Then Return False
-                    Return Ekran.Tikla(frm, "btnEvrakNo")
-                End Function,
-                Function()
-                    Dim frm = Ekran.Form(Of TELVATRA.frm_EvrakListe)()
-                    If frm Is Nothing OrElse CType(Ekran.Alan(frm, "grdListe"), DataGrid).CurrentRowIndex < 0 Then Return False
-                    Return Ekran.Tikla(frm, "btnSec")
-                End Function}
+        Return {Ekran.Tiklanir(Of T)("btnEvrakNo"), Ekran.Listeden()}
     End Function
 
     ''' <summary>Scans a barcode (and batch), picks unit 1 and enters the quantity.</summary>
@@ -36,10 +26,6 @@ Public Class KabulTest
     Private Shared ReadOnly KontrolEtTeslimAl As Func(Of Boolean)() = {
         Function() Ekran.Tikla(Kontrol(), "btnKontrolEt"),
         Function() Ekran.Tikla(Kontrol(), "btnTeslimAl")}
-
-    Private Shared Function Stok(ByVal strDepo As String, ByVal strKod As String, ByVal strParti As String) As Double
-        Return Ortam.Tablo("Stock").Select(String.Format("WarehouseCode = '{0}' AND ItemCode = '{1}' AND BatchNumber = '{2}'", strDepo, strKod, strParti)).Sum(Function(dr) CDbl(dr("Quantity")))
-    End Function
 
     <Fact>
     Public Sub StokNakliListedenSecilipOkutularakTeslimAlinir()

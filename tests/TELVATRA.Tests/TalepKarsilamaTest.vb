@@ -1,0 +1,28 @@
+Public Class TalepKarsilamaTest
+    Private Shared Function T(ByVal strKutu As String, ByVal strMetin As String) As Func(Of Boolean)
+        Return Yazilir(Of TELVATRA.frm_DepoSevkTlp)(strKutu, strMetin)
+    End Function
+
+    <Fact>
+    Public Sub ListedenSecilenTalepKarsilanipYazdirilir()
+        Ortam.Hazirla()
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
+                       Ortam.Giris(), Ortam.Menu("Stok Nakli Talep Karşılama"),
+                       Sec(Of TELVATRA.frm_DepoSevkTlp)("cmbKaynakDepo", "01"), T("txtTalepNo", "TF00000000991"), Function() Ekran.Mesajlar.Count = 2,
+                       Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnTalepNo"), Ekran.Listeden(),
+                       Function() CType(Ekran.Alan(Form(Of TELVATRA.frm_DepoSevkTlp)(), "dsListe"), DataSet).Tables("value").Rows.Count = 2,
+                       Sekme(Of TELVATRA.frm_DepoSevkTlp)(1),
+                       T("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_DepoSevkTlp)("cmbBirim", 1), T("txtMiktar", "10"),
+                       T("txtBarkod", "8690000000028"), T("txtParti", "P2025A"), Sec(Of TELVATRA.frm_DepoSevkTlp)("cmbBirim", 1), T("txtMiktar", "5"),
+                       Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnSakla"), Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnYazdir"),
+                       Function() Ekran.Mesajlar.Count >= 4)
+        Dim drBelge As DataRow = SonBelge("StockTransfers")
+        Assert.Equal({"Evrak bulunamadı!", drBelge("DocNum") & " no'lu fiş kaydedildi."}, {Ekran.Mesajlar(0), Ekran.Mesajlar(2)})
+        Assert.StartsWith("Hata! Blok:TalepDetayGetir", Ekran.Mesajlar(1))
+        Assert.Equal({"STK001 01>15 10", "STK002 01>15 5 P2025A:5"}, Satirlar(drBelge("DocEntry")))
+        Assert.Equal({"1:0", "1:1"}, Ortam.Tablo("Lines").Select("DocEntry = " & drBelge("DocEntry"), "LineNum").Select(Function(dr) dr("BaseEntry") & ":" & dr("BaseLine")))
+        Assert.Equal({90.0, 45.0}, {Stok("01", "STK001", ""), Stok("01", "STK002", "P2025A")})
+        Assert.Equal({10.0, 5.0}, New Server.Gorunum(New Server.Veri(Ortam.VeriDosyasi)).Getir("EBYS_CAL_STK_TRF_REQ_DTL").Select("EVRAK_NO = 1", "SATIR").Select(Function(dr) CDbl(dr("KARSILANAN"))))
+        Assert.Contains("report=rpt_StokNakli.rpt; printer=Depo Yazıcısı; copies=1; DOC_NUM=" & drBelge("DocNum") & ";", YaziciKaydi())
+    End Sub
+End Class
