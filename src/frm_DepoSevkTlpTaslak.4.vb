@@ -152,6 +152,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
         btnSakla.Enabled = False
         btnSatirSil.Enabled = False
         btnEvrakSil.Enabled = False
+        btnYazdir.Enabled = True
         btnEvrakDüzelt.Enabled = True
         pnlMiktar.Visible = False
         pnlBarkod.Visible = False
@@ -375,6 +376,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
 
     Private Sub txtParti_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtParti.KeyDown
         If e.KeyCode = Windows.Forms.Keys.Enter Then
+            mstrPartiKodu = txtParti.Text
             StokPartiGetir()
         End If
     End Sub
@@ -570,8 +572,12 @@ Partial Public Class frm_DepoSevkTlpTaslak
             Cursor.Current = Cursors.WaitCursor
             Dim currentRow As Integer
             currentRow = grdListe.CurrentRowIndex
-            ' The row stays in the list; only the cell at column index 3 is set to 0.
-            grdListe.Item(currentRow, 3) = 0
+            ' The lines of the chosen grid row (KODU at index 2, PARTI at 3) stay in the list with
+            ' MIKTAR 0, which Sakla leaves out.
+            For Each drSatir As DataRow In dsListe.Tables("value").Select("KODU = '" & CStr(grdListe.Item(currentRow, 2)).Replace("'", "''") & "' AND PARTI = '" & CStr(grdListe.Item(currentRow, 3)).Replace("'", "''") & "'")
+                drSatir("MIKTAR") = 0
+            Next
+            GridGrupGuncelle()
             If grdListe.CurrentRowIndex >= 0 Then
                 grdListe.UnSelect(grdListe.CurrentRowIndex)
             End If

@@ -45,7 +45,9 @@ Public Class Gorunum
                 Return Satirlar("StockTransfers")
             Case "EBYS_CAL_STK_TRF_DRF_LIST"
                 Return Basliklar("StockTransferDrafts", Function(dr) dr("Status") = "O")
-            Case "EBYS_CAL_STK_TRF_DRF_DTL", "EBYS_CAL_STK_TRF_DRF_DTL2"
+            Case "EBYS_CAL_STK_TRF_DRF_DTL"
+                Return Satirlar("StockTransferDrafts", True)
+            Case "EBYS_CAL_STK_TRF_DRF_DTL2"
                 Return Satirlar("StockTransferDrafts")
             Case "EBYS_CAL_STK_TRF_FROM_DRF"
                 Dim dt As DataTable = Veri.Yeni("value", "EVRAK_NO:Int32,TASLAK_EVRAK_NO:Int32")
@@ -56,7 +58,7 @@ Public Class Gorunum
             Case "EBYS_CAL_STK_TRF_REQ_LIST"
                 Return Basliklar("InventoryTransferRequests", Function(dr) True)
             Case "EBYS_CAL_STK_TRF_REQ_DTL"
-                Return Satirlar("InventoryTransferRequests")
+                Return Satirlar("InventoryTransferRequests", True)
             Case "EBYS_CAL_DEL_DRF_LIST"
                 Return Basliklar("Drafts", Function(dr) dr("Status") = "O")
             Case "EBYS_CAL_DEL_DRF_DTL"
@@ -109,11 +111,11 @@ Public Class Gorunum
     ''' <summary>
     ''' One row a line and batch of the documents of a type (one row with PARTI "" for a line with
     ''' no batch): SATIR_TALEP and T_MIKTAR the line's quantity, MIKTAR and PARTI_TALEP the batch's
-    ''' (the line's when it has none), P_MIKTAR what the batch holds. A request's MIKTAR is what
-    ''' the fulfilling transfer gives, 0 at first, and KARSILANAN what transfers based on the line
-    ''' have given.
+    ''' (the line's when it has none), P_MIKTAR what the batch holds. Where the screen fulfils the
+    ''' document (blnVerilecek), MIKTAR is what it gives, 0 at first; KARSILANAN is what transfers
+    ''' based on a request's line have given.
     ''' </summary>
-    Private Function Satirlar(ByVal strTur As String) As DataTable
+    Private Function Satirlar(ByVal strTur As String, Optional ByVal blnVerilecek As Boolean = False) As DataTable
         Dim dt As DataTable = Veri.Yeni("value", SatirKolonlari)
         For Each drBelge As DataRow In mobjVeri.Tablo("Documents").Select("ObjType = " & Veri.Metin(strTur), "DocEntry")
             For Each drSatir In mobjVeri.Satirlar(drBelge("DocEntry"))
@@ -127,7 +129,7 @@ Public Class Gorunum
                     Dim dblKarsilanan As Double = mobjVeri.Tablo("Lines").Select("BaseEntry = " & drBelge("DocEntry") & " AND BaseLine = " & drSatir("LineNum")).Sum(Function(l) CDbl(l("Quantity")))
                     dt.Rows.Add(drBelge("DocEntry"), drBelge("DocNum"), drBelge("DocDate"), drBelge("FromWarehouse"), drBelge("ToWarehouse"), drSatir("LineNum"), drSatir("LineNum"),
                                 drStok("BarCode"), drSatir("ItemCode"), drStok("ItemName"), drStok("Unit1"), 1, dblSatir, "", kv.Key, If(lstParti.Count = 1 And kv.Key = "" And strTur = "InventoryTransferRequests", 0, dblParti),
-                                If(strTur = "InventoryTransferRequests", 0, dblParti), 0, dblSatir, If(Double.IsNaN(kv.Value), 0, kv.Value), dblKarsilanan)
+                                If(blnVerilecek, 0, dblParti), 0, dblSatir, If(Double.IsNaN(kv.Value), 0, kv.Value), dblKarsilanan)
                 Next
             Next
         Next
