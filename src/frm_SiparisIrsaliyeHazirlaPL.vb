@@ -446,8 +446,9 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
     Private Sub txtSipBarkod_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTeslimatNo.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
-        ' CInt throws on text that is not a number. This path loads only the header.
+        ' CInt throws on text that is not a number. The lines are loaded as the picker path does.
         TeslimatBaslikGetir(CInt(txtTeslimatNo.Text))
+        TeslimatDetayGetir()
     End Sub
 
 
