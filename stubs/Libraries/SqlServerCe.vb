@@ -54,10 +54,11 @@ Namespace System.Data.SqlServerCe
         ''' <summary>Like SQL Compact, refuses a file that does not exist instead of creating it.</summary>
         Public Sub Open()
             If Not IO.File.Exists(mstrFile) Then Throw New SqlCeException(New IO.FileNotFoundException("The database file cannot be found: " & mstrFile))
-            Baglanti.Open()
-            Using cmd As New SqliteCommand("PRAGMA journal_mode=WAL; PRAGMA synchronous=NORMAL;", Baglanti)
-                cmd.ExecuteNonQuery()
-            End Using
+            Try
+                Baglanti.Open()
+            Catch ex As SqliteException
+                Throw New SqlCeException(ex)
+            End Try
         End Sub
 
         Public Sub Close()

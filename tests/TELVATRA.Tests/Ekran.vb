@@ -53,11 +53,11 @@ Public Module Ekran
         m.Invoke(ctl, New Object() {New KeyEventArgs(tus)})
     End Sub
 
-    ''' <summary>Clicks the button once it is enabled; False while it is not.</summary>
+    ''' <summary>Clicks the button once it is enabled and shown; False while it is not.</summary>
     Public Function Tikla(ByVal frm As Object, ByVal strDugme As String) As Boolean
         If frm Is Nothing Then Return False
         Dim btn As Button = Alan(frm, strDugme)
-        If Not btn.Enabled Then Return False
+        If Not btn.Enabled OrElse Not btn.Visible Then Return False
         btn.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
         Return True
     End Function
