@@ -81,6 +81,14 @@ Public Module Ekran
         Return True
     End Function
 
+    ''' <summary>Posts WM_QUIT to this thread's message loop through a window of its own.</summary>
+    Private Sub DonguyuBitir()
+        Dim ctl As New Control
+        Dim tMsg As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Msg")
+        GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(IntPtr), tMsg, GetType(IntPtr), GetType(IntPtr)}, Nothing).
+            Invoke(Nothing, New Object() {ctl.Handle, [Enum].ToObject(tMsg, &H12), IntPtr.Zero, IntPtr.Zero})
+    End Sub
+
     ''' <summary>
     ''' Starts the program's code with baslat on a new UI thread, then runs each step on a timer
     ''' until it returns True; when all are done, or after the time limit, the program is ended.
@@ -106,13 +114,14 @@ Public Module Ekran
                         End Try
                         ' At the end the forms are closed one a tick, the last opened first, since
                         ' Application.Exit does not end the modal loops of dialogs here. Where the
-                        ' program's own Application.Exit came from a dialog, the loop of its main
-                        ' window never ends under Mono: the test stops waiting for it then.
+                        ' program's own Application.Exit came from a dialog, Mono's quit message
+                        ' went to the disposed main window, so the loop is ended by hand.
                         If intAdim >= adimlar.Length OrElse Now > dBitis Then
                             Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault()
                             If frm Is Nothing Then
                                 tmr.Stop()
                                 Application.Exit()
+                                DonguyuBitir()
                                 objBitti.Set()
                             ElseIf frm.Visible Then
                                 frm.Close()
