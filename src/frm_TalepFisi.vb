@@ -96,6 +96,8 @@ Public Class frm_TalepFisi
                         lblEvrakNo.Visible = True
                         txtEvrakNo.Visible = True
                         Dim dr As DataRow = dsListe.Tables("value").Rows(0)
+                        ' The answer replaced dsListe, so the grid is bound to its table.
+                        grdListe.DataSource = dsListe.Tables("value").DefaultView
                         ' A loaded document is shown read-only. The header is locked, the scan,
                         ' quantity and lot panels are hidden, and only printing stays available.
                         dtpTarih.Value = CDate(dr.Item("TARIH"))
@@ -189,8 +191,8 @@ Public Class frm_TalepFisi
         mstrStokKodu = ""
         If sonuc.StartsWith("OK") Then
             If dsBarkod Is Nothing = False Then
-                ' The item counts as found only when the response holds more than one table.
-                If dsBarkod.Tables.Count > 1 Then
+                ' The item counts as found when the view returned a row.
+                If dsBarkod.Tables("value").Rows.Count > 0 Then
                     Try
                         Dim dr As DataRow = dsBarkod.Tables("value").Rows(0)
                         ' Stok getir
@@ -498,16 +500,14 @@ hata:
         Try
             ' Stok Kodu Boş ise Eklemeye veya Düzeltmeye geçme
             If mstrStokKodu = "" Then Exit Sub
-            Dim Keys(2) As Object
-            Keys(0) = txtBarkod.Text
-            Keys(1) = mstrPartiKodu
-            Keys(2) = mintLotNo
+            ' dsListe's key is BARKOD alone.
+            Dim Keys As Object = txtBarkod.Text
             Dim blnVarmi As Boolean = dsListe.Tables(0).Rows.Contains(Keys)
             Dim intID As Integer = 0
             If blnVarmi = True Then
                 ' Stok varsa 
                 Dim drListe As DataRow = dsListe.Tables(0).Rows.Find(Keys)
-                mintSatirNo = CInt(drListe.Item("SATIR NO"))
+                mintSatirNo = CInt(drListe.Item("SATIR_NO"))
                 ' For a barcode already in the list, the new quantity is added to the stored one,
                 ' and the total is sent. For example, 3 existing plus 2 entered sends 5.
                 mdblStokMiktar += drListe.Item("MIKTAR")
@@ -580,14 +580,12 @@ hata:
                         Dim drListe As DataRow = dsListe.Tables(0).NewRow
                         With drListe
                             .Item("ID") = dr.Item("ID")
-                            .Item("SATIR NO") = dr.Item("SATIRNO")
+                            .Item("SATIR_NO") = dr.Item("SATIRNO")
                             .Item("BARKOD") = txtBarkod.Text
-                            .Item("STOK KODU") = mstrStokKodu
-                            .Item("STOK ADI") = mstrStokAdi
-                            .Item("PARTI KODU") = mstrPartiKodu
-                            .Item("LOT NO") = mintLotNo
+                            .Item("KODU") = mstrStokKodu
+                            .Item("ADI") = mstrStokAdi
                             .Item("BIRIM") = mstrBirim
-                            .Item("BIRIMPNTR") = mintBirimPntr
+                            .Item("BIRIM_PNTR") = mintBirimPntr
                             .Item("MIKTAR") = mdblStokMiktar
                         End With
                         dsListe.Tables(0).Rows.Add(drListe)
@@ -946,11 +944,7 @@ hata:
 
                 Try
                     ' Listeden sil
-                    Dim Keys(2) As Object
-                    Keys(0) = mstrBarkod
-                    Keys(1) = mstrPartiKodu
-                    Keys(2) = mintLotNo
-                    dsListe.Tables(0).Rows.Find(Keys).Delete()
+                    dsListe.Tables(0).Rows.Find(mstrBarkod).Delete()
                     ' Removing the last line empties the document. Its number is cleared, so the
                     ' next Ekle starts a new document.
                     If dsListe.Tables(0).Rows.Count = 0 Then

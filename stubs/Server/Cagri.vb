@@ -98,7 +98,8 @@ Public Class Cagri
                 objSonuc = ""
             Case "Record_Select", "Record_AddUpdateDelete"
                 Dim strHata As String = ""
-                objSonuc = New Prosedur(objVeri).Calistir(Metin("strSp"), Metin("strParamList"), Degerler("objParamVal"), strHata)
+                Dim ndKullanici As XmlNode = melmIstek.OwnerDocument.SelectSingleNode("//*[local-name()='SoapHeaderSecurity']/*[local-name()='UserName']")
+                objSonuc = New Prosedur(objVeri, If(ndKullanici Is Nothing, "", ndKullanici.InnerText)).Calistir(Metin("strSp"), Metin("strParamList"), Degerler("objParamVal"), strHata)
                 If strMetot = "Record_Select" Then Cikis("strHata", If(strHata, ""))
             Case "Record_SayimYazdir"
                 objSonuc = ""

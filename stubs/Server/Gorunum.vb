@@ -127,7 +127,7 @@ Public Class Gorunum
                 For Each kv In lstParti
                     Dim dblParti As Double = If(Double.IsNaN(kv.Value), dblSatir, kv.Value)
                     Dim dblKarsilanan As Double = mobjVeri.Tablo("Lines").Select("BaseEntry = " & drBelge("DocEntry") & " AND BaseLine = " & drSatir("LineNum")).Sum(Function(l) CDbl(l("Quantity")))
-                    dt.Rows.Add(drBelge("DocEntry"), drBelge("DocNum"), drBelge("DocDate"), drBelge("FromWarehouse"), drBelge("ToWarehouse"), drSatir("LineNum"), drSatir("LineNum"),
+                    dt.Rows.Add(drBelge("DocEntry"), drBelge("DocNum"), drBelge("DocDate"), drBelge("FromWarehouse"), drBelge("ToWarehouse"), drSatir("LineNum"), drSatir("LineNum") + 1,
                                 drStok("BarCode"), drSatir("ItemCode"), drStok("ItemName"), drStok("Unit1"), 1, dblSatir, "", kv.Key, If(lstParti.Count = 1 And kv.Key = "" And strTur = "InventoryTransferRequests", 0, dblParti),
                                 If(blnVerilecek, 0, dblParti), 0, dblSatir, If(Double.IsNaN(kv.Value), 0, kv.Value), dblKarsilanan)
                 Next

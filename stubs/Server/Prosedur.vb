@@ -2,10 +2,13 @@
 ' Record_AddUpdateDelete, each computed from the stand-in's data.
 Public Class Prosedur
     Private ReadOnly mobjVeri As Veri
+    Private ReadOnly mstrKullanici As String
     Private mdicParametre As Dictionary(Of String, Object)
 
-    Public Sub New(ByVal objVeri As Veri)
+    ''' <summary>strKullanici is the user of the call's security header.</summary>
+    Public Sub New(ByVal objVeri As Veri, ByVal strKullanici As String)
         mobjVeri = objVeri
+        mstrKullanici = strKullanici
     End Sub
 
     Private Function P(ByVal strAd As String) As Object
@@ -40,14 +43,67 @@ Public Class Prosedur
                 dt = Veri.Yeni("Table", "MIKTAR:Double")
                 Dim drStok As DataRow = mobjVeri.Stok(CStr(P("@STOKKODU")))
                 If drStok IsNot Nothing Then dt.Rows.Add(CDbl(P("@MIKTAR")) * Katsayi(drStok, P("@GIRISBIRIM")) / Katsayi(drStok, P("@CIKISBIRIM")))
+            Case "sp_EB_DepoTalepEkle"
+                dt = TalepEkle()
+            Case "sp_EB_DepoTalepEvrakFlagGuncelle"
+                dt = Veri.Yeni("Table", "SONUC:Int32")
+                Dim drTalep As DataRow = Talep(CStr(P("@EVRAKNO")))
+                If drTalep Is Nothing Then
+                    dt.Rows.Add(-1)
+                Else
+                    drTalep("Flag") = P("@FLAG")
+                    dt.Rows.Add(0)
+                End If
+            Case "sp_EB_DepoTalepSil"
+                dt = Veri.Yeni("Table", "SONUC:Int32")
+                Dim drTalep As DataRow = Talep(CStr(P("@EVRAKNO")))
+                If drTalep IsNot Nothing Then
+                    Dim strSatir As String = If(CInt(P("@SATIRNO")) = -1, "", " AND LineNum = " & (CInt(P("@SATIRNO")) - 1))
+                    For Each dr In mobjVeri.Tablo("Lines").Select("DocEntry = " & drTalep("DocEntry") & strSatir)
+                        dr.Delete()
+                    Next
+                    If strSatir = "" Then drTalep.Delete()
+                End If
             Case Else
                 strHata = strSp & " tanımlı değil."
                 Return Nothing
         End Select
+        If strSp.StartsWith("sp_EB_DepoTalep") Then mobjVeri.Kaydet()
         Dim ds As New DataSet
         dt.TableName = "Table"
         ds.Tables.Add(dt)
         Return ds
+    End Function
+
+    ''' <summary>A transfer request by its 13-character number.</summary>
+    Private Function Talep(ByVal strEvrakNo As String) As DataRow
+        Return mobjVeri.Tablo("Documents").Select("ObjType = 'InventoryTransferRequests' AND EvrakNo = " & Veri.Metin(strEvrakNo)).FirstOrDefault()
+    End Function
+
+    ''' <summary>
+    ''' Writes a line of a transfer request: the first line (no number yet) opens the request,
+    ''' numbered SERI + 10 digits + 0; SATIRNO 0 adds a line, another SATIRNO sets that line's
+    ''' quantity. Answers the request's ID first, then EVRAKNO, SERI, NO, ID and SATIRNO.
+    ''' </summary>
+    Private Function TalepEkle() As DataTable
+        Dim dt As DataTable = Veri.Yeni("Table", "SONUC:Int32,EVRAKNO,SERI,NO:Int32,ID:Int32,SATIRNO:Int32")
+        Dim drTalep As DataRow = Talep(CStr(P("@EVRAKNO")))
+        If drTalep Is Nothing Then
+            Dim intNo As Integer = mobjVeri.YeniBelgeNo()
+            Dim drKullanici As DataRow = mobjVeri.Tablo("Users").Select("[KULLANICI ADI] = " & Veri.Metin(mstrKullanici)).FirstOrDefault()
+            drTalep = mobjVeri.Tablo("Documents").Rows.Add(intNo, "InventoryTransferRequests", intNo, P("@TARIH"), P("@KAYNAKDEPO"), P("@HEDEFDEPO"), "", mstrKullanici, If(drKullanici Is Nothing, mstrKullanici, drKullanici("UZUN ADI")), 0, 0, "O", P("@SERI"), P("@SERI") & intNo.ToString("0000000000") & "0", 0)
+        End If
+        Dim intBelge As Integer = drTalep("DocEntry")
+        Dim intSatir As Integer = CInt(P("@SATIRNO")) - 1
+        If intSatir < 0 Then
+            intSatir = mobjVeri.Satirlar(intBelge).Select(Function(dr) CInt(dr("LineNum")) + 1).DefaultIfEmpty(0).Max()
+            Dim drStok As DataRow = mobjVeri.Stok(CStr(P("@STOKKODU")))
+            mobjVeri.Tablo("Lines").Rows.Add(intBelge, intSatir, P("@STOKKODU"), P("@KAYNAKDEPO"), P("@HEDEFDEPO"), P("@MIKTAR"), 0, 0, P("@BARKOD"), drStok("Unit" & CInt(P("@BIRIM"))), P("@BIRIM"))
+        Else
+            mobjVeri.Tablo("Lines").Select("DocEntry = " & intBelge & " AND LineNum = " & intSatir)(0)("Quantity") = P("@MIKTAR")
+        End If
+        dt.Rows.Add(intBelge, drTalep("EvrakNo"), drTalep("Series"), drTalep("DocNum"), intBelge, intSatir + 1)
+        Return dt
     End Function
 
     ''' <summary>How many of the item's first unit one of unit 1, 2 or 3 holds.</summary>

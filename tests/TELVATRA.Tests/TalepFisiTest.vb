@@ -1,0 +1,35 @@
+Public Class TalepFisiTest
+    Private Shared Function T(ByVal strKutu As String, ByVal strMetin As String) As Func(Of Boolean)
+        Return Yazilir(Of TELVATRA.frm_TalepFisi)(strKutu, strMetin)
+    End Function
+
+    Private Shared Function Liste() As DataTable
+        Return CType(Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "dsListe"), DataSet).Tables(0)
+    End Function
+
+    <Fact>
+    Public Sub TalepYazilirSatirSilinirGonderilipYazdirilir()
+        Ortam.Hazirla()
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
+                       Ortam.Giris(), Ortam.Menu("Stok Nakli Talebi"), Tiklanir(Of TELVATRA.frm_TalepFisiGiris)("btnYeni"),
+                       Sec(Of TELVATRA.frm_TalepFisi)("cmbHedefDepo", "03"), Sec(Of TELVATRA.frm_TalepFisi)("cmbKaynakDepo", "01"), Sekme(Of TELVATRA.frm_TalepFisi)(1),
+                       T("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "0"), Function() Ekran.Mesajlar.Count = 1,
+                       T("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "4"), Function() Liste().Rows.Count = 1,
+                       T("txtBarkod", "8690000000028"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "2"), Function() Liste().Rows.Count = 2,
+                       Function()
+                           Dim grd As DataGrid = Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "grdListe")
+                           Ekran.Yap(grd, Sub() grd.CurrentRowIndex = 1)
+                           Return True
+                       End Function,
+                       Tiklanir(Of TELVATRA.frm_TalepFisi)("btnSatirSil"), Function() Liste().Rows.Count = 1,
+                       T("txtBarkod", "8690000000028"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "3"), Function() Liste().Rows.Count = 2,
+                       Tiklanir(Of TELVATRA.frm_TalepFisi)("btnGonder"), Function() Ekran.Mesajlar.Count = 3,
+                       Tiklanir(Of TELVATRA.frm_TalepFisi)("btnYazdir"), Function() Ekran.Mesajlar.Count = 4)
+        Dim drTalep As DataRow = SonBelge("InventoryTransferRequests")
+        Assert.Equal({"Miktar sıfır olamaz!", "STK002 silindi!", drTalep("EvrakNo") & " no'lu fiş gönderildi.", "Karşı yazıcıya gönderildi."}, Ekran.Mesajlar)
+        Assert.Equal("01>03 1 Ali Yılmaz", drTalep("FromWarehouse") & ">" & drTalep("ToWarehouse") & " " & drTalep("Flag") & " " & drTalep("CreatorName"))
+        Assert.Equal({"STK001 01>03 4", "STK002 01>03 3"}, Satirlar(drTalep("DocEntry")))
+        Assert.Contains("report=rpt_Talep.rpt; printer=Merkez Yazıcı; copies=1; @EVRAKNO=" & drTalep("EvrakNo"), YaziciKaydi())
+        Assert.Single(New Server.Gorunum(New Server.Veri(Ortam.VeriDosyasi)).Getir("EBYS_CAL_STK_TRF_REQ_LIST").Select("ID = " & drTalep("DocEntry")))
+    End Sub
+End Class
