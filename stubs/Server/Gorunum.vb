@@ -10,8 +10,11 @@ Public Class Gorunum
         mobjVeri = objVeri
     End Sub
 
-    ''' <summary>The entity or view of that name, or Nothing when there is none.</summary>
-    Public Function Getir(ByVal strAd As String) As DataTable
+    ''' <summary>
+    ''' The entity or view of that name, or Nothing when there is none. blnVerilecek: a request's
+    ''' lines are read for fulfilment, with MIKTAR what is given.
+    ''' </summary>
+    Public Function Getir(ByVal strAd As String, Optional ByVal blnVerilecek As Boolean = True) As DataTable
         Select Case strAd
             Case "Warehouses", "Items", "U_EBYS_SAYIMYAZDIR", "U_EBYS_SAYIM"
                 Return mobjVeri.Tablo(strAd).Copy()
@@ -58,7 +61,7 @@ Public Class Gorunum
             Case "EBYS_CAL_STK_TRF_REQ_LIST"
                 Return Basliklar("InventoryTransferRequests", Function(dr) True)
             Case "EBYS_CAL_STK_TRF_REQ_DTL"
-                Return Satirlar("InventoryTransferRequests", True)
+                Return Satirlar("InventoryTransferRequests", blnVerilecek)
             Case "EBYS_CAL_DEL_DRF_LIST"
                 Return Basliklar("Drafts", Function(dr) dr("Status") = "O")
             Case "EBYS_CAL_DEL_DRF_DTL"

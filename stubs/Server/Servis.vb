@@ -26,7 +26,10 @@ Public Class Servis
 
         Select Case strVerb
             Case "GET"
-                Dim dt As DataTable = New Gorunum(mobjVeri).Getir(strAd)
+                ' Of a request's lines, the fulfilling screen (its table has SATIR_TALEP) reads in
+                ' MIKTAR what it gives; the request screen reads the quantity asked.
+                Dim blnVerilecek As Boolean = ds IsNot Nothing AndAlso ds.Tables.Contains("value") AndAlso ds.Tables("value").Columns.Contains("SATIR_TALEP")
+                Dim dt As DataTable = New Gorunum(mobjVeri).Getir(strAd, blnVerilecek)
                 If dt Is Nothing Then Return "Hata : " & strAd & " bulunamadı."
                 Dim drSatirlar() As DataRow
                 Try

@@ -32,4 +32,24 @@ Public Class TalepFisiTest
         Assert.Contains("report=rpt_Talep.rpt; printer=Merkez Yazıcı; copies=1; @EVRAKNO=" & drTalep("EvrakNo"), YaziciKaydi())
         Assert.Single(New Server.Gorunum(New Server.Veri(Ortam.VeriDosyasi)).Getir("EBYS_CAL_STK_TRF_REQ_LIST").Select("ID = " & drTalep("DocEntry")))
     End Sub
+    <Fact>
+    Public Sub EskiTalepListedenAcilipSatirlariGosterilir()
+        Ortam.Hazirla()
+        Dim strSatirlar As String = ""
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
+                       Ortam.Giris(), Ortam.Menu("Stok Nakli Talebi"), Tiklanir(Of TELVATRA.frm_TalepFisiGiris)("btnEvrakNo"),
+                       Function()
+                           Dim frm = Form(Of TELVATRA.frm_TalepListe)()
+                           If frm Is Nothing OrElse CType(Ekran.Alan(frm, "grdListe"), DataGrid).CurrentRowIndex < 0 Then Return False
+                           Return Ekran.Tikla(frm, "btnSec")
+                       End Function,
+                       Function()
+                           Dim frm = Form(Of TELVATRA.frm_TalepFisi)()
+                           If frm Is Nothing OrElse Liste().Rows.Count = 0 Then Return False
+                           Dim dv As DataView = CType(Ekran.Alan(frm, "grdListe"), DataGrid).DataSource
+                           strSatirlar = String.Join(",", dv.Cast(Of DataRowView).Select(Function(r) r("KODU") & ":" & r("MIKTAR"))) & " " & CType(Ekran.Alan(frm, "lblTxtEvrakNo"), Label).Text
+                           Return True
+                       End Function)
+        Assert.Equal("STK001:10,STK002:5 1", strSatirlar)
+    End Sub
 End Class
