@@ -175,9 +175,9 @@ Public Module Ekran
                End Function
     End Function
 
-    Public Function Yazilir(Of T As Form)(ByVal strKutu As String, ByVal strMetin As String) As Func(Of Boolean)
+    Public Function Yazilir(Of T As Form)(ByVal strKutu As String, ByVal strMetin As String, Optional ByVal tus As Keys = Keys.Enter) As Func(Of Boolean)
         Return Function()
-                   Yaz(Form(Of T)(), strKutu, strMetin)
+                   Yaz(Form(Of T)(), strKutu, strMetin, tus)
                    Return True
                End Function
     End Function

@@ -1,9 +1,6 @@
 Public Class TeslimatTest
     Private Shared Function T(ByVal strKutu As String, ByVal strMetin As String, Optional ByVal tus As Keys = Keys.Enter) As Func(Of Boolean)
-        Return Function()
-                   Ekran.Yaz(Form(Of TELVATRA.frm_SiparisIrsaliyeHazirlaPL)(), strKutu, strMetin, tus)
-                   Return True
-               End Function
+        Return Yazilir(Of TELVATRA.frm_SiparisIrsaliyeHazirlaPL)(strKutu, strMetin, tus)
     End Function
 
     Private Shared Function Toplanan(ByVal strKod As String) As Double
