@@ -28,8 +28,10 @@ Public Module Ortam
         tcp.Start()
         Port = CType(tcp.LocalEndpoint, Net.IPEndPoint).Port
         tcp.Stop()
-        mobjSunucu = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Server.exe"), Port, VeriDosyasi)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        mobjSunucu = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Server.exe"), Port, VeriDosyasi)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         mobjSunucu.StandardOutput.ReadLine()
+        Dim objSunucu As Process = mobjSunucu
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not objSunucu.HasExited Then objSunucu.Kill()
     End Sub
 
     Public Function Adres() As String
