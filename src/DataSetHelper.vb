@@ -54,7 +54,7 @@ Public Class DataSetHelper
             If drSon Is Nothing OrElse Not AyniGrup(drSon, dr, strGrup) Then
                 drYeni = dt.NewRow
                 For Each oAlan In lstAlan
-                    If oAlan.Fonksiyon <> "SUM" Then drYeni(oAlan.Ad) = dr(oAlan.Kolon)
+                    If oAlan.Fonksiyon = "" Then drYeni(oAlan.Ad) = dr(oAlan.Kolon)
                 Next
                 dt.Rows.Add(drYeni)
             End If

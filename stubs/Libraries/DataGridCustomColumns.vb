@@ -4,6 +4,19 @@ Imports System.Drawing
 Imports System.Windows.Forms
 
 Namespace DataGridCustomColumns
+    Friend Module SatirRengi
+        ''' <summary>Paints a cell with backBrush, or in the alternating colour on every other row.</summary>
+        Friend Sub Boya(ByVal rowNum As Integer, ByVal clrAlternatif As Color, ByVal backBrush As Brush, ByVal boya As Action(Of Brush))
+            If rowNum Mod 2 = 1 Then
+                Using objBrush As New SolidBrush(clrAlternatif)
+                    boya(objBrush)
+                End Using
+            Else
+                boya(backBrush)
+            End If
+        End Sub
+    End Module
+
     Public Class DataGridCustomTextBoxColumn
         Inherits DataGridTextBoxColumn
 
@@ -11,13 +24,7 @@ Namespace DataGridCustomColumns
         Public Property AlternatingBackColor As Color = SystemColors.Window
 
         Protected Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
-            If rowNum Mod 2 = 1 Then
-                Using objBrush As New SolidBrush(AlternatingBackColor)
-                    MyBase.Paint(g, bounds, source, rowNum, objBrush, foreBrush, alignToRight)
-                End Using
-            Else
-                MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
-            End If
+            SatirRengi.Boya(rowNum, AlternatingBackColor, backBrush, Sub(objBrush) MyBase.Paint(g, bounds, source, rowNum, objBrush, foreBrush, alignToRight))
         End Sub
     End Class
 
@@ -35,13 +42,7 @@ Namespace DataGridCustomColumns
         End Sub
 
         Protected Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
-            If rowNum Mod 2 = 1 Then
-                Using objBrush As New SolidBrush(AlternatingBackColor)
-                    MyBase.Paint(g, bounds, source, rowNum, objBrush, foreBrush, alignToRight)
-                End Using
-            Else
-                MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
-            End If
+            SatirRengi.Boya(rowNum, AlternatingBackColor, backBrush, Sub(objBrush) MyBase.Paint(g, bounds, source, rowNum, objBrush, foreBrush, alignToRight))
         End Sub
     End Class
 End Namespace
