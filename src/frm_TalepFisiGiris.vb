@@ -26,7 +26,7 @@ Public Class frm_TalepFisiGiris
             'Girilen evrak no 13 karakter ise veri getir
             '--------------------------------------------------------------------------------------------------
             If txtEvrakNo.TextLength = 13 Then
-                StokNakliTalebiGetir(txtEvrakNo.Text)
+                StokNakliTalebiGetir(CInt(txtEvrakNo.Text.Substring(2, 10)))
             End If
         End If
     End Sub

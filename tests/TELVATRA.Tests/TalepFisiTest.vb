@@ -33,9 +33,24 @@ Public Class TalepFisiTest
         Assert.Single(New Server.Gorunum(New Server.Veri(Ortam.VeriDosyasi)).Getir("EBYS_CAL_STK_TRF_REQ_LIST").Select("ID = " & drTalep("DocEntry")))
     End Sub
     <Fact>
-    Public Sub EskiTalepListedenAcilipSatirlariGosterilir()
+    Public Sub EskiTalepListedenVeNumarasiylaAcilipSatirlariGosterilir()
         Ortam.Hazirla()
-        Dim strSatirlar As String = ""
+        Dim lstSatirlar As New List(Of String)
+        Dim satirlariOku As Func(Of Boolean) =
+            Function()
+                Dim frm = Form(Of TELVATRA.frm_TalepFisi)()
+                If frm Is Nothing OrElse Liste().Rows.Count = 0 Then Return False
+                Dim dv As DataView = CType(Ekran.Alan(frm, "grdListe"), DataGrid).DataSource
+                lstSatirlar.Add(String.Join(",", dv.Cast(Of DataRowView).Select(Function(r) r("KODU") & ":" & r("MIKTAR"))) & " " & CType(Ekran.Alan(frm, "lblTxtEvrakNo"), Label).Text)
+                Return True
+            End Function
+        Dim numarayla As Func(Of String, Func(Of Boolean)) =
+            Function(strEvrakNo) Function()
+                                     Dim frm = Form(Of TELVATRA.frm_TalepFisiGiris)()
+                                     If frm Is Nothing OrElse Not frm.Visible Then Return False
+                                     Ekran.Yaz(frm, "txtEvrakNo", strEvrakNo)
+                                     Return True
+                                 End Function
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(), Ortam.Menu("Stok Nakli Talebi"), Tiklanir(Of TELVATRA.frm_TalepFisiGiris)("btnEvrakNo"),
                        Function()
@@ -43,13 +58,10 @@ Public Class TalepFisiTest
                            If frm Is Nothing OrElse CType(Ekran.Alan(frm, "grdListe"), DataGrid).CurrentRowIndex < 0 Then Return False
                            Return Ekran.Tikla(frm, "btnSec")
                        End Function,
-                       Function()
-                           Dim frm = Form(Of TELVATRA.frm_TalepFisi)()
-                           If frm Is Nothing OrElse Liste().Rows.Count = 0 Then Return False
-                           Dim dv As DataView = CType(Ekran.Alan(frm, "grdListe"), DataGrid).DataSource
-                           strSatirlar = String.Join(",", dv.Cast(Of DataRowView).Select(Function(r) r("KODU") & ":" & r("MIKTAR"))) & " " & CType(Ekran.Alan(frm, "lblTxtEvrakNo"), Label).Text
-                           Return True
-                       End Function)
-        Assert.Equal("STK001:10,STK002:5 1", strSatirlar)
+                       satirlariOku, Tiklanir(Of TELVATRA.frm_TalepFisi)("btnCikis"), Function() Form(Of TELVATRA.frm_TalepFisi)() Is Nothing,
+                       Ortam.Menu("Stok Nakli Talebi"), numarayla("TF00000009990"), Function() Ekran.Mesajlar.Count = 1,
+                       numarayla("TF00000000010"), satirlariOku)
+        Assert.Equal({"999 no'lu evrak bulunamadı."}, Ekran.Mesajlar)
+        Assert.Equal({"STK001:10,STK002:5 1", "STK001:10,STK002:5 1"}, lstSatirlar)
     End Sub
 End Class
