@@ -405,7 +405,6 @@ Public Class frm_DepoSevkTlp
 
                         ' A pointer of 0 means none is set, so the base unit (1) is used.
                         If mintBirimPntr = 0 Then mintBirimPntr = 1
-                        cmbBirim.SelectedValue = mintBirimPntr
                         pnlMiktar.Enabled = True
                         ' Batch tracking is on only when the flag is exactly "Y".
                         mblnStokPartiLotTakip = (drwS("PARTI_TAKIP") = "Y")
@@ -426,6 +425,7 @@ Public Class frm_DepoSevkTlp
                                 dsBirim.Tables("value").Rows.Add(drwB)
                             End If
                         Next
+                        cmbBirim.SelectedValue = mintBirimPntr
 
                     Catch ex As Exception
                         MsgBox("Hata! Blok:BarkoddanStokGetir" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")

@@ -667,7 +667,6 @@ Public Class frm_DepoSevkKontrolPLR
 
                         ' A unit pointer of 0 is treated as the base unit 1.
                         If mintBirimPntr = 0 Then mintBirimPntr = 1
-                        cmbBirim.SelectedValue = mintBirimPntr
                         pnlMiktar.Enabled = True
                         mblnStokPartiLotTakip = (dr.Item("PARTI_TAKIP") = "Y")
                         Dim intBirim As Integer = 1
@@ -688,6 +687,7 @@ Public Class frm_DepoSevkKontrolPLR
                                 mdsBirim.Tables("value").Rows.Add(drBirim)
                             End If
                         Next
+                        cmbBirim.SelectedValue = mintBirimPntr
                         dr = Nothing
                     Catch ex As Exception
                         MsgBox("Hata! Blok:BarkoddanStokGetir" & vbNewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")

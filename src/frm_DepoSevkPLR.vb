@@ -489,7 +489,6 @@ Public Class frm_DepoSevkPLR
                             mintBirimPntr = 1
                         End If
 
-                        cmbBirim.SelectedValue = mintBirimPntr
                         pnlMiktar.Enabled = True
                         ' Only "Y" in PARTI_TAKIP turns batch entry on.
                         mblnStokPartiLotTakip = (dr.Item("PARTI_TAKIP") = "Y")
@@ -513,6 +512,7 @@ Public Class frm_DepoSevkPLR
                             End If
 
                         Next
+                        cmbBirim.SelectedValue = mintBirimPntr
                         dr = Nothing
                     Catch oExcep As Exception
                         MsgBox("Hata! Blok:BarkoddanStokGetir" & vbCrLf & "Mesaj:" & oExcep.Message, MsgBoxStyle.Critical, "HATA")

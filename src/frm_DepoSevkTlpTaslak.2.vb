@@ -321,7 +321,6 @@ Partial Public Class frm_DepoSevkTlpTaslak
                         ' at 1.
                         If mintBirimPntr = 0 Then mintBirimPntr = 1
 
-                        cmbBirim.SelectedValue = mintBirimPntr
                         pnlMiktar.Enabled = True
 
                         ' Batch tracking is on only when PARTI_TAKIP is exactly "Y".
@@ -351,6 +350,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
 
                             End If
                         Next
+                        cmbBirim.SelectedValue = mintBirimPntr
                     Catch ex As Exception
                         MsgBox("Hata! Blok:BarkoddanStokGetir" + VbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
                     End Try

@@ -156,7 +156,7 @@ Public Module Ekran
 
     ' Steps on the open form of type T, for the screens that share these controls.
 
-    ''' <summary>Picks an entry of a combo box: a warehouse, or the unit of the scanned item.</summary>
+    ''' <summary>Picks an entry of a combo box, such as a warehouse.</summary>
     Public Function Sec(Of T As Form)(ByVal strKutu As String, ByVal objDeger As Object) As Func(Of Boolean)
         Return Function()
                    Dim frm = Form(Of T)()

@@ -7,7 +7,7 @@ Public Class KabulTest
         Return {Ekran.Tiklanir(Of T)("btnEvrakNo"), Ekran.Listeden()}
     End Function
 
-    ''' <summary>Scans a barcode (and batch), picks unit 1 and enters the quantity.</summary>
+    ''' <summary>Scans a barcode (and batch) and enters the quantity.</summary>
     Private Shared Function Okut(ByVal strBarkod As String, ByVal strMiktar As String) As Func(Of Boolean)()
         Return {Function()
                     Dim frm = Kontrol()
@@ -16,8 +16,6 @@ Public Class KabulTest
                     Return True
                 End Function,
                 Function()
-                    Dim cmb As ComboBox = Ekran.Alan(Kontrol(), "cmbBirim")
-                    Ekran.Yap(cmb, Sub() cmb.SelectedValue = 1)
                     Ekran.Yaz(Kontrol(), "txtMiktar", strMiktar)
                     Return True
                 End Function}

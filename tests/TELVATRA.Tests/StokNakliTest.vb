@@ -2,8 +2,8 @@ Public Class StokNakliTest
     Private Shared Function Adimlar(ByVal strKaynak As String, ByVal strHedef As String) As Func(Of Boolean)()
         ' STK001 by 5; STK002 of batch P2025A, typed, by 3; then Sakla and Yazdır.
         Return {Sec(Of TELVATRA.frm_DepoSevkPLR)("cmbKaynakDepo", strKaynak), Sec(Of TELVATRA.frm_DepoSevkPLR)("cmbHedefDepo", strHedef), Sekme(Of TELVATRA.frm_DepoSevkPLR)(1),
-                Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_DepoSevkPLR)("cmbBirim", 1), Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtMiktar", "5"),
-                Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtBarkod", "8690000000028"), Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtParti", "P2025A"), Sec(Of TELVATRA.frm_DepoSevkPLR)("cmbBirim", 1), Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtMiktar", "3"),
+                Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtBarkod", "8690000000011"), Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtMiktar", "5"),
+                Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtBarkod", "8690000000028"), Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtParti", "P2025A"), Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtMiktar", "3"),
                 Tiklanir(Of TELVATRA.frm_DepoSevkPLR)("btnSakla"), Tiklanir(Of TELVATRA.frm_DepoSevkPLR)("btnYazdir"),
                 Function() Ekran.Mesajlar.Count >= 2}
     End Function

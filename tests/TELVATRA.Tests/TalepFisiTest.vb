@@ -13,16 +13,16 @@ Public Class TalepFisiTest
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(), Ortam.Menu("Stok Nakli Talebi"), Tiklanir(Of TELVATRA.frm_TalepFisiGiris)("btnYeni"),
                        Sec(Of TELVATRA.frm_TalepFisi)("cmbHedefDepo", "03"), Sec(Of TELVATRA.frm_TalepFisi)("cmbKaynakDepo", "01"), Sekme(Of TELVATRA.frm_TalepFisi)(1),
-                       T("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "0"), Function() Ekran.Mesajlar.Count = 1,
-                       T("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "4"), Function() Liste().Rows.Count = 1,
-                       T("txtBarkod", "8690000000028"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "2"), Function() Liste().Rows.Count = 2,
+                       T("txtBarkod", "8690000000011"), T("txtMiktar", "0"), Function() Ekran.Mesajlar.Count = 1,
+                       T("txtBarkod", "8690000000011"), T("txtMiktar", "4"), Function() Liste().Rows.Count = 1,
+                       T("txtBarkod", "8690000000028"), T("txtMiktar", "2"), Function() Liste().Rows.Count = 2,
                        Function()
                            Dim grd As DataGrid = Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "grdListe")
                            Ekran.Yap(grd, Sub() grd.CurrentRowIndex = 1)
                            Return True
                        End Function,
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnSatirSil"), Function() Liste().Rows.Count = 1,
-                       T("txtBarkod", "8690000000028"), Sec(Of TELVATRA.frm_TalepFisi)("cmbBirim", 1), T("txtMiktar", "3"), Function() Liste().Rows.Count = 2,
+                       T("txtBarkod", "8690000000028"), T("txtMiktar", "3"), Function() Liste().Rows.Count = 2,
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnGonder"), Function() Ekran.Mesajlar.Count = 3,
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnYazdir"), Function() Ekran.Mesajlar.Count = 4)
         Dim drTalep As DataRow = SonBelge("InventoryTransferRequests")

@@ -12,8 +12,8 @@ Public Class TalepKarsilamaTest
                        Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnTalepNo"), Ekran.Listeden(),
                        Function() CType(Ekran.Alan(Form(Of TELVATRA.frm_DepoSevkTlp)(), "dsListe"), DataSet).Tables("value").Rows.Count = 2,
                        Sekme(Of TELVATRA.frm_DepoSevkTlp)(1),
-                       T("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_DepoSevkTlp)("cmbBirim", 1), T("txtMiktar", "10"),
-                       T("txtBarkod", "8690000000028"), T("txtParti", "P2025A"), Sec(Of TELVATRA.frm_DepoSevkTlp)("cmbBirim", 1), T("txtMiktar", "5"),
+                       T("txtBarkod", "8690000000011"), T("txtMiktar", "10"),
+                       T("txtBarkod", "8690000000028"), T("txtParti", "P2025A"), T("txtMiktar", "5"),
                        Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnSakla"), Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnYazdir"),
                        Function() Ekran.Mesajlar.Count >= 4)
         Dim drBelge As DataRow = SonBelge("StockTransfers")

@@ -12,8 +12,8 @@ Public Class TopluTalepTest
                        Tiklanir(Of TELVATRA.frm_DepoSevkTlpTaslak)("btnTalepNo"), Ekran.Listeden(),
                        Function() CType(Ekran.Alan(Form(Of TELVATRA.frm_DepoSevkTlpTaslak)(), "dsListe"), DataSet).Tables("value").Rows.Count = 2,
                        Sekme(Of TELVATRA.frm_DepoSevkTlpTaslak)(1),
-                       T("txtBarkod", "8690000000011"), Sec(Of TELVATRA.frm_DepoSevkTlpTaslak)("cmbBirim", 1), T("txtMiktar", "4"),
-                       T("txtBarkod", "8690000000028"), T("txtParti", "P2025A"), Sec(Of TELVATRA.frm_DepoSevkTlpTaslak)("cmbBirim", 1), T("txtMiktar", "2"),
+                       T("txtBarkod", "8690000000011"), T("txtMiktar", "4"),
+                       T("txtBarkod", "8690000000028"), T("txtParti", "P2025A"), T("txtMiktar", "2"),
                        Function()
                            Dim frm = Form(Of TELVATRA.frm_DepoSevkTlpTaslak)()
                            Dim dt As DataTable = CType(Ekran.Alan(frm, "dsListe"), DataSet).Tables("GRUP")
