@@ -67,9 +67,18 @@ Public Class GirisTest
     <Fact>
     Public Sub YeniSurumVarsaProgramBitipGuncelleyiciyiBaslatir()
         Ortam.Hazirla(Sub(v) v.Tablo("Versions").Rows(0)("Version") = "1.0.1")
+        Dim strKlasor As String = TELVATRA.mod_Genel.GetCurrentDirectory()
+        File.Delete(strKlasor & "\SAP_B1_UPDATE.exe")
+        File.Delete(strKlasor & "\SAP_B1_UPDATE.log")
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(),
                        AddressOf Ekran.PencereKalmadi)
         Assert.Equal({"Güncelleme yapılacaktır."}, Ekran.Mesajlar)
+        ' The updater stand-in, downloaded at start, records that the program started it.
+        Dim dBitis As Date = Now.AddSeconds(20)
+        While Not File.Exists(strKlasor & "\SAP_B1_UPDATE.log") AndAlso Now < dBitis
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.Contains("SAP_B1_UPDATE started", File.ReadAllText(strKlasor & "\SAP_B1_UPDATE.log"))
     End Sub
 End Class
