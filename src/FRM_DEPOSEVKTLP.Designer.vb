@@ -110,7 +110,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnSatirSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSatirSil.Location = New System.Drawing.Point(47, 1)
         Me.btnSatirSil.Name = "btnSatirSil"
-        Me.btnSatirSil.Size = New System.Drawing.Size(54, 21)
+        Me.btnSatirSil.Size = New System.Drawing.Size(54, 23)
         Me.btnSatirSil.TabIndex = 7
         Me.btnSatirSil.TabStop = False
         Me.btnSatirSil.Text = "Satır Sil"
@@ -123,7 +123,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnYazdir.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYazdir.Location = New System.Drawing.Point(150, 1)
         Me.btnYazdir.Name = "btnYazdir"
-        Me.btnYazdir.Size = New System.Drawing.Size(50, 21)
+        Me.btnYazdir.Size = New System.Drawing.Size(50, 23)
         Me.btnYazdir.TabIndex = 5
         Me.btnYazdir.TabStop = False
         Me.btnYazdir.Text = "Yazdır"
@@ -135,7 +135,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(201, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(37, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(37, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -147,7 +147,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnYeni.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYeni.Location = New System.Drawing.Point(2, 1)
         Me.btnYeni.Name = "btnYeni"
-        Me.btnYeni.Size = New System.Drawing.Size(44, 21)
+        Me.btnYeni.Size = New System.Drawing.Size(44, 23)
         Me.btnYeni.TabIndex = 2
         Me.btnYeni.TabStop = False
         Me.btnYeni.Text = "Yeni"
@@ -160,7 +160,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnSakla.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSakla.Location = New System.Drawing.Point(102, 1)
         Me.btnSakla.Name = "btnSakla"
-        Me.btnSakla.Size = New System.Drawing.Size(47, 21)
+        Me.btnSakla.Size = New System.Drawing.Size(47, 23)
         Me.btnSakla.TabIndex = 1
         Me.btnSakla.TabStop = False
         Me.btnSakla.Text = "Sakla"
@@ -202,7 +202,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnEvrakDüzelt.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEvrakDüzelt.Location = New System.Drawing.Point(73, 0)
         Me.btnEvrakDüzelt.Name = "btnEvrakDüzelt"
-        Me.btnEvrakDüzelt.Size = New System.Drawing.Size(88, 21)
+        Me.btnEvrakDüzelt.Size = New System.Drawing.Size(88, 23)
         Me.btnEvrakDüzelt.TabIndex = 2
         Me.btnEvrakDüzelt.TabStop = False
         Me.btnEvrakDüzelt.Text = "Evrak Düzelt"
@@ -215,7 +215,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnEvrakSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEvrakSil.Location = New System.Drawing.Point(2, 0)
         Me.btnEvrakSil.Name = "btnEvrakSil"
-        Me.btnEvrakSil.Size = New System.Drawing.Size(69, 21)
+        Me.btnEvrakSil.Size = New System.Drawing.Size(69, 23)
         Me.btnEvrakSil.TabIndex = 1
         Me.btnEvrakSil.TabStop = False
         Me.btnEvrakSil.Text = "Evrak Sil"
@@ -341,6 +341,7 @@ Partial Class frm_DepoSevkTlp
         '
         'cmbHedefDepo
         '
+        Me.cmbHedefDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbHedefDepo.Location = New System.Drawing.Point(92, 126)
         Me.cmbHedefDepo.Name = "cmbHedefDepo"
         Me.cmbHedefDepo.Size = New System.Drawing.Size(133, 22)
@@ -348,6 +349,7 @@ Partial Class frm_DepoSevkTlp
         '
         'cmbKaynakDepo
         '
+        Me.cmbKaynakDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbKaynakDepo.Location = New System.Drawing.Point(92, 102)
         Me.cmbKaynakDepo.Name = "cmbKaynakDepo"
         Me.cmbKaynakDepo.Size = New System.Drawing.Size(133, 22)
@@ -424,6 +426,7 @@ Partial Class frm_DepoSevkTlp
         'grdTableStyle
         '
         Me.grdTableStyle.MappingName = "STOKHAR"
+        Me.grdTableStyle.RowHeadersVisible = False
         '
         'pnlMiktar
         '
@@ -440,6 +443,7 @@ Partial Class frm_DepoSevkTlp
         '
         'cmbBirim
         '
+        Me.cmbBirim.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbBirim.Location = New System.Drawing.Point(106, 0)
         Me.cmbBirim.Name = "cmbBirim"
         Me.cmbBirim.Size = New System.Drawing.Size(71, 22)
@@ -462,7 +466,7 @@ Partial Class frm_DepoSevkTlp
         Me.btnEkle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEkle.Location = New System.Drawing.Point(178, 0)
         Me.btnEkle.Name = "btnEkle"
-        Me.btnEkle.Size = New System.Drawing.Size(42, 21)
+        Me.btnEkle.Size = New System.Drawing.Size(42, 23)
         Me.btnEkle.TabIndex = 15
         Me.btnEkle.TabStop = False
         Me.btnEkle.Text = "Ekle"
@@ -487,6 +491,7 @@ Partial Class frm_DepoSevkTlp
         '
         'cmbNeden
         '
+        Me.cmbNeden.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbNeden.Location = New System.Drawing.Point(43, 0)
         Me.cmbNeden.Name = "cmbNeden"
         Me.cmbNeden.Size = New System.Drawing.Size(160, 22)

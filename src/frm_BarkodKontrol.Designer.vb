@@ -40,7 +40,7 @@ Partial Class frm_BarkodKontrol
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(190, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(45, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(45, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -52,7 +52,7 @@ Partial Class frm_BarkodKontrol
         Me.pnlButton.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlButton.Location = New System.Drawing.Point(0, 271)
         Me.pnlButton.Name = "pnlButton"
-        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        Me.pnlButton.Size = New System.Drawing.Size(240, 25)
         '
         'Panel2
         '

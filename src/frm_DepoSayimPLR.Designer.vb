@@ -81,7 +81,7 @@
         Me.pnlButton.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlButton.Location = New System.Drawing.Point(0, 271)
         Me.pnlButton.Name = "pnlButton"
-        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        Me.pnlButton.Size = New System.Drawing.Size(240, 25)
         '
         'btnCikis
         '
@@ -90,7 +90,7 @@
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(185, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(52, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(52, 23)
         Me.btnCikis.TabIndex = 4
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -102,7 +102,7 @@
         Me.btnTemizle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTemizle.Location = New System.Drawing.Point(132, 1)
         Me.btnTemizle.Name = "btnTemizle"
-        Me.btnTemizle.Size = New System.Drawing.Size(52, 21)
+        Me.btnTemizle.Size = New System.Drawing.Size(52, 23)
         Me.btnTemizle.TabIndex = 2
         Me.btnTemizle.TabStop = False
         Me.btnTemizle.Text = "Temizle"
@@ -115,7 +115,7 @@
         Me.btnSakla.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSakla.Location = New System.Drawing.Point(50, 1)
         Me.btnSakla.Name = "btnSakla"
-        Me.btnSakla.Size = New System.Drawing.Size(75, 21)
+        Me.btnSakla.Size = New System.Drawing.Size(75, 23)
         Me.btnSakla.TabIndex = 10
         Me.btnSakla.TabStop = False
         Me.btnSakla.Text = "Sayımı Bitir"
@@ -128,7 +128,7 @@
         Me.btnYazdir.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYazdir.Location = New System.Drawing.Point(126, 1)
         Me.btnYazdir.Name = "btnYazdir"
-        Me.btnYazdir.Size = New System.Drawing.Size(52, 21)
+        Me.btnYazdir.Size = New System.Drawing.Size(52, 23)
         Me.btnYazdir.TabIndex = 7
         Me.btnYazdir.TabStop = False
         Me.btnYazdir.Text = "Kontrol"
@@ -184,6 +184,7 @@
         '
         'cmbDepo
         '
+        Me.cmbDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbDepo.Location = New System.Drawing.Point(21, 23)
         Me.cmbDepo.Name = "cmbDepo"
         Me.cmbDepo.Size = New System.Drawing.Size(199, 22)
@@ -216,7 +217,7 @@
         Me.pnlEvrakSil.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlEvrakSil.Location = New System.Drawing.Point(0, 225)
         Me.pnlEvrakSil.Name = "pnlEvrakSil"
-        Me.pnlEvrakSil.Size = New System.Drawing.Size(240, 23)
+        Me.pnlEvrakSil.Size = New System.Drawing.Size(240, 25)
         '
         'btnYeni
         '
@@ -226,7 +227,7 @@
         Me.btnYeni.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYeni.Location = New System.Drawing.Point(1, 1)
         Me.btnYeni.Name = "btnYeni"
-        Me.btnYeni.Size = New System.Drawing.Size(48, 21)
+        Me.btnYeni.Size = New System.Drawing.Size(48, 23)
         Me.btnYeni.TabIndex = 8
         Me.btnYeni.TabStop = False
         Me.btnYeni.Text = "Yeni"
@@ -238,7 +239,7 @@
         Me.btnSayimSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSayimSil.Location = New System.Drawing.Point(179, 1)
         Me.btnSayimSil.Name = "btnSayimSil"
-        Me.btnSayimSil.Size = New System.Drawing.Size(52, 21)
+        Me.btnSayimSil.Size = New System.Drawing.Size(52, 23)
         Me.btnSayimSil.TabIndex = 1
         Me.btnSayimSil.TabStop = False
         Me.btnSayimSil.Text = "Sil"
@@ -280,6 +281,7 @@
         'grdTableStyleListe
         '
         Me.grdTableStyleListe.MappingName = "LISTE"
+        Me.grdTableStyleListe.RowHeadersVisible = False
         '
         'pnlIslemler
         '
@@ -300,7 +302,7 @@
         Me.btnCikar.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikar.Location = New System.Drawing.Point(116, 0)
         Me.btnCikar.Name = "btnCikar"
-        Me.btnCikar.Size = New System.Drawing.Size(60, 21)
+        Me.btnCikar.Size = New System.Drawing.Size(60, 23)
         Me.btnCikar.TabIndex = 40
         Me.btnCikar.TabStop = False
         Me.btnCikar.Text = "Çıkar (F1)"
@@ -312,7 +314,7 @@
         Me.btnSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSil.Location = New System.Drawing.Point(177, 0)
         Me.btnSil.Name = "btnSil"
-        Me.btnSil.Size = New System.Drawing.Size(50, 21)
+        Me.btnSil.Size = New System.Drawing.Size(50, 23)
         Me.btnSil.TabIndex = 39
         Me.btnSil.TabStop = False
         Me.btnSil.Text = "Sil (F2)"
@@ -324,7 +326,7 @@
         Me.btnEkle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEkle.Location = New System.Drawing.Point(52, 0)
         Me.btnEkle.Name = "btnEkle"
-        Me.btnEkle.Size = New System.Drawing.Size(63, 21)
+        Me.btnEkle.Size = New System.Drawing.Size(63, 23)
         Me.btnEkle.TabIndex = 38
         Me.btnEkle.TabStop = False
         Me.btnEkle.Text = "Ekle (Ent)"
@@ -456,9 +458,9 @@
         Me.btnRafSil.BackColor = System.Drawing.SystemColors.ActiveCaption
         Me.btnRafSil.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
         Me.btnRafSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
-        Me.btnRafSil.Location = New System.Drawing.Point(208, 2)
+        Me.btnRafSil.Location = New System.Drawing.Point(208, 0)
         Me.btnRafSil.Name = "btnRafSil"
-        Me.btnRafSil.Size = New System.Drawing.Size(24, 21)
+        Me.btnRafSil.Size = New System.Drawing.Size(24, 23)
         Me.btnRafSil.TabIndex = 5
         Me.btnRafSil.TabStop = False
         Me.btnRafSil.Text = "Sil"

@@ -53,7 +53,7 @@ Partial Class frm_DepoSayimPLRUpdate
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(135, 236)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(90, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(90, 23)
         Me.btnCikis.TabIndex = 6
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -68,7 +68,7 @@ Partial Class frm_DepoSayimPLRUpdate
         '
         Me.Button1.Location = New System.Drawing.Point(44, 23)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(72, 20)
+        Me.Button1.Size = New System.Drawing.Size(72, 23)
         Me.Button1.TabIndex = 9
         Me.Button1.Text = "Button1"
         Me.Button1.Visible = False

@@ -37,7 +37,7 @@ Partial Class frm_DepoSevkKontrolGirisPLR
         Me.pnlButton.Controls.Add(Me.btnYeni)
         Me.pnlButton.Location = New System.Drawing.Point(0, 206)
         Me.pnlButton.Name = "pnlButton"
-        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        Me.pnlButton.Size = New System.Drawing.Size(240, 25)
         '
         'btnCikis
         '
@@ -46,7 +46,7 @@ Partial Class frm_DepoSevkKontrolGirisPLR
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(189, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(45, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(45, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -58,7 +58,7 @@ Partial Class frm_DepoSevkKontrolGirisPLR
         Me.btnYeni.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYeni.Location = New System.Drawing.Point(97, 1)
         Me.btnYeni.Name = "btnYeni"
-        Me.btnYeni.Size = New System.Drawing.Size(90, 21)
+        Me.btnYeni.Size = New System.Drawing.Size(90, 23)
         Me.btnYeni.TabIndex = 2
         Me.btnYeni.TabStop = False
         Me.btnYeni.Text = "Yeni Stok Nakli"
@@ -80,7 +80,7 @@ Partial Class frm_DepoSevkKontrolGirisPLR
         Me.btnEvrakNo.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEvrakNo.Location = New System.Drawing.Point(192, 108)
         Me.btnEvrakNo.Name = "btnEvrakNo"
-        Me.btnEvrakNo.Size = New System.Drawing.Size(21, 22)
+        Me.btnEvrakNo.Size = New System.Drawing.Size(21, 23)
         Me.btnEvrakNo.TabIndex = 14
         Me.btnEvrakNo.TabStop = False
         Me.btnEvrakNo.Text = "..."

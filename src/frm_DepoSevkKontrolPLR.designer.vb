@@ -78,7 +78,7 @@ Partial Class frm_DepoSevkKontrolPLR
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.Panel2.Location = New System.Drawing.Point(0, 271)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(240, 23)
+        Me.Panel2.Size = New System.Drawing.Size(240, 25)
         '
         'btnCikis
         '
@@ -87,7 +87,7 @@ Partial Class frm_DepoSevkKontrolPLR
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(190, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(48, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(48, 23)
         Me.btnCikis.TabIndex = 29
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -100,7 +100,7 @@ Partial Class frm_DepoSevkKontrolPLR
         Me.btnIadeEt.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnIadeEt.Location = New System.Drawing.Point(139, 1)
         Me.btnIadeEt.Name = "btnIadeEt"
-        Me.btnIadeEt.Size = New System.Drawing.Size(50, 21)
+        Me.btnIadeEt.Size = New System.Drawing.Size(50, 23)
         Me.btnIadeEt.TabIndex = 28
         Me.btnIadeEt.TabStop = False
         Me.btnIadeEt.Text = "İade Et"
@@ -113,7 +113,7 @@ Partial Class frm_DepoSevkKontrolPLR
         Me.btnKontrolEt.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnKontrolEt.Location = New System.Drawing.Point(2, 1)
         Me.btnKontrolEt.Name = "btnKontrolEt"
-        Me.btnKontrolEt.Size = New System.Drawing.Size(70, 21)
+        Me.btnKontrolEt.Size = New System.Drawing.Size(70, 23)
         Me.btnKontrolEt.TabIndex = 27
         Me.btnKontrolEt.TabStop = False
         Me.btnKontrolEt.Text = "Kontrol Et"
@@ -126,7 +126,7 @@ Partial Class frm_DepoSevkKontrolPLR
         Me.btnTeslimAl.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTeslimAl.Location = New System.Drawing.Point(73, 1)
         Me.btnTeslimAl.Name = "btnTeslimAl"
-        Me.btnTeslimAl.Size = New System.Drawing.Size(65, 21)
+        Me.btnTeslimAl.Size = New System.Drawing.Size(65, 23)
         Me.btnTeslimAl.TabIndex = 26
         Me.btnTeslimAl.TabStop = False
         Me.btnTeslimAl.Text = "Teslim Al"
@@ -195,7 +195,7 @@ Partial Class frm_DepoSevkKontrolPLR
         Me.btnParti.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnParti.Location = New System.Drawing.Point(203, 0)
         Me.btnParti.Name = "btnParti"
-        Me.btnParti.Size = New System.Drawing.Size(21, 22)
+        Me.btnParti.Size = New System.Drawing.Size(21, 23)
         Me.btnParti.TabIndex = 18
         Me.btnParti.TabStop = False
         Me.btnParti.Text = "..."
@@ -240,6 +240,7 @@ Partial Class frm_DepoSevkKontrolPLR
         '
         'cmbBirim
         '
+        Me.cmbBirim.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbBirim.Location = New System.Drawing.Point(106, 0)
         Me.cmbBirim.Name = "cmbBirim"
         Me.cmbBirim.Size = New System.Drawing.Size(59, 22)
@@ -252,7 +253,7 @@ Partial Class frm_DepoSevkKontrolPLR
         Me.btnTamam.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTamam.Location = New System.Drawing.Point(166, 0)
         Me.btnTamam.Name = "btnTamam"
-        Me.btnTamam.Size = New System.Drawing.Size(52, 21)
+        Me.btnTamam.Size = New System.Drawing.Size(52, 23)
         Me.btnTamam.TabIndex = 6
         Me.btnTamam.TabStop = False
         Me.btnTamam.Text = "Tamam"
@@ -305,6 +306,7 @@ Partial Class frm_DepoSevkKontrolPLR
         'grdTableStyleGelen
         '
         Me.grdTableStyleGelen.MappingName = "STOKHAR"
+        Me.grdTableStyleGelen.RowHeadersVisible = False
         '
         'lblTxtEvrakNo
         '
@@ -371,6 +373,7 @@ Partial Class frm_DepoSevkKontrolPLR
         'grdTableStyleFazla
         '
         Me.grdTableStyleFazla.MappingName = "KONTROL"
+        Me.grdTableStyleFazla.RowHeadersVisible = False
         '
         'frm_DepoSevkKontrolPLR
         '

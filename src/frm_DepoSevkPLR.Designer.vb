@@ -104,7 +104,7 @@ Partial Class frm_DepoSevkPLR
         Me.btnSatirSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSatirSil.Location = New System.Drawing.Point(47, 1)
         Me.btnSatirSil.Name = "btnSatirSil"
-        Me.btnSatirSil.Size = New System.Drawing.Size(54, 21)
+        Me.btnSatirSil.Size = New System.Drawing.Size(54, 23)
         Me.btnSatirSil.TabIndex = 7
         Me.btnSatirSil.TabStop = False
         Me.btnSatirSil.Text = "Satır Sil"
@@ -117,7 +117,7 @@ Partial Class frm_DepoSevkPLR
         Me.btnYazdir.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYazdir.Location = New System.Drawing.Point(150, 1)
         Me.btnYazdir.Name = "btnYazdir"
-        Me.btnYazdir.Size = New System.Drawing.Size(50, 21)
+        Me.btnYazdir.Size = New System.Drawing.Size(50, 23)
         Me.btnYazdir.TabIndex = 5
         Me.btnYazdir.TabStop = False
         Me.btnYazdir.Text = "Yazdır"
@@ -129,7 +129,7 @@ Partial Class frm_DepoSevkPLR
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(201, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(37, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(37, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -141,7 +141,7 @@ Partial Class frm_DepoSevkPLR
         Me.btnYeni.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYeni.Location = New System.Drawing.Point(2, 1)
         Me.btnYeni.Name = "btnYeni"
-        Me.btnYeni.Size = New System.Drawing.Size(44, 21)
+        Me.btnYeni.Size = New System.Drawing.Size(44, 23)
         Me.btnYeni.TabIndex = 2
         Me.btnYeni.TabStop = False
         Me.btnYeni.Text = "Yeni"
@@ -154,7 +154,7 @@ Partial Class frm_DepoSevkPLR
         Me.btnSakla.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSakla.Location = New System.Drawing.Point(102, 1)
         Me.btnSakla.Name = "btnSakla"
-        Me.btnSakla.Size = New System.Drawing.Size(47, 21)
+        Me.btnSakla.Size = New System.Drawing.Size(47, 23)
         Me.btnSakla.TabIndex = 1
         Me.btnSakla.TabStop = False
         Me.btnSakla.Text = "Sakla"
@@ -301,6 +301,7 @@ Partial Class frm_DepoSevkPLR
         '
         'cmbHedefDepo
         '
+        Me.cmbHedefDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbHedefDepo.Location = New System.Drawing.Point(92, 126)
         Me.cmbHedefDepo.Name = "cmbHedefDepo"
         Me.cmbHedefDepo.Size = New System.Drawing.Size(133, 22)
@@ -308,6 +309,7 @@ Partial Class frm_DepoSevkPLR
         '
         'cmbKaynakDepo
         '
+        Me.cmbKaynakDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbKaynakDepo.Location = New System.Drawing.Point(92, 102)
         Me.cmbKaynakDepo.Name = "cmbKaynakDepo"
         Me.cmbKaynakDepo.Size = New System.Drawing.Size(133, 22)
@@ -384,6 +386,7 @@ Partial Class frm_DepoSevkPLR
         'grdTableStyle
         '
         Me.grdTableStyle.MappingName = "STOKHAR"
+        Me.grdTableStyle.RowHeadersVisible = False
         '
         'pnlMiktar
         '
@@ -400,6 +403,7 @@ Partial Class frm_DepoSevkPLR
         '
         'cmbBirim
         '
+        Me.cmbBirim.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbBirim.Location = New System.Drawing.Point(106, 0)
         Me.cmbBirim.Name = "cmbBirim"
         Me.cmbBirim.Size = New System.Drawing.Size(71, 22)
@@ -422,7 +426,7 @@ Partial Class frm_DepoSevkPLR
         Me.btnEkle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEkle.Location = New System.Drawing.Point(178, 0)
         Me.btnEkle.Name = "btnEkle"
-        Me.btnEkle.Size = New System.Drawing.Size(42, 21)
+        Me.btnEkle.Size = New System.Drawing.Size(42, 23)
         Me.btnEkle.TabIndex = 15
         Me.btnEkle.TabStop = False
         Me.btnEkle.Text = "Ekle"
@@ -447,6 +451,7 @@ Partial Class frm_DepoSevkPLR
         '
         'cmbNeden
         '
+        Me.cmbNeden.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbNeden.Location = New System.Drawing.Point(43, 0)
         Me.cmbNeden.Name = "cmbNeden"
         Me.cmbNeden.Size = New System.Drawing.Size(160, 22)

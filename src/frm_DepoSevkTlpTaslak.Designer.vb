@@ -94,7 +94,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnSatirSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSatirSil.Location = New System.Drawing.Point(47, 1)
         Me.btnSatirSil.Name = "btnSatirSil"
-        Me.btnSatirSil.Size = New System.Drawing.Size(54, 21)
+        Me.btnSatirSil.Size = New System.Drawing.Size(54, 23)
         Me.btnSatirSil.TabIndex = 7
         Me.btnSatirSil.TabStop = False
         Me.btnSatirSil.Text = "Satır Sil"
@@ -107,7 +107,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnYazdir.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYazdir.Location = New System.Drawing.Point(150, 1)
         Me.btnYazdir.Name = "btnYazdir"
-        Me.btnYazdir.Size = New System.Drawing.Size(50, 21)
+        Me.btnYazdir.Size = New System.Drawing.Size(50, 23)
         Me.btnYazdir.TabIndex = 5
         Me.btnYazdir.TabStop = False
         Me.btnYazdir.Text = "Yazdır"
@@ -119,7 +119,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(201, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(37, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(37, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -131,7 +131,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnYeni.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYeni.Location = New System.Drawing.Point(2, 1)
         Me.btnYeni.Name = "btnYeni"
-        Me.btnYeni.Size = New System.Drawing.Size(44, 21)
+        Me.btnYeni.Size = New System.Drawing.Size(44, 23)
         Me.btnYeni.TabIndex = 2
         Me.btnYeni.TabStop = False
         Me.btnYeni.Text = "Yeni"
@@ -144,7 +144,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnSakla.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSakla.Location = New System.Drawing.Point(102, 1)
         Me.btnSakla.Name = "btnSakla"
-        Me.btnSakla.Size = New System.Drawing.Size(47, 21)
+        Me.btnSakla.Size = New System.Drawing.Size(47, 23)
         Me.btnSakla.TabIndex = 1
         Me.btnSakla.TabStop = False
         Me.btnSakla.Text = "Sakla"
@@ -186,7 +186,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnEvrakDüzelt.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEvrakDüzelt.Location = New System.Drawing.Point(73, 0)
         Me.btnEvrakDüzelt.Name = "btnEvrakDüzelt"
-        Me.btnEvrakDüzelt.Size = New System.Drawing.Size(88, 21)
+        Me.btnEvrakDüzelt.Size = New System.Drawing.Size(88, 23)
         Me.btnEvrakDüzelt.TabIndex = 2
         Me.btnEvrakDüzelt.TabStop = False
         Me.btnEvrakDüzelt.Text = "Evrak Düzelt"
@@ -199,7 +199,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnEvrakSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEvrakSil.Location = New System.Drawing.Point(2, 0)
         Me.btnEvrakSil.Name = "btnEvrakSil"
-        Me.btnEvrakSil.Size = New System.Drawing.Size(69, 21)
+        Me.btnEvrakSil.Size = New System.Drawing.Size(69, 23)
         Me.btnEvrakSil.TabIndex = 1
         Me.btnEvrakSil.TabStop = False
         Me.btnEvrakSil.Text = "Evrak Sil"
@@ -325,6 +325,7 @@ Partial Class frm_DepoSevkTlpTaslak
         '
         'cmbHedefDepo
         '
+        Me.cmbHedefDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbHedefDepo.Location = New System.Drawing.Point(92, 126)
         Me.cmbHedefDepo.Name = "cmbHedefDepo"
         Me.cmbHedefDepo.Size = New System.Drawing.Size(133, 22)
@@ -332,6 +333,7 @@ Partial Class frm_DepoSevkTlpTaslak
         '
         'cmbKaynakDepo
         '
+        Me.cmbKaynakDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbKaynakDepo.Location = New System.Drawing.Point(92, 102)
         Me.cmbKaynakDepo.Name = "cmbKaynakDepo"
         Me.cmbKaynakDepo.Size = New System.Drawing.Size(133, 22)
@@ -408,6 +410,7 @@ Partial Class frm_DepoSevkTlpTaslak
         'grdTableStyle
         '
         Me.grdTableStyle.MappingName = "STOKHAR"
+        Me.grdTableStyle.RowHeadersVisible = False
         '
         'pnlMiktar
         '
@@ -424,6 +427,7 @@ Partial Class frm_DepoSevkTlpTaslak
         '
         'cmbBirim
         '
+        Me.cmbBirim.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbBirim.Location = New System.Drawing.Point(106, 0)
         Me.cmbBirim.Name = "cmbBirim"
         Me.cmbBirim.Size = New System.Drawing.Size(71, 22)
@@ -446,7 +450,7 @@ Partial Class frm_DepoSevkTlpTaslak
         Me.btnEkle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEkle.Location = New System.Drawing.Point(178, 0)
         Me.btnEkle.Name = "btnEkle"
-        Me.btnEkle.Size = New System.Drawing.Size(42, 21)
+        Me.btnEkle.Size = New System.Drawing.Size(42, 23)
         Me.btnEkle.TabIndex = 15
         Me.btnEkle.TabStop = False
         Me.btnEkle.Text = "Ekle"
@@ -471,6 +475,7 @@ Partial Class frm_DepoSevkTlpTaslak
         '
         'cmbNeden
         '
+        Me.cmbNeden.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbNeden.Location = New System.Drawing.Point(43, 0)
         Me.cmbNeden.Name = "cmbNeden"
         Me.cmbNeden.Size = New System.Drawing.Size(160, 22)

@@ -57,7 +57,7 @@ Partial Class frm_Giris
         Me.btnAyarlar.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnAyarlar.Location = New System.Drawing.Point(157, 166)
         Me.btnAyarlar.Name = "btnAyarlar"
-        Me.btnAyarlar.Size = New System.Drawing.Size(53, 21)
+        Me.btnAyarlar.Size = New System.Drawing.Size(53, 23)
         Me.btnAyarlar.TabIndex = 34
         Me.btnAyarlar.TabStop = False
         Me.btnAyarlar.Text = "Ayarlar"
@@ -80,25 +80,27 @@ Partial Class frm_Giris
         '
         'btnTamam
         '
+        Me.btnTamam.BackColor = System.Drawing.SystemColors.Control
         Me.btnTamam.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnTamam.Enabled = False
         Me.btnTamam.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
         Me.btnTamam.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTamam.Location = New System.Drawing.Point(101, 139)
         Me.btnTamam.Name = "btnTamam"
-        Me.btnTamam.Size = New System.Drawing.Size(53, 21)
+        Me.btnTamam.Size = New System.Drawing.Size(53, 23)
         Me.btnTamam.TabIndex = 31
         Me.btnTamam.TabStop = False
         Me.btnTamam.Text = "Tamam"
         '
         'btnVazgec
         '
+        Me.btnVazgec.BackColor = System.Drawing.SystemColors.Control
         Me.btnVazgec.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnVazgec.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular)
         Me.btnVazgec.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnVazgec.Location = New System.Drawing.Point(157, 139)
         Me.btnVazgec.Name = "btnVazgec"
-        Me.btnVazgec.Size = New System.Drawing.Size(53, 21)
+        Me.btnVazgec.Size = New System.Drawing.Size(53, 23)
         Me.btnVazgec.TabIndex = 28
         Me.btnVazgec.TabStop = False
         Me.btnVazgec.Text = "İptal"

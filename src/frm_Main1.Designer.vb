@@ -46,9 +46,9 @@ Partial Class frm_Main1
         Me.lblKullanici.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblKullanici.BackColor = System.Drawing.Color.White
         Me.lblKullanici.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
-        Me.lblKullanici.Location = New System.Drawing.Point(3, 3)
+        Me.lblKullanici.Location = New System.Drawing.Point(3, 1)
         Me.lblKullanici.Name = "lblKullanici"
-        Me.lblKullanici.Size = New System.Drawing.Size(236, 14)
+        Me.lblKullanici.Size = New System.Drawing.Size(236, 16)
         '
         'lblFirma
         '
@@ -57,15 +57,16 @@ Partial Class frm_Main1
         Me.lblFirma.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
         Me.lblFirma.Location = New System.Drawing.Point(3, 20)
         Me.lblFirma.Name = "lblFirma"
-        Me.lblFirma.Size = New System.Drawing.Size(189, 14)
+        Me.lblFirma.Size = New System.Drawing.Size(189, 16)
         '
         'btnCikis
         '
         Me.btnCikis.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnCikis.BackColor = System.Drawing.SystemColors.Control
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(196, 17)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(41, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(41, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"

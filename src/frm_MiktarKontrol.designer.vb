@@ -75,7 +75,7 @@ Partial Class frm_MiktarKontrol
         Me.pnlButton.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlButton.Location = New System.Drawing.Point(0, 271)
         Me.pnlButton.Name = "pnlButton"
-        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        Me.pnlButton.Size = New System.Drawing.Size(240, 25)
         '
         'btnCikis
         '
@@ -84,7 +84,7 @@ Partial Class frm_MiktarKontrol
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(194, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(45, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(45, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -110,7 +110,7 @@ Partial Class frm_MiktarKontrol
         Me.btnTemizle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTemizle.Location = New System.Drawing.Point(161, 8)
         Me.btnTemizle.Name = "btnTemizle"
-        Me.btnTemizle.Size = New System.Drawing.Size(52, 22)
+        Me.btnTemizle.Size = New System.Drawing.Size(52, 23)
         Me.btnTemizle.TabIndex = 11
         Me.btnTemizle.TabStop = False
         Me.btnTemizle.Text = "Temizle"
@@ -125,6 +125,10 @@ Partial Class frm_MiktarKontrol
         Me.grdMiktar.Size = New System.Drawing.Size(240, 146)
         Me.grdMiktar.TabIndex = 12
         Me.grdMiktar.TableStyles.Add(Me.grdTableStyle)
+        '
+        'grdTableStyle
+        '
+        Me.grdTableStyle.RowHeadersVisible = False
         '
         'lblBarkod
         '

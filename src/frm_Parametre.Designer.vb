@@ -87,7 +87,7 @@ Partial Class frm_Parametre
         Me.btnTest2.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTest2.Location = New System.Drawing.Point(164, 156)
         Me.btnTest2.Name = "btnTest2"
-        Me.btnTest2.Size = New System.Drawing.Size(48, 21)
+        Me.btnTest2.Size = New System.Drawing.Size(48, 23)
         Me.btnTest2.TabIndex = 11
         Me.btnTest2.TabStop = False
         Me.btnTest2.Text = "Test Et"
@@ -107,7 +107,7 @@ Partial Class frm_Parametre
         Me.btnIptal.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnIptal.Location = New System.Drawing.Point(106, 183)
         Me.btnIptal.Name = "btnIptal"
-        Me.btnIptal.Size = New System.Drawing.Size(52, 21)
+        Me.btnIptal.Size = New System.Drawing.Size(52, 23)
         Me.btnIptal.TabIndex = 8
         Me.btnIptal.TabStop = False
         Me.btnIptal.Text = "İptal"
@@ -119,7 +119,7 @@ Partial Class frm_Parametre
         Me.btnTamam.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTamam.Location = New System.Drawing.Point(49, 183)
         Me.btnTamam.Name = "btnTamam"
-        Me.btnTamam.Size = New System.Drawing.Size(52, 21)
+        Me.btnTamam.Size = New System.Drawing.Size(52, 23)
         Me.btnTamam.TabIndex = 7
         Me.btnTamam.TabStop = False
         Me.btnTamam.Text = "Tamam"
@@ -131,7 +131,7 @@ Partial Class frm_Parametre
         Me.btnTest1.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTest1.Location = New System.Drawing.Point(164, 129)
         Me.btnTest1.Name = "btnTest1"
-        Me.btnTest1.Size = New System.Drawing.Size(48, 21)
+        Me.btnTest1.Size = New System.Drawing.Size(48, 23)
         Me.btnTest1.TabIndex = 6
         Me.btnTest1.TabStop = False
         Me.btnTest1.Text = "Test Et"

@@ -50,7 +50,7 @@ Partial Class frm_Password
         Me.btnTamam.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnTamam.Location = New System.Drawing.Point(66, 142)
         Me.btnTamam.Name = "btnTamam"
-        Me.btnTamam.Size = New System.Drawing.Size(53, 21)
+        Me.btnTamam.Size = New System.Drawing.Size(53, 23)
         Me.btnTamam.TabIndex = 32
         Me.btnTamam.TabStop = False
         Me.btnTamam.Text = "Tamam"
@@ -62,7 +62,7 @@ Partial Class frm_Password
         Me.btnVazgec.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnVazgec.Location = New System.Drawing.Point(125, 142)
         Me.btnVazgec.Name = "btnVazgec"
-        Me.btnVazgec.Size = New System.Drawing.Size(53, 21)
+        Me.btnVazgec.Size = New System.Drawing.Size(53, 23)
         Me.btnVazgec.TabIndex = 34
         Me.btnVazgec.TabStop = False
         Me.btnVazgec.Text = "İptal"

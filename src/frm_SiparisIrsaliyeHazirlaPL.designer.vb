@@ -94,7 +94,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.pnlButton.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlButton.Location = New System.Drawing.Point(0, 271)
         Me.pnlButton.Name = "pnlButton"
-        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        Me.pnlButton.Size = New System.Drawing.Size(240, 25)
         '
         'btnFark
         '
@@ -104,7 +104,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnFark.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnFark.Location = New System.Drawing.Point(92, 1)
         Me.btnFark.Name = "btnFark"
-        Me.btnFark.Size = New System.Drawing.Size(40, 21)
+        Me.btnFark.Size = New System.Drawing.Size(40, 23)
         Me.btnFark.TabIndex = 11
         Me.btnFark.TabStop = False
         Me.btnFark.Text = "Fark"
@@ -117,7 +117,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnHata.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnHata.Location = New System.Drawing.Point(51, 1)
         Me.btnHata.Name = "btnHata"
-        Me.btnHata.Size = New System.Drawing.Size(40, 21)
+        Me.btnHata.Size = New System.Drawing.Size(40, 23)
         Me.btnHata.TabIndex = 10
         Me.btnHata.TabStop = False
         Me.btnHata.Text = "Hata"
@@ -130,7 +130,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnYazdir.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYazdir.Location = New System.Drawing.Point(133, 1)
         Me.btnYazdir.Name = "btnYazdir"
-        Me.btnYazdir.Size = New System.Drawing.Size(64, 21)
+        Me.btnYazdir.Size = New System.Drawing.Size(64, 23)
         Me.btnYazdir.TabIndex = 7
         Me.btnYazdir.TabStop = False
         Me.btnYazdir.Text = "Tüm Liste"
@@ -142,7 +142,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(198, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(40, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(40, 23)
         Me.btnCikis.TabIndex = 4
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -154,7 +154,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnYeni.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYeni.Location = New System.Drawing.Point(2, 1)
         Me.btnYeni.Name = "btnYeni"
-        Me.btnYeni.Size = New System.Drawing.Size(48, 21)
+        Me.btnYeni.Size = New System.Drawing.Size(48, 23)
         Me.btnYeni.TabIndex = 2
         Me.btnYeni.TabStop = False
         Me.btnYeni.Text = "Yeni"
@@ -279,6 +279,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         '
         'cmbSipDepo
         '
+        Me.cmbSipDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbSipDepo.Location = New System.Drawing.Point(86, 137)
         Me.cmbSipDepo.Name = "cmbSipDepo"
         Me.cmbSipDepo.Size = New System.Drawing.Size(135, 22)
@@ -357,6 +358,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         'DataGridTableStyle1
         '
         Me.DataGridTableStyle1.MappingName = "STOKHAR"
+        Me.DataGridTableStyle1.RowHeadersVisible = False
         '
         'lblStokAdi
         '
@@ -378,7 +380,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.pnlIslemler.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlIslemler.Location = New System.Drawing.Point(0, 90)
         Me.pnlIslemler.Name = "pnlIslemler"
-        Me.pnlIslemler.Size = New System.Drawing.Size(240, 22)
+        Me.pnlIslemler.Size = New System.Drawing.Size(240, 24)
         Me.pnlIslemler.Visible = False
         '
         'btnStokSil
@@ -388,7 +390,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnStokSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnStokSil.Location = New System.Drawing.Point(178, 0)
         Me.btnStokSil.Name = "btnStokSil"
-        Me.btnStokSil.Size = New System.Drawing.Size(58, 21)
+        Me.btnStokSil.Size = New System.Drawing.Size(58, 23)
         Me.btnStokSil.TabIndex = 41
         Me.btnStokSil.TabStop = False
         Me.btnStokSil.Text = "Stok Sil"
@@ -401,7 +403,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnCikar.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikar.Location = New System.Drawing.Point(62, 0)
         Me.btnCikar.Name = "btnCikar"
-        Me.btnCikar.Size = New System.Drawing.Size(60, 21)
+        Me.btnCikar.Size = New System.Drawing.Size(60, 23)
         Me.btnCikar.TabIndex = 40
         Me.btnCikar.TabStop = False
         Me.btnCikar.Text = "Çıkar (F1)"
@@ -413,7 +415,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSil.Location = New System.Drawing.Point(123, 0)
         Me.btnSil.Name = "btnSil"
-        Me.btnSil.Size = New System.Drawing.Size(54, 21)
+        Me.btnSil.Size = New System.Drawing.Size(54, 23)
         Me.btnSil.TabIndex = 39
         Me.btnSil.TabStop = False
         Me.btnSil.Text = "Sil (F2)"
@@ -425,7 +427,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         Me.btnEkle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEkle.Location = New System.Drawing.Point(1, 0)
         Me.btnEkle.Name = "btnEkle"
-        Me.btnEkle.Size = New System.Drawing.Size(60, 21)
+        Me.btnEkle.Size = New System.Drawing.Size(60, 23)
         Me.btnEkle.TabIndex = 38
         Me.btnEkle.TabStop = False
         Me.btnEkle.Text = "Ekle (Ent)"
@@ -446,6 +448,7 @@ Partial Class frm_SiparisIrsaliyeHazirlaPL
         '
         'cmbBirim
         '
+        Me.cmbBirim.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbBirim.Location = New System.Drawing.Point(106, 0)
         Me.cmbBirim.Name = "cmbBirim"
         Me.cmbBirim.Size = New System.Drawing.Size(49, 22)

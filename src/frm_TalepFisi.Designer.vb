@@ -77,6 +77,7 @@ Partial Class frm_TalepFisi
         '
         'cmbBirim
         '
+        Me.cmbBirim.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbBirim.Location = New System.Drawing.Point(110, 0)
         Me.cmbBirim.Name = "cmbBirim"
         Me.cmbBirim.Size = New System.Drawing.Size(71, 22)
@@ -112,7 +113,7 @@ Partial Class frm_TalepFisi
         Me.btnEkle.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEkle.Location = New System.Drawing.Point(182, 0)
         Me.btnEkle.Name = "btnEkle"
-        Me.btnEkle.Size = New System.Drawing.Size(42, 21)
+        Me.btnEkle.Size = New System.Drawing.Size(42, 23)
         Me.btnEkle.TabIndex = 37
         Me.btnEkle.TabStop = False
         Me.btnEkle.Text = "Ekle"
@@ -167,6 +168,7 @@ Partial Class frm_TalepFisi
         'grdTableStyle
         '
         Me.grdTableStyle.MappingName = "STOKHAR"
+        Me.grdTableStyle.RowHeadersVisible = False
         '
         'pnlPartiLot
         '
@@ -274,7 +276,7 @@ Partial Class frm_TalepFisi
         Me.btnEvrakSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnEvrakSil.Location = New System.Drawing.Point(3, 0)
         Me.btnEvrakSil.Name = "btnEvrakSil"
-        Me.btnEvrakSil.Size = New System.Drawing.Size(69, 21)
+        Me.btnEvrakSil.Size = New System.Drawing.Size(69, 23)
         Me.btnEvrakSil.TabIndex = 1
         Me.btnEvrakSil.TabStop = False
         Me.btnEvrakSil.Text = "Evrak Sil"
@@ -397,6 +399,7 @@ Partial Class frm_TalepFisi
         '
         'cmbHedefDepo
         '
+        Me.cmbHedefDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbHedefDepo.Location = New System.Drawing.Point(92, 78)
         Me.cmbHedefDepo.Name = "cmbHedefDepo"
         Me.cmbHedefDepo.Size = New System.Drawing.Size(133, 22)
@@ -404,6 +407,7 @@ Partial Class frm_TalepFisi
         '
         'cmbKaynakDepo
         '
+        Me.cmbKaynakDepo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbKaynakDepo.Location = New System.Drawing.Point(92, 102)
         Me.cmbKaynakDepo.Name = "cmbKaynakDepo"
         Me.cmbKaynakDepo.Size = New System.Drawing.Size(133, 22)
@@ -417,7 +421,7 @@ Partial Class frm_TalepFisi
         Me.btnSatirSil.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSatirSil.Location = New System.Drawing.Point(47, 1)
         Me.btnSatirSil.Name = "btnSatirSil"
-        Me.btnSatirSil.Size = New System.Drawing.Size(54, 21)
+        Me.btnSatirSil.Size = New System.Drawing.Size(54, 23)
         Me.btnSatirSil.TabIndex = 7
         Me.btnSatirSil.TabStop = False
         Me.btnSatirSil.Text = "Satır Sil"
@@ -430,7 +434,7 @@ Partial Class frm_TalepFisi
         Me.btnYazdir.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYazdir.Location = New System.Drawing.Point(153, 1)
         Me.btnYazdir.Name = "btnYazdir"
-        Me.btnYazdir.Size = New System.Drawing.Size(45, 21)
+        Me.btnYazdir.Size = New System.Drawing.Size(45, 23)
         Me.btnYazdir.TabIndex = 5
         Me.btnYazdir.TabStop = False
         Me.btnYazdir.Text = "Yazdır"
@@ -442,7 +446,7 @@ Partial Class frm_TalepFisi
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(199, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(39, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(39, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -454,7 +458,7 @@ Partial Class frm_TalepFisi
         Me.btnYeni.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnYeni.Location = New System.Drawing.Point(2, 1)
         Me.btnYeni.Name = "btnYeni"
-        Me.btnYeni.Size = New System.Drawing.Size(44, 21)
+        Me.btnYeni.Size = New System.Drawing.Size(44, 23)
         Me.btnYeni.TabIndex = 2
         Me.btnYeni.TabStop = False
         Me.btnYeni.Text = "Yeni"
@@ -470,7 +474,7 @@ Partial Class frm_TalepFisi
         Me.pnlButton.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlButton.Location = New System.Drawing.Point(0, 271)
         Me.pnlButton.Name = "pnlButton"
-        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        Me.pnlButton.Size = New System.Drawing.Size(240, 25)
         '
         'btnGonder
         '
@@ -480,7 +484,7 @@ Partial Class frm_TalepFisi
         Me.btnGonder.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnGonder.Location = New System.Drawing.Point(102, 1)
         Me.btnGonder.Name = "btnGonder"
-        Me.btnGonder.Size = New System.Drawing.Size(50, 21)
+        Me.btnGonder.Size = New System.Drawing.Size(50, 23)
         Me.btnGonder.TabIndex = 1
         Me.btnGonder.TabStop = False
         Me.btnGonder.Text = "Gönder"

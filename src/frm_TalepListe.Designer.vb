@@ -44,7 +44,7 @@ Partial Class frm_TalepListe
         Me.btnCikis.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnCikis.Location = New System.Drawing.Point(194, 1)
         Me.btnCikis.Name = "btnCikis"
-        Me.btnCikis.Size = New System.Drawing.Size(45, 21)
+        Me.btnCikis.Size = New System.Drawing.Size(45, 23)
         Me.btnCikis.TabIndex = 3
         Me.btnCikis.TabStop = False
         Me.btnCikis.Text = "Çıkış"
@@ -56,7 +56,7 @@ Partial Class frm_TalepListe
         Me.btnSec.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.btnSec.Location = New System.Drawing.Point(146, 1)
         Me.btnSec.Name = "btnSec"
-        Me.btnSec.Size = New System.Drawing.Size(47, 21)
+        Me.btnSec.Size = New System.Drawing.Size(47, 23)
         Me.btnSec.TabIndex = 5
         Me.btnSec.TabStop = False
         Me.btnSec.Text = "Seç"
@@ -79,7 +79,7 @@ Partial Class frm_TalepListe
         Me.pnlButton.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.pnlButton.Location = New System.Drawing.Point(0, 271)
         Me.pnlButton.Name = "pnlButton"
-        Me.pnlButton.Size = New System.Drawing.Size(240, 23)
+        Me.pnlButton.Size = New System.Drawing.Size(240, 25)
         '
         'TabControl1
         '
