@@ -175,9 +175,12 @@ Public Module Ekran
                End Function
     End Function
 
+    ''' <summary>Types into a box of the form of type T once that form is open and shown.</summary>
     Public Function Yazilir(Of T As Form)(ByVal strKutu As String, ByVal strMetin As String, Optional ByVal tus As Keys = Keys.Enter) As Func(Of Boolean)
         Return Function()
-                   Yaz(Form(Of T)(), strKutu, strMetin, tus)
+                   Dim frm = Form(Of T)()
+                   If frm Is Nothing OrElse Not frm.Visible Then Return False
+                   Yaz(frm, strKutu, strMetin, tus)
                    Return True
                End Function
     End Function

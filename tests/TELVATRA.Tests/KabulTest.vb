@@ -50,12 +50,7 @@ Public Class KabulTest
         Dim intFazla As Integer = -1
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        {Ortam.Giris(), Ortam.Menu("Stok Nakli Kabul Kontrol"),
-                        Function()
-                            Dim frm = Ekran.Form(Of TELVATRA.frm_DepoSevkKontrolGirisPLR)()
-                            If frm Is Nothing Then Return False
-                            Ekran.Yaz(frm, "txtEvrakNo", "TR00000000041")
-                            Return True
-                        End Function}.
+                        Ekran.Yazilir(Of TELVATRA.frm_DepoSevkKontrolGirisPLR)("txtEvrakNo", "TR00000000041")}.
                        Concat(Okut("8690000000035", "1")).
                        Concat({Function()
                                    Dim grd As DataGrid = Ekran.Alan(Kontrol(), "grdFazlaListe")

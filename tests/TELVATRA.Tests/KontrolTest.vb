@@ -8,12 +8,7 @@ Public Class KontrolTest
         Ortam.Hazirla()
         Dim strGorulen As String = ""
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main, Ortam.Giris(), Ortam.Menu("Barkod Kontrol"),
-                       Function()
-                           Dim frm = Ekran.Form(Of TELVATRA.frm_BarkodKontrol)()
-                           If frm Is Nothing Then Return False
-                           Ekran.Yaz(frm, "txtBarkod", "8690000000011")
-                           Return True
-                       End Function,
+                       Ekran.Yazilir(Of TELVATRA.frm_BarkodKontrol)("txtBarkod", "8690000000011"),
                        Function()
                            Dim frm = Ekran.Form(Of TELVATRA.frm_BarkodKontrol)()
                            If Yazi(frm, "lblStokKodu") = "" Then Return False
@@ -31,12 +26,7 @@ Public Class KontrolTest
         Ortam.Hazirla()
         Dim lstSatir As New List(Of String)
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main, Ortam.Giris(), Ortam.Menu("Miktar Kontrol"),
-                       Function()
-                           Dim frm = Ekran.Form(Of TELVATRA.frm_MiktarKontrol)()
-                           If frm Is Nothing Then Return False
-                           Ekran.Yaz(frm, "txtBarkod", "8690000000028")
-                           Return True
-                       End Function,
+                       Ekran.Yazilir(Of TELVATRA.frm_MiktarKontrol)("txtBarkod", "8690000000028"),
                        Function()
                            Dim frm = Ekran.Form(Of TELVATRA.frm_MiktarKontrol)()
                            Dim dv As DataView = CType(Ekran.Alan(frm, "grdMiktar"), DataGrid).DataSource

@@ -44,13 +44,6 @@ Public Class TalepFisiTest
                 lstSatirlar.Add(String.Join(",", dv.Cast(Of DataRowView).Select(Function(r) r("KODU") & ":" & r("MIKTAR"))) & " " & CType(Ekran.Alan(frm, "lblTxtEvrakNo"), Label).Text)
                 Return True
             End Function
-        Dim numarayla As Func(Of String, Func(Of Boolean)) =
-            Function(strEvrakNo) Function()
-                                     Dim frm = Form(Of TELVATRA.frm_TalepFisiGiris)()
-                                     If frm Is Nothing OrElse Not frm.Visible Then Return False
-                                     Ekran.Yaz(frm, "txtEvrakNo", strEvrakNo)
-                                     Return True
-                                 End Function
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(), Ortam.Menu("Stok Nakli Talebi"), Tiklanir(Of TELVATRA.frm_TalepFisiGiris)("btnEvrakNo"),
                        Function()
@@ -59,8 +52,8 @@ Public Class TalepFisiTest
                            Return Ekran.Tikla(frm, "btnSec")
                        End Function,
                        satirlariOku, Tiklanir(Of TELVATRA.frm_TalepFisi)("btnCikis"), Function() Form(Of TELVATRA.frm_TalepFisi)() Is Nothing,
-                       Ortam.Menu("Stok Nakli Talebi"), numarayla("TF00000009990"), Function() Ekran.Mesajlar.Count = 1,
-                       numarayla("TF00000000010"), satirlariOku)
+                       Ortam.Menu("Stok Nakli Talebi"), Yazilir(Of TELVATRA.frm_TalepFisiGiris)("txtEvrakNo", "TF00000009990"), Function() Ekran.Mesajlar.Count = 1,
+                       Yazilir(Of TELVATRA.frm_TalepFisiGiris)("txtEvrakNo", "TF00000000010"), satirlariOku)
         Assert.Equal({"999 no'lu evrak bulunamadı."}, Ekran.Mesajlar)
         Assert.Equal({"STK001:10,STK002:5 1", "STK001:10,STK002:5 1"}, lstSatirlar)
     End Sub

@@ -14,12 +14,7 @@ Public Class TeslimatTest
         Dim strYeniden As String = ""
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(), Ortam.Menu("Teslimat"),
-                       Function()
-                           Dim frm = Form(Of TELVATRA.frm_SiparisIrsaliyeHazirlaPL)()
-                           If frm Is Nothing OrElse Not frm.Visible Then Return False
-                           Ekran.Yaz(frm, "txtTeslimatNo", "2")
-                           Return True
-                       End Function,
+                       T("txtTeslimatNo", "2"),
                        Function() CType(Ekran.Alan(Form(Of TELVATRA.frm_SiparisIrsaliyeHazirlaPL)(), "dsListe"), DataSet).Tables("value").Rows.Count = 2,
                        Sekme(Of TELVATRA.frm_SiparisIrsaliyeHazirlaPL)(1),
                        T("txtBarkod", "8690000000011"), T("txtMiktar", "5"), Function() Toplanan("STK001") = 5,
