@@ -8,6 +8,7 @@ Imports System.Threading
 ''' </summary>
 Public Module Ekran
     Public Mesajlar As New List(Of String)
+    Private mobjHata As Exception
 
     ''' <summary>The open form of type T, or Nothing.</summary>
     Public Function Form(Of T As Form)() As T
@@ -29,23 +30,32 @@ Public Module Ekran
     ' The actions below are posted to the control's message queue, so that a message box or a
     ' dialog that they open runs its own loop while the test's timer goes on.
 
-    ''' <summary>Types text into a box and presses a key on it, as the scanner does.</summary>
-    Public Sub Yaz(ByVal frm As Object, ByVal strKutu As String, ByVal strMetin As String, Optional ByVal tusKodu As Keys = Keys.Enter)
-        Dim txt As Control = Alan(frm, strKutu)
-        txt.BeginInvoke(New MethodInvoker(Sub()
-                                              txt.Focus()
-                                              txt.Text = strMetin
-                                              TusaBas(txt, tusKodu)
+    ''' <summary>
+    ''' Does what a user does on a control, such as picking an entry or a tab. Mono drops what a
+    ''' posted action throws, where the program would end, so it is kept to fail the test.
+    ''' </summary>
+    Public Sub Yap(ByVal ctl As Control, ByVal islem As MethodInvoker)
+        ctl.BeginInvoke(New MethodInvoker(Sub()
+                                              Try
+                                                  islem()
+                                              Catch ex As Exception
+                                                  mobjHata = ex
+                                              End Try
                                           End Sub))
     End Sub
 
-    ''' <summary>Does what a user does on a control, such as picking an entry or a tab.</summary>
-    Public Sub Yap(ByVal ctl As Control, ByVal islem As MethodInvoker)
-        ctl.BeginInvoke(islem)
+    ''' <summary>Types text into a box and presses a key on it, as the scanner does.</summary>
+    Public Sub Yaz(ByVal frm As Object, ByVal strKutu As String, ByVal strMetin As String, Optional ByVal tusKodu As Keys = Keys.Enter)
+        Dim txt As Control = Alan(frm, strKutu)
+        Yap(txt, Sub()
+                     txt.Focus()
+                     txt.Text = strMetin
+                     TusaBas(txt, tusKodu)
+                 End Sub)
     End Sub
 
     Public Sub Tus(ByVal ctl As Control, ByVal tus As Keys)
-        ctl.BeginInvoke(New MethodInvoker(Sub() TusaBas(ctl, tus)))
+        Yap(ctl, Sub() TusaBas(ctl, tus))
     End Sub
 
     Private Sub TusaBas(ByVal ctl As Control, ByVal tus As Keys)
@@ -58,7 +68,7 @@ Public Module Ekran
         If frm Is Nothing Then Return False
         Dim btn As Button = Alan(frm, strDugme)
         If Not btn.Enabled OrElse Not btn.Visible Then Return False
-        btn.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
+        Yap(btn, AddressOf btn.PerformClick)
         Return True
     End Function
 
@@ -95,6 +105,7 @@ Public Module Ekran
     ''' </summary>
     Public Sub Calistir(ByVal baslat As Action, ByVal ParamArray adimlar() As Func(Of Boolean))
         Mesajlar.Clear()
+        mobjHata = Nothing
         Dim hata As Exception = Nothing
         Dim intAdim As Integer = 0
         Dim objBitti As New ManualResetEvent(False)
@@ -104,6 +115,10 @@ Public Module Ekran
                 Dim dBitis As Date = Now.AddSeconds(90)
                 AddHandler tmr.Tick,
                     Sub()
+                        If mobjHata IsNot Nothing AndAlso hata Is Nothing Then
+                            hata = mobjHata
+                            intAdim = adimlar.Length
+                        End If
                         ' A step runs only on a tick that found no message box open.
                         If intAdim < adimlar.Length AndAlso MesajlariKapat() Then Return
                         Try

@@ -16,16 +16,21 @@ Public Class GirisTest
         File.Delete(strGuncelleyici)
         Dim strIlkMenu() As String = Nothing
         Dim strKullanici As String = ""
+        Dim ctlIlkMenu As Control = Nothing
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(),
                        Function()
                            strIlkMenu = MenudekiAdlar()
                            If strIlkMenu.Length = 0 Then Return False
+                           ctlIlkMenu = Ekran.Form(Of TELVATRA.frm_Main1)().Controls.Find(MenuAdlari(0), True)(0)
                            Return Ekran.Tikla(Ekran.Form(Of TELVATRA.frm_Main1)(), "btnCikis")
                        End Function,
                        Ortam.Giris(),
                        Function()
                            strKullanici = CType(Ekran.Alan(Ekran.Form(Of TELVATRA.frm_Main1)(), "lblKullanici"), Label).Text
+                           ' The menu is built anew once the login has closed.
+                           Dim ctlMenu() As Control = Ekran.Form(Of TELVATRA.frm_Main1)().Controls.Find(MenuAdlari(0), True)
+                           If ctlMenu.Length = 0 OrElse ctlMenu(0) Is ctlIlkMenu OrElse TELVATRA.mod_Genel.frmStatusMessage.Visible Then Return False
                            Return MenudekiAdlar().Length = MenuAdlari.Length
                        End Function)
         Assert.Equal(MenuAdlari, strIlkMenu)

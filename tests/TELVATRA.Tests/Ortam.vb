@@ -68,7 +68,7 @@ Public Module Ortam
                    If frm Is Nothing Then Return False
                    Dim ctl() As Control = frm.Controls.Find(strAd, True)
                    If ctl.Length = 0 Then Return False
-                   ctl(0).BeginInvoke(New MethodInvoker(AddressOf CType(ctl(0), Button).PerformClick))
+                   Ekran.Yap(ctl(0), AddressOf CType(ctl(0), Button).PerformClick)
                    Return True
                End Function
     End Function
