@@ -158,6 +158,7 @@ Public Class frm_DepoSevkTlp
             'hata :10.02.09 11:01 QAS'deki iş yogunlugundan olabilir
             '-------------------------------------------------------
             Me.Close()
+            Exit Sub
         Else
             ' The time is dropped so only the day is kept as the document date.
             ddt = ddt.Date
@@ -301,6 +302,7 @@ Public Class frm_DepoSevkTlp
                 .Columns.Add("PARTI", Type.GetType("System.String"))
                 .Columns.Add("PARTI_TALEP", Type.GetType("System.Double")).DefaultValue = 0
                 .Columns.Add("MIKTAR", Type.GetType("System.Double")).DefaultValue = 0
+                .Columns.Add("NEDEN", Type.GetType("System.String")).DefaultValue = ""
 
                 mColumn(0) = .Columns("SATIR")
                 mColumn(1) = .Columns("KODU")
@@ -760,6 +762,7 @@ Public Class frm_DepoSevkTlp
                 Case MsgBoxResult.Yes
                     MsgBox("Evrak Düzelt'e basıp işleminizi tamamlayın.", MsgBoxStyle.Information, "BİLGİ")
                     TabControl1.SelectedIndex = 0
+                    Exit Sub
             End Select
         End If
         Close()
@@ -996,6 +999,7 @@ Public Class frm_DepoSevkTlp
                 Else
                     mstrNeden = ""
                 End If
+                mblnDegisiklikVar = True
             End If
 
         Catch ex As Exception
@@ -1176,6 +1180,7 @@ Public Class frm_DepoSevkTlp
         ' After a successful post, entry panels are hidden and only printing or editing is
         ' offered.
         blnEvrakDuzelt = False
+        mblnDegisiklikVar = False
 
         '---------------------
         'Buton Durumları
@@ -1473,17 +1478,14 @@ Public Class frm_DepoSevkTlp
         Dim blnVar As Boolean
         Dim drwBul As DataRow
 
-        Dim arrIndex(3) As Object
-        arrIndex(0) = txtBarkod.Text
-        arrIndex(1) = mstrPartiKodu
-        arrIndex(2) = 0
-        arrIndex(3) = mstrRaf
+        ' The list is keyed by request line too, so the item's first row with this batch is taken.
+        Dim arrBulunan() As DataRow = dsListe.Tables(0).Select("KODU = '" & mstrStokKodu.Replace("'", "''") & "' AND PARTI = '" & mstrPartiKodu.Replace("'", "''") & "'")
 
-        blnVar = dsListe.Tables(0).Rows.Contains(arrIndex)
+        blnVar = arrBulunan.Length > 0
 
         mstrNeden = ""
         If blnVar = True Then
-            drwBul = dsListe.Tables(0).Rows.Find(arrIndex)
+            drwBul = arrBulunan(0)
             mstrNeden = drwBul("NEDEN")
             If drwBul("NEDEN") <> "" Then
                 If cmbNeden.Items.Count > 0 Then
@@ -1692,9 +1694,15 @@ Public Class frm_DepoSevkTlp
                 ' A request number is accepted only at full length (13 characters) and with a
                 ' source warehouse chosen, because the lookup filters by that warehouse.
                 If txtTalepNo.TextLength = 13 And cmbKaynakDepo.SelectedIndex <> -1 Then
-                    ' Characters 3 to 12 are read as the request number. The combo value is passed
-                    ' as an argument before TalepBaslikGetir clears the combo.
-                    TalepBaslikGetir(CInt(txtTalepNo.Text.Substring(2, 10)), cmbKaynakDepo.SelectedValue)
+                    ' Characters 3 to 12 are read as the request number; other text is no
+                    ' request. The combo value is passed as an argument before TalepBaslikGetir
+                    ' clears the combo.
+                    Dim intTalepNo As Integer
+                    If Not Integer.TryParse(txtTalepNo.Text.Substring(2, 10), intTalepNo) Then
+                        MsgBox("Evrak bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
+                        Exit Sub
+                    End If
+                    TalepBaslikGetir(intTalepNo, cmbKaynakDepo.SelectedValue)
                     ' The detail lookup reads txtTalepNo.Text and the source warehouse that the
                     ' header lookup has just filled, so it must run second.
                     TalepDetayGetir()

@@ -3,7 +3,7 @@
 ''' callers must set it before adding lines.
 ''' </summary>
 Public Class Teslimat
-    Private Shared _DocEntry As String
+    Private _DocEntry As String
     Property DocEntry() As String
         Get
             Return _DocEntry
@@ -12,7 +12,7 @@ Public Class Teslimat
             _DocEntry = value
         End Set
     End Property
-    Private Shared _DocumentLines As List(Of DocumentLine)
+    Private _DocumentLines As List(Of DocumentLine)
     Public Property DocumentLines() As List(Of DocumentLine)
         Get
             Return _DocumentLines
@@ -29,7 +29,7 @@ End Class
 ''' batches are added.
 ''' </summary>
 Public Class DocumentLine
-    Private Shared _LineNum As Integer
+    Private _LineNum As Integer
     Public Property LineNum() As Integer
         Get
             Return _LineNum
@@ -38,7 +38,7 @@ Public Class DocumentLine
             _LineNum = value
         End Set
     End Property
-    Private Shared _ItemCode As String
+    Private _ItemCode As String
     Public Property ItemCode() As String
         Get
             Return _ItemCode
@@ -47,7 +47,7 @@ Public Class DocumentLine
             _ItemCode = value
         End Set
     End Property
-    Private Shared _BatchNumbers As List(Of BatchNumber)
+    Private _BatchNumbers As List(Of BatchNumber)
     Public Property BatchNumbers() As List(Of BatchNumber)
         Get
             Return _BatchNumbers
@@ -58,7 +58,7 @@ Public Class DocumentLine
     End Property
 End Class
 Public Class BatchNumber
-    Private Shared _BatchNumber As String
+    Private _BatchNumber As String
     Public Property b() As String
         Get
             Return _BatchNumber
@@ -70,7 +70,7 @@ Public Class BatchNumber
     ''' <summary>
     ''' Stored as Double, so fractional quantities are kept without rounding.
     ''' </summary>
-    Private Shared _Quantity As Double
+    Private _Quantity As Double
     Public Property Quantity() As Double
         Get
             Return _Quantity
@@ -79,7 +79,7 @@ Public Class BatchNumber
             _Quantity = value
         End Set
     End Property
-    Private Shared _BaseLineNumber As Integer
+    Private _BaseLineNumber As Integer
     Public Property BaseLineNumber() As Integer
         Get
             Return _BaseLineNumber

@@ -54,12 +54,12 @@ Public Class frm_DepoSayimPLR
         DatasetTabloHazirlaJsonYazdir()
         DatasetTabloHazirlaJsonBitir()
 
-        If Not ComboDepoDoldur() Then Me.Close()
+        If Not ComboDepoDoldur() Then Me.Close() : Exit Sub
 
         dTarih = ServerTarihi()
         ' A DateTime compared to Nothing tests for its default value, so an unread server date
         ' closes the form.
-        If dTarih = Nothing Then Me.Close()
+        If dTarih = Nothing Then Me.Close() : Exit Sub
 
         ' Gives month.day.year. For example, month 11 and day 5 give "11.5." followed by the year.
         mstrTarih = CStr(dTarih.Month) & "." & CStr(dTarih.Day) & "." & CStr(dTarih.Year)
@@ -1215,6 +1215,7 @@ TakipYok:
 
 
             System.Windows.Forms.Cursor.Current = Cursors.Default
+            Me.btnSakla.Enabled = True
             MsgBox("Kontrol için kaydedildi.", MsgBoxStyle.Information, "BİLGİ")
 
         Catch ex As Exception

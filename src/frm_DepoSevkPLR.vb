@@ -224,6 +224,7 @@ Public Class frm_DepoSevkPLR
         ' A default Date from ServerTarihi is treated as a failed call.
         If GnTarihi = #12:00:00 AM# Then
             Close()
+            Return
         Else
             GnTarihi = GnTarihi.Date
         End If
@@ -414,6 +415,7 @@ Public Class frm_DepoSevkPLR
                 .Columns.Add("BIRIM", System.Type.GetType("System.String"))
                 .Columns.Add("PARTI", System.Type.GetType("System.String"))
                 .Columns.Add("MIKTAR", System.Type.GetType("System.Double")).DefaultValue = 0
+                .Columns.Add("NEDEN", System.Type.GetType("System.String")).DefaultValue = ""
 
                 ' The bound 1 gives a two-element array. KODU plus PARTI is the key, so each item
                 ' and batch pair appears once in the list.
@@ -845,8 +847,8 @@ Public Class frm_DepoSevkPLR
     End Sub
 
     ''' <summary>
-    ''' Yes only shows a hint and switches tab. The form closes in both cases and nothing is saved
-    ''' here.
+    ''' Yes only shows a hint and switches tab, and the form stays open for the save. Nothing is
+    ''' saved here.
     ''' </summary>
     Private Sub Button_Cikis()
 
@@ -854,6 +856,7 @@ Public Class frm_DepoSevkPLR
             If MsgBox("Evrak kaydedilsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Çıkış") = MsgBoxResult.Yes Then
                 MsgBox("Evrak Düzelt'e basıp işleminizi tamamlayın.", MsgBoxStyle.Information, "BİLGİ")
                 TabControl1.SelectedIndex = 0
+                Exit Sub
             End If
         End If
         Close()
@@ -950,6 +953,9 @@ Public Class frm_DepoSevkPLR
                 blnMiktarKontrol = MiktarKontrol(dblKtsy)
             End If
 
+            ' More than the warehouse has is refused, as the check has shown, and the scan cleared.
+            If Not blnMiktarKontrol Then Exit Try
+
             ' The key order must match the primary key, KODU then PARTI. A repeat scan of the same
             ' item and batch adds to the existing MIKTAR, and the BARKOD of the first scan stays.
             Dim SearchKey(1) As Object
@@ -985,6 +991,7 @@ Public Class frm_DepoSevkPLR
                 mstrNeden = ""
             End If
 
+            mblnDegisiklikVar = True
             FormDurumu_Ekle_SatirSil_EvrakDuzelt()
 
         Catch oExcep As Exception
@@ -1324,6 +1331,7 @@ Public Class frm_DepoSevkPLR
     Private Sub FormDurumu_Sakla()
 
         blnEvrakDuzelt = False
+        mblnDegisiklikVar = False
 
         btnSakla.Enabled = False
         btnSatirSil.Enabled = False
@@ -1545,12 +1553,11 @@ Public Class frm_DepoSevkPLR
 
     Private Sub ListedeVarsaNedenGetir()
 
-        Dim SearchKey(3) As Object
+        ' The list's key: KODU, then PARTI.
+        Dim SearchKey(1) As Object
 
-        SearchKey(0) = txtBarkod.Text
+        SearchKey(0) = mstrStokKodu
         SearchKey(1) = mstrPartiKodu
-        SearchKey(2) = 0
-        SearchKey(3) = mstrRaf
 
         Dim blnRowExist As Boolean = dsListe.Tables(0).Rows.Contains(SearchKey)
         mstrNeden = ""

@@ -95,6 +95,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
         ' server date shows here.
         If datServerTarihi = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             ' The date comes from the server and is cut to midnight, so the device clock never
             ' sets the document date.
@@ -235,6 +236,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
                 .Columns.Add("PARTI", Type.GetType("System.String"))
                 .Columns.Add("PARTI_TALEP", Type.GetType("System.Double")).DefaultValue = 0
                 .Columns.Add("MIKTAR", Type.GetType("System.Double")).DefaultValue = 0
+                .Columns.Add("NEDEN", Type.GetType("System.String")).DefaultValue = ""
 
                 Dim pk(2) As DataColumn
                 pk(0) = .Columns("SATIR")

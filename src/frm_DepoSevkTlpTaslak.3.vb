@@ -215,6 +215,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             If MsgBox("Evrak kaydedilsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Çıkış") = 6 Then
                 MsgBox("Evrak Düzelt'e basıp işleminizi tamamlayın.", MsgBoxStyle.Information, "BİLGİ")
                 TabControl1.SelectedIndex = 0
+                Exit Sub
             End If
         End If
 
@@ -332,6 +333,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             ' A failed quantity check adds nothing but still falls through to the grid refresh and
             ' barcode clear after the Try block.
             If blnKM1 Then
+                mblnDegisiklikVar = True
 
                 strSQL = ""
                 Dim strFilter As String = ""

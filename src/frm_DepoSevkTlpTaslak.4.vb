@@ -149,6 +149,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
     ''' </summary>
     Private Sub FormDurumu_Sakla()
         blnEvrakDuzelt = False
+        mblnDegisiklikVar = False
         btnSakla.Enabled = False
         btnSatirSil.Enabled = False
         btnEvrakSil.Enabled = False
@@ -413,18 +414,13 @@ Partial Public Class frm_DepoSevkTlpTaslak
     Private Sub ListedeVarsaNedenGetir()
         Dim blnVarMi As Boolean
         Dim dRow As DataRow
-        Dim Arr(3) As Object
-        Arr(0) = txtBarkod.Text
-        Arr(1) = mstrPartiKodu
-        Arr(2) = 0
-        Arr(3) = mstrRaf
-        ' Contains and Find need the list table's primary key to be these four columns in this
-        ' order: barcode, lot, 0, shelf.
-        blnVarMi = dsListe.Tables(0).Rows.Contains(Arr)
+        ' The list is keyed by draft line too, so the item's first row with this lot is taken.
+        Dim Arr() As DataRow = dsListe.Tables(0).Select("KODU = '" & mstrStokKodu.Replace("'", "''") & "' AND PARTI = '" & mstrPartiKodu.Replace("'", "''") & "'")
+        blnVarMi = Arr.Length > 0
         ' Reset first, so an item not yet in the list starts with no reason.
         mstrNeden = ""
         If blnVarMi = True Then
-            dRow = dsListe.Tables(0).Rows.Find(Arr)
+            dRow = Arr(0)
             mstrNeden = dRow.Item("NEDEN")
             If dRow.Item("NEDEN") <> "" Then
                 If cmbNeden.Items.Count > 0 Then

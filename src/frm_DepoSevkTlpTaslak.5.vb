@@ -61,12 +61,13 @@ Partial Public Class frm_DepoSevkTlpTaslak
         If e.KeyCode = Keys.Enter Then
             ' A 13-character entry is read as a full code: the 10 characters from index 2 are the
             ' request ID. For example, "XX0000012345Y" gives 12345. Text that is not numeric, or
-            ' above Integer.MaxValue, makes CType throw, and nothing here catches it.
-            If txtTalepNo.TextLength = 13 Then
-                TalepBaslikGetir(CType(txtTalepNo.Text.Substring(2, 10), Integer))
-            Else
-                TalepBaslikGetir(CType(txtTalepNo.Text, Integer))
+            ' above Integer.MaxValue, is no request.
+            Dim intTalepNo As Integer
+            If Not Integer.TryParse(If(txtTalepNo.TextLength = 13, txtTalepNo.Text.Substring(2, 10), txtTalepNo.Text), intTalepNo) Then
+                MsgBox("Evrak bulunamadı!", 48 + 0, "UYARI")
+                Exit Sub
             End If
+            TalepBaslikGetir(intTalepNo)
 
             ' TalepDetayGetir filters on txtTalepNo.Text, which TalepBaslikGetir fills only when
             ' the header is found, so the header call must come first.

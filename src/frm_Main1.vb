@@ -323,6 +323,7 @@ Public Class frm_Main1
                         lblKullanici.Text = String.Format("Kullanıcı : {0}", pstrUserLongName)
                     End If
                 End Using
+                frmStatusMessage.Hide()
                 Exit Sub
             End If
         End While

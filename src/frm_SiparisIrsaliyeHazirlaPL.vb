@@ -446,8 +446,14 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
     Private Sub txtSipBarkod_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTeslimatNo.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
-        ' CInt throws on text that is not a number. The lines are loaded as the picker path does.
-        TeslimatBaslikGetir(CInt(txtTeslimatNo.Text))
+        ' Text that is not a whole number is no delivery. The lines are loaded as the picker path
+        ' does.
+        Dim intTeslimatNo As Integer
+        If Not Integer.TryParse(txtTeslimatNo.Text, intTeslimatNo) Then
+            MsgBox("Kayıt bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
+            Exit Sub
+        End If
+        TeslimatBaslikGetir(intTeslimatNo)
         TeslimatDetayGetir()
     End Sub
 
@@ -684,6 +690,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
                 Dim lnProje As Boolean = False
                 Dim intSTokKolon As Integer = -1
+                Dim dicYeniSatir As New Dictionary(Of Integer, DataRow)
                 If dsListe.Tables("STOK").Rows.Count > 0 Then
                     'Miktarý listede eklenmiþ miktardan kontrol et.
                     Dim dblMiktar2 As Double = CDbl(DegerGetirDouble(dsListe.Tables("STOK").Compute("SUM(T_MIKTAR)", "")))
@@ -719,7 +726,8 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
                             ' An existing row for this line, stock and batch, or the line's
                             ' unbatched row, is updated after the PATCH. Only when neither exists
-                            ' is a new row prepared, and drList holds it until Sakla succeeds.
+                            ' is a new row prepared, and it is kept by line number until Sakla
+                            ' succeeds.
                             If Not dsListe.Tables("value").Rows.Contains(drKontrol) Then
                                 'Eðer satýrý silinmiþ ise onu ekleme burda sadece stoða ait kayýtlar var.
                                 drKontrol(0) = dr.Item("SATIR")
@@ -733,6 +741,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                                     drList("T_MIKTAR") = dr.Item("T_MIKTAR")
                                     drList("PARTI") = txtParti.Text
                                     drList("P_MIKTAR") = dblEklenecek
+                                    dicYeniSatir(dr.Item("SATIR")) = drList
                                 End If
                             End If
 
@@ -789,7 +798,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                                     drY("P_MIKTAR") += dr("Quantity")
                                     drY("PARTI") = dr.Item("BatchNumber")
                                 Else
-                                    dsListe.Tables("value").Rows.Add(drList)
+                                    dsListe.Tables("value").Rows.Add(dicYeniSatir(dr.Item("LineNum")))
                                 End If
                             End If
                         Catch ex As Exception
@@ -944,10 +953,10 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             End Try
 
             Dim dblMiktar As Double = dblKontrolMiktar
-            ' Unit 1 is the base unit. Other units multiply by BIRIM_n_KTSY of the scanned barcode
-            ' row, so 2 with factor 6 gives 12.
+            ' Unit 1 is the base unit. Other units multiply by the size of BIRIM_n_KTSY of the scanned
+            ' barcode row, as ListeyeEkle does, so 2 with factor 6 or -6 gives 12.
             If cmbBirim.SelectedValue <> 1 Then
-                dblMiktar = dblKontrolMiktar * dsBarkod.Tables(0).Rows(0).Item("BIRIM_" & cmbBirim.SelectedValue.ToString & "_KTSY")
+                dblMiktar = dblKontrolMiktar * Math.Abs(dsBarkod.Tables(0).Rows(0).Item("BIRIM_" & cmbBirim.SelectedValue.ToString & "_KTSY"))
             End If
 
             If dblMiktar = 0 Then

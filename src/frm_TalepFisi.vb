@@ -274,6 +274,7 @@ hata:
         dtpTarih.Value = myServerDateTime
         lblDurum.Text = "Yeni Fiş"
         mblnDegisiklikVar = False
+        mintFlag = 0
         mintSatirNo = -1
 
         txtEvrakNo.Text = ""

@@ -26,7 +26,13 @@ Public Class frm_TalepFisiGiris
             'Girilen evrak no 13 karakter ise veri getir
             '--------------------------------------------------------------------------------------------------
             If txtEvrakNo.TextLength = 13 Then
-                StokNakliTalebiGetir(CInt(txtEvrakNo.Text.Substring(2, 10)))
+                ' Characters 3 to 12 that are not a number are no request.
+                Dim intEvrakNo As Integer
+                If Integer.TryParse(txtEvrakNo.Text.Substring(2, 10), intEvrakNo) Then
+                    StokNakliTalebiGetir(intEvrakNo)
+                Else
+                    MsgBox(txtEvrakNo.Text & " no'lu evrak bulunamadı.", MsgBoxStyle.Exclamation, "UYARI")
+                End If
             End If
         End If
     End Sub

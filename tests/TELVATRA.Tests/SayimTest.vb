@@ -14,6 +14,7 @@ Public Class SayimTest
         IO.File.Delete("\BACKUP\FENBEDOR2025.sdf")
         Dim strSonra As String = ""
         Dim strYeniden As String = ""
+        Dim blnBitirilir As Boolean = False
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(), Ortam.Menu("Sayım"),
                        Function() Form(Of TELVATRA.frm_DepoSayimPLR)() IsNot Nothing AndAlso Form(Of TELVATRA.frm_DepoSayimPLR)().Visible,
@@ -35,6 +36,10 @@ Public Class SayimTest
                        End Function,
                        Sekme(Of TELVATRA.frm_DepoSayimPLR)(0), Tiklanir(Of TELVATRA.frm_DepoSayimPLR)("btnYazdir"),
                        Function() Ekran.Mesajlar.Count = 3,
+                       Function()
+                           blnBitirilir = CType(Ekran.Alan(Form(Of TELVATRA.frm_DepoSayimPLR)(), "btnSakla"), Button).Enabled
+                           Return True
+                       End Function,
                        Tiklanir(Of TELVATRA.frm_DepoSayimPLR)("btnCikis"), Function() Form(Of TELVATRA.frm_DepoSayimPLR)() Is Nothing, Ortam.Menu("Sayım"),
                        Function() Form(Of TELVATRA.frm_DepoSayimPLR)() IsNot Nothing AndAlso Form(Of TELVATRA.frm_DepoSayimPLR)().Visible,
                        Sec(Of TELVATRA.frm_DepoSayimPLR)("cmbDepo", "03"),
@@ -52,6 +57,8 @@ Public Class SayimTest
                        Tiklanir(Of TELVATRA.frm_DepoSayimPLR)("btnSakla"),
                        Function() Ekran.Mesajlar.Count = 6)
         Assert.Equal("8690000000011/L1/2", strSonra)
+        ' After the control copy, the count can be finished at once.
+        Assert.True(blnBitirilir)
         Assert.Equal(strSonra, strYeniden)
         Assert.Equal({"Çıkartılacak miktar mevcut miktardan küçük olmalıdır.", " 8690000000028 P2025A silinsin mi?", "Kontrol için kaydedildi.", "Çıkmak istediğinize emin misiniz?", "1 no'lu sayım bitirilsin mi?", "1 no'lu sayım kaydedildi."}, Ekran.Mesajlar)
         Assert.Equal({"03|1|8690000000011|L1|2|1"}, Ortam.Tablo("U_EBYS_SAYIMYAZDIR").Select().Select(Function(dr) String.Join("|", dr("U_EBYS_Depo"), dr("U_EBYS_SayimNo"), dr("U_EBYS_Barkod"), dr("U_EBYS_Parti"), dr("U_EBYS_Miktar"), dr("U_EBYS_Revizyon"))))

@@ -10,10 +10,18 @@ Public Class StokNakliTest
 
     <Fact>
     Public Sub StokNakliNakliyeDeposunaTransferYazarVeYazdirir()
-        Ortam.Hazirla()
-        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main, {Ortam.Giris(), Ortam.Menu("Stok Nakli")}.Concat(Adimlar("01", "03")).ToArray())
+        ' Target 03 asks for a reason, so each scan passes the reason step.
+        Ortam.Hazirla(Sub(v) v.Tablo("GeneralParameters").Rows(0)("DEPO SEVK NEDEN") = "03")
+        Dim lstAdim As Func(Of Boolean)() = Adimlar("01", "03")
+        ' More than warehouse 01 has is refused; Çıkış with unsaved lines asks to save and, on Yes,
+        ' stays; after Sakla, Yeni asks nothing.
+        Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main, {Ortam.Giris(), Ortam.Menu("Stok Nakli")}.Concat(lstAdim.Take(3)).
+                       Concat({Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtBarkod", "8690000000011"), Yazilir(Of TELVATRA.frm_DepoSevkPLR)("txtMiktar", "500"), Function() Ekran.Mesajlar.Count = 1}).
+                       Concat(lstAdim.Skip(3).Take(5)).Concat({Tiklanir(Of TELVATRA.frm_DepoSevkPLR)("btnCikis"), Function() Ekran.Mesajlar.Count = 3}).Concat(lstAdim.Skip(8).Take(2)).
+                       Concat({Function() Ekran.Mesajlar.Count = 5, Tiklanir(Of TELVATRA.frm_DepoSevkPLR)("btnYeni"),
+                               Function() CType(Ekran.Alan(Form(Of TELVATRA.frm_DepoSevkPLR)(), "lblDurum"), Label).Text = "Yeni Fiş"}).ToArray())
         Dim drBelge As DataRow = SonBelge("StockTransfers")
-        Assert.Equal({drBelge("DocNum") & " no'lu Stok Nakli kaydedildi.", "Yazıcıya gönderildi."}, Ekran.Mesajlar)
+        Assert.Equal({"Depoda yeterli miktar yok!", "Evrak kaydedilsin mi?", "Evrak Düzelt'e basıp işleminizi tamamlayın.", drBelge("DocNum") & " no'lu Stok Nakli kaydedildi.", "Yazıcıya gönderildi."}, Ekran.Mesajlar)
         Assert.Equal("01|03|C", drBelge("FromWarehouse") & "|" & drBelge("ToWarehouse") & "|" & Ortam.Tablo("Documents").Select("DocEntry = " & drBelge("DraftEntry"))(0)("Status"))
         Assert.Equal({"STK001 01>15 5", "STK002 01>15 3 P2025A:3"}, Satirlar(drBelge("DocEntry")))
         Assert.Equal({95.0, 47.0, 10.0, 6.0}, {Stok("01", "STK001", ""), Stok("01", "STK002", "P2025A"), Stok("15", "STK001", ""), Stok("15", "STK002", "P2025A")})

@@ -10,6 +10,7 @@ Public Class TalepFisiTest
     <Fact>
     Public Sub TalepYazilirSatirSilinirGonderilipYazdirilir()
         Ortam.Hazirla()
+        Dim blnSilinir As Boolean = False
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(), Ortam.Menu("Stok Nakli Talebi"), Tiklanir(Of TELVATRA.frm_TalepFisiGiris)("btnYeni"),
                        Sec(Of TELVATRA.frm_TalepFisi)("cmbHedefDepo", "03"), Sec(Of TELVATRA.frm_TalepFisi)("cmbKaynakDepo", "01"), Sekme(Of TELVATRA.frm_TalepFisi)(1),
@@ -24,8 +25,22 @@ Public Class TalepFisiTest
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnSatirSil"), Function() Liste().Rows.Count = 1,
                        T("txtBarkod", "8690000000028"), T("txtMiktar", "3"), Function() Liste().Rows.Count = 2,
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnGonder"), Function() Ekran.Mesajlar.Count = 3,
-                       Tiklanir(Of TELVATRA.frm_TalepFisi)("btnYazdir"), Function() Ekran.Mesajlar.Count = 4)
-        Dim drTalep As DataRow = SonBelge("InventoryTransferRequests")
+                       Tiklanir(Of TELVATRA.frm_TalepFisi)("btnYazdir"), Function() Ekran.Mesajlar.Count = 4,
+                       Tiklanir(Of TELVATRA.frm_TalepFisi)("btnYeni"), Function() Liste().Rows.Count = 0,
+                       Sec(Of TELVATRA.frm_TalepFisi)("cmbHedefDepo", "03"), Sec(Of TELVATRA.frm_TalepFisi)("cmbKaynakDepo", "01"), Sekme(Of TELVATRA.frm_TalepFisi)(1),
+                       T("txtBarkod", "8690000000011"), T("txtMiktar", "1"), Function() Liste().Rows.Count = 1,
+                       Function()
+                           Dim grd As DataGrid = Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "grdListe")
+                           Ekran.Yap(grd, Sub() grd.CurrentRowIndex = 0)
+                           Return True
+                       End Function,
+                       Function()
+                           blnSilinir = CType(Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "btnSatirSil"), Button).Enabled
+                           Return True
+                       End Function)
+        ' A new request after a sent one has its lines deletable again.
+        Assert.True(blnSilinir)
+        Dim drTalep As DataRow = Ortam.Tablo("Documents").Select("ObjType = 'InventoryTransferRequests' AND Flag = 1", "DocEntry DESC")(0)
         Assert.Equal({"Miktar sıfır olamaz!", "STK002 silindi!", drTalep("EvrakNo") & " no'lu fiş gönderildi.", "Karşı yazıcıya gönderildi."}, Ekran.Mesajlar)
         Assert.Equal("01>03 1 Ali Yılmaz", drTalep("FromWarehouse") & ">" & drTalep("ToWarehouse") & " " & drTalep("Flag") & " " & drTalep("CreatorName"))
         Assert.Equal({"STK001 01>03 4", "STK002 01>03 3"}, Satirlar(drTalep("DocEntry")))
