@@ -805,7 +805,7 @@ Public Class frm_DepoSevkTlp
 
         Cursor.Current = Cursors.WaitCursor
         Try
-            If mstrStokKodu = "" Then Exit Sub
+            If mstrStokKodu = "" Then Cursor.Current = Cursors.Default : Exit Sub
 
             Dim dblGirilen As Double
             ' dblGirilen is the amount in the chosen unit. dblMiktar is the same amount converted
@@ -1704,8 +1704,9 @@ Public Class frm_DepoSevkTlp
                     End If
                     TalepBaslikGetir(intTalepNo, cmbKaynakDepo.SelectedValue)
                     ' The detail lookup reads txtTalepNo.Text and the source warehouse that the
-                    ' header lookup has just filled, so it must run second.
-                    TalepDetayGetir()
+                    ' header lookup fills only when it finds the request, so it must run second,
+                    ' and only then.
+                    If txtTalepNo.Text <> "" Then TalepDetayGetir()
                     cmbKaynakDepo.Focus()
                 End If
         End Select

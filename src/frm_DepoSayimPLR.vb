@@ -1021,8 +1021,9 @@ TakipYok:
 
                 ' Only after every line is posted is the local count marked finished.
                 Dim strSqlCmd As String = Cmd_UpdateFlagCumlesi()
-                Dim sqlCmd As New SqlCeCommand(strSqlCmd, ssceconn)
-                sqlCmd.ExecuteNonQuery()
+                Using sqlCmd As New SqlCeCommand(strSqlCmd, ssceconn)
+                    sqlCmd.ExecuteNonQuery()
+                End Using
             Catch ex As Exception
 
             End Try

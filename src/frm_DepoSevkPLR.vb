@@ -518,6 +518,7 @@ Public Class frm_DepoSevkPLR
                         dr = Nothing
                     Catch oExcep As Exception
                         MsgBox("Hata! Blok:BarkoddanStokGetir" & vbCrLf & "Mesaj:" & oExcep.Message, MsgBoxStyle.Critical, "HATA")
+                        BarkodTemizle()
                     End Try
 
                     ' Success leaves the looked-up item in the member fields for ListeyeEkle.
@@ -2114,6 +2115,7 @@ Public Class frm_DepoSevkPLR
                 Dim strEvrakNo As String = frmTalepListe.pstrEvrakNo
                 If strEvrakNo <> "" Then
                     TalepGetir()
+                    Cursor.Current = Cursors.Default
                     Return
                 End If
             End If

@@ -355,6 +355,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
                         cmbBirim.SelectedValue = mintBirimPntr
                     Catch ex As Exception
                         MsgBox("Hata! Blok:BarkoddanStokGetir" + VbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
+                        BarkodTemizle()
                     End Try
                     ' Only a found barcode leaves here with the item fields kept. The not-found
                     ' and error paths fall through to BarkodTemizle, which wipes the scan.

@@ -70,8 +70,9 @@ Partial Public Class frm_DepoSevkTlpTaslak
             TalepBaslikGetir(intTalepNo)
 
             ' TalepDetayGetir filters on txtTalepNo.Text, which TalepBaslikGetir fills only when
-            ' the header is found, so the header call must come first.
-            TalepDetayGetir()
+            ' the header is found, so the header call must come first and the lines are read only
+            ' then.
+            If txtTalepNo.Text <> "" Then TalepDetayGetir()
             cmbKaynakDepo.Focus()
         End If
     End Sub

@@ -307,7 +307,7 @@ Public Class frm_EvrakListe
                 .Columns.Add("SIPARIS_NO", Type.GetType("System.String")).DefaultValue = ""
                 .Columns.Add("TESLIM_TARIHI", Type.GetType("System.DateTime")).DefaultValue = Now.Date
                 .Columns.Add("MUSTERI", Type.GetType("System.String")).DefaultValue = ""
-                .Columns.Add("TEMSILCI", Type.GetType("System.String")).DefaultValue = 0.0
+                .Columns.Add("TEMSILCI", Type.GetType("System.String")).DefaultValue = ""
             End With
 
         Catch ex As Exception

@@ -272,7 +272,7 @@ Public Class frm_Giris
 
             Else
                 Cursor.Current = Cursors.Default
-                MsgBox(ex.InnerException, MsgBoxStyle.Exclamation, "frm_Giris_Load")
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "frm_Giris_Load")
                 Application.Exit()
                 Exit Sub
             End If

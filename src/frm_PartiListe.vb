@@ -220,7 +220,7 @@ Public Class frm_PartiListe
 
                     If Not dsListe Is Nothing Then
 
-                        dsListe.Tables(0).TableName = "PARTI"
+                        dsListe.Tables(0).TableName = "value"
                         Dim dv As Data.DataView = dsListe.Tables(0).DefaultView
                         dv.AllowDelete = False
                         grdListe.DataSource = dv

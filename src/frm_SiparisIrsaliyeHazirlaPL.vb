@@ -111,6 +111,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
         ' MinValue means the server date could not be read, so the form is closed.
         If dtServer = DateTime.MinValue Then
             Me.Close()
+            Exit Sub
         Else
             dtServer = dtServer.Date
         End If
@@ -1361,6 +1362,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
     Private Function KayitKontrol() As Boolean
         'Kayýt yapýlmadan önce kontrol edilmesi gereken alanlarýn kontrol edildiði yer
+        blnIlkKontrol = True
 
         If txtSipCariAdi.Text = "" Then
             MsgBox("Sipariş cari kaydı okunamadı!", MsgBoxStyle.Exclamation, "UYARI")
@@ -1375,7 +1377,6 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
         End If
 
-        blnIlkKontrol = True
         Return blnIlkKontrol
     End Function
 

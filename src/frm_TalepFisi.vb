@@ -115,6 +115,7 @@ Public Class frm_TalepFisi
                         dr = Nothing
                         Return True
                     Catch ex As Exception
+                        MsgBox("Hata! Blok:EvrakGetir" + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
                     End Try
                 Else
                     MsgBox("Evrak bulunamadı!", 48, "UYARI")
@@ -951,6 +952,7 @@ hata:
                     If dsListe.Tables(0).Rows.Count = 0 Then
                         EvrakHareketleri(3, 1, txtEvrakNo.Text, 0, "", "")
                         txtEvrakNo.Text = ""
+                        lblTxtEvrakNo.Text = ""
                         mblnDegisiklikVar = False
                     End If
                     MsgBox(mstrStokKodu + " silindi!", 64, "UYARI")

@@ -235,7 +235,7 @@ Module mod_Genel
                     sRes = sRes.Replace(",", "")
                 Else
                     sSufix = sRes.Substring(iPos)
-                    If sSufix.Length < bytDecimalNo + 1 Then sSufix = sSufix & "0"
+                    If sSufix.Length < bytDecimalNo + 1 Then sSufix = sSufix.PadRight(bytDecimalNo + 1, "0"c)
                     If sSufix.Length > bytDecimalNo + 1 Then sSufix = sSufix.Substring(0, bytDecimalNo + 1)
                 End If
                 sRes = sRes.Substring(0, iPos)

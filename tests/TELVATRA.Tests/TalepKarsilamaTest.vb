@@ -9,20 +9,18 @@ Public Class TalepKarsilamaTest
         Ortam.Hazirla(Sub(v) v.Tablo("GeneralParameters").Rows(0)("DEPO SEVK NEDEN") = "03")
         Ekran.Calistir(AddressOf TELVATRA.mod_Genel.Main,
                        Ortam.Giris(), Ortam.Menu("Stok Nakli Talep Karşılama"),
-                       Sec(Of TELVATRA.frm_DepoSevkTlp)("cmbKaynakDepo", "01"), T("txtTalepNo", "TF0000000X991"), T("txtTalepNo", "TF00000000991"), Function() Ekran.Mesajlar.Count = 3,
+                       Sec(Of TELVATRA.frm_DepoSevkTlp)("cmbKaynakDepo", "01"), T("txtTalepNo", "TF0000000X991"), T("txtTalepNo", "TF00000000991"), Function() Ekran.Mesajlar.Count = 2,
                        Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnTalepNo"), Ekran.Listeden(),
                        Function() CType(Ekran.Alan(Form(Of TELVATRA.frm_DepoSevkTlp)(), "dsListe"), DataSet).Tables("value").Rows.Count = 2,
                        Sekme(Of TELVATRA.frm_DepoSevkTlp)(1),
                        T("txtBarkod", "8690000000011"), T("txtMiktar", "10"),
                        T("txtBarkod", "8690000000028"), T("txtParti", "P2025A"), T("txtMiktar", "5"),
-                       Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnCikis"), Function() Ekran.Mesajlar.Count = 5,
+                       Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnCikis"), Function() Ekran.Mesajlar.Count = 4,
                        Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnSakla"), Tiklanir(Of TELVATRA.frm_DepoSevkTlp)("btnYazdir"),
-                       Function() Ekran.Mesajlar.Count >= 7)
+                       Function() Ekran.Mesajlar.Count >= 6)
         Dim drBelge As DataRow = SonBelge("StockTransfers")
         ' A number that is no number, then one that no request has; Çıkış with unsaved lines asks
         ' to save and, on Yes, stays.
-        Assert.StartsWith("Hata! Blok:TalepDetayGetir", Ekran.Mesajlar(2))
-        Ekran.Mesajlar.RemoveAt(2)
         Assert.Equal({"Evrak bulunamadı!", "Evrak bulunamadı!", "Evrak kaydedilsin mi?", "Evrak Düzelt'e basıp işleminizi tamamlayın.", drBelge("DocNum") & " no'lu fiş kaydedildi.", "Yazıcıya gönderildi."}, Ekran.Mesajlar)
         Assert.Equal({"STK001 01>15 10", "STK002 01>15 5 P2025A:5"}, Satirlar(drBelge("DocEntry")))
         Assert.Equal({"1:0", "1:1"}, Ortam.Tablo("Lines").Select("DocEntry = " & drBelge("DocEntry"), "LineNum").Select(Function(dr) dr("BaseEntry") & ":" & dr("BaseLine")))
