@@ -7,6 +7,15 @@ Public Class TalepFisiTest
         Return CType(Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "dsListe"), DataSet).Tables(0)
     End Function
 
+    ''' <summary>Picks a line of the grid.</summary>
+    Private Shared Function Satir(ByVal intSatir As Integer) As Func(Of Boolean)
+        Return Function()
+                   Dim grd As DataGrid = Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "grdListe")
+                   Ekran.Yap(grd, Sub() grd.CurrentRowIndex = intSatir)
+                   Return True
+               End Function
+    End Function
+
     <Fact>
     Public Sub TalepYazilirSatirSilinirGonderilipYazdirilir()
         Ortam.Hazirla()
@@ -17,11 +26,7 @@ Public Class TalepFisiTest
                        T("txtBarkod", "8690000000011"), T("txtMiktar", "0"), Function() Ekran.Mesajlar.Count = 1,
                        T("txtBarkod", "8690000000011"), T("txtMiktar", "4"), Function() Liste().Rows.Count = 1,
                        T("txtBarkod", "8690000000028"), T("txtMiktar", "2"), Function() Liste().Rows.Count = 2,
-                       Function()
-                           Dim grd As DataGrid = Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "grdListe")
-                           Ekran.Yap(grd, Sub() grd.CurrentRowIndex = 1)
-                           Return True
-                       End Function,
+                       Satir(1),
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnSatirSil"), Function() Liste().Rows.Count = 1,
                        T("txtBarkod", "8690000000028"), T("txtMiktar", "3"), Function() Liste().Rows.Count = 2,
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnGonder"), Function() Ekran.Mesajlar.Count = 3,
@@ -29,11 +34,7 @@ Public Class TalepFisiTest
                        Tiklanir(Of TELVATRA.frm_TalepFisi)("btnYeni"), Function() Liste().Rows.Count = 0,
                        Sec(Of TELVATRA.frm_TalepFisi)("cmbHedefDepo", "03"), Sec(Of TELVATRA.frm_TalepFisi)("cmbKaynakDepo", "01"), Sekme(Of TELVATRA.frm_TalepFisi)(1),
                        T("txtBarkod", "8690000000011"), T("txtMiktar", "1"), Function() Liste().Rows.Count = 1,
-                       Function()
-                           Dim grd As DataGrid = Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "grdListe")
-                           Ekran.Yap(grd, Sub() grd.CurrentRowIndex = 0)
-                           Return True
-                       End Function,
+                       Satir(0),
                        Function()
                            blnSilinir = CType(Ekran.Alan(Form(Of TELVATRA.frm_TalepFisi)(), "btnSatirSil"), Button).Enabled
                            Return True
