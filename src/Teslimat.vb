@@ -59,7 +59,7 @@ Public Class DocumentLine
 End Class
 Public Class BatchNumber
     Private _BatchNumber As String
-    Public Property b() As String
+    Public Property BatchNumber() As String
         Get
             Return _BatchNumber
         End Get
