@@ -197,7 +197,7 @@ Public Class frm_DepoSayimPLRUpdate
                 Exit Sub
             End Try
 
-            dataBuffer = New Byte(65536) {}
+            dataBuffer = New Byte(DataBlockSize) {}
 
             maxVal = CInt(Fix(m_resp.ContentLength))
             pbProgress.Invoke(New EventHandler(AddressOf SetProgressMax))

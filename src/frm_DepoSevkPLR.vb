@@ -222,7 +222,7 @@ Public Class frm_DepoSevkPLR
         Dim GnTarihi As DateTime = ServerTarihi()
 
         ' A default Date from ServerTarihi is treated as a failed call.
-        If GnTarihi = #12:00:00 AM# Then
+        If GnTarihi = Date.MinValue Then
             Close()
             Return
         Else

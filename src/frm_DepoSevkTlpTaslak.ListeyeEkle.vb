@@ -115,8 +115,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
 
     Private Sub txtBarkod_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtBarkod.KeyDown
 
-        ' Key code 13 is Enter.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             BarkodOkundu()
         End If
 
@@ -211,8 +210,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
     Private Sub Button_Cikis()
 
         If mblnDegisiklikVar Then
-            ' 6 is the Yes answer.
-            If MsgBox("Evrak kaydedilsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Çıkış") = 6 Then
+            If MsgBox("Evrak kaydedilsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Çıkış") = MsgBoxResult.Yes Then
                 MsgBox("Evrak Düzelt'e basıp işleminizi tamamlayın.", MsgBoxStyle.Information, "BİLGİ")
                 TabControl1.SelectedIndex = 0
                 Exit Sub

@@ -11,7 +11,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
         'TARİH LİMİT -TARİH LİMİT- Tarih kısıtlama 
         'pdGnParTarihLimit  'tarih kısıtlama kullanılacak mı kullanılacaksa kaç gün öncesi alınabilecek DİKKAT önce parametrelere bakılmalı
         If DateTime.Compare(dtpTarih.Value.Date, pdGnParTarihLimit) < 0 Then
-            MsgBox(Format(pdGnParTarihLimit, "dd.MM.yyyy") & " tarihinden öncesine işlem yapamazsınız!", 48, "UYARI")
+            MsgBox(Format(pdGnParTarihLimit, "dd.MM.yyyy") & " tarihinden öncesine işlem yapamazsınız!", MsgBoxStyle.Exclamation, "UYARI")
             Return False
         End If
 
@@ -89,31 +89,31 @@ Partial Public Class frm_DepoSevkTlpTaslak
                             End If
                         Else
                             Cursor.Current = Cursors.Default
-                            MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", 16, "HATA")
+                            MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", MsgBoxStyle.Critical, "HATA")
                             Return False
                         End If
                     Else
                         Cursor.Current = Cursors.Default
-                        MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", 16, "HATA")
+                        MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", MsgBoxStyle.Critical, "HATA")
                         Return False
                     End If
                 Else
                     Cursor.Current = Cursors.Default
-                    MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", 16, "HATA")
+                    MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", MsgBoxStyle.Critical, "HATA")
                     Return False
                 End If
                 Cursor.Current = Cursors.Default
-                MsgBox(lblTxtEvrakNo.Text & " no'lu Stok Nakli kaydedildi.", 64, "BİLGİ")
+                MsgBox(lblTxtEvrakNo.Text & " no'lu Stok Nakli kaydedildi.", MsgBoxStyle.Information, "BİLGİ")
                 FormDurumu_Sakla()
                 Return True
             Else
                 Cursor.Current = Cursors.Default
-                MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", 16, "HATA")
+                MsgBox(result & vbNewLine & "Blok :Button_EvrakSakla", MsgBoxStyle.Critical, "HATA")
                 Return False
             End If
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox(" Hata!: " & ex.Message & vbNewLine & "Blok :Button_EvrakSakla", 16, "HATA")
+            MsgBox(" Hata!: " & ex.Message & vbNewLine & "Blok :Button_EvrakSakla", MsgBoxStyle.Critical, "HATA")
             Return False
         End Try
     End Function
@@ -257,19 +257,19 @@ Partial Public Class frm_DepoSevkTlpTaslak
                     If dblStokMiktari >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), 64, "BİLGİ")
+                        MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), 64, "BİLGİ")
+                    MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else
-                MsgBox("Hata! Blok:MiktarKontrolPartili" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, 16, "HATA")
+                MsgBox("Hata! Blok:MiktarKontrolPartili" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, MsgBoxStyle.Critical, "HATA")
                 Return False
             End If
         Else
-            MsgBox("Hata! Blok:MiktarKontrolPartili" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, 16, "HATA")
+            MsgBox("Hata! Blok:MiktarKontrolPartili" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, MsgBoxStyle.Critical, "HATA")
             Return False
         End If
 
@@ -290,19 +290,19 @@ Partial Public Class frm_DepoSevkTlpTaslak
                     If dblStokMiktari >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Depoda yeterli miktar yok!"), 64, "BİLGİ")
+                        MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Depoda yeterli miktar yok!"), 64, "BİLGİ")
+                    MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else
-                MsgBox("Hata! Blok:MiktarKontrol" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, 16, "HATA")
+                MsgBox("Hata! Blok:MiktarKontrol" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, MsgBoxStyle.Critical, "HATA")
                 Return False
             End If
         Else
-            MsgBox("Hata! Blok:MiktarKontrol" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, 16, "HATA")
+            MsgBox("Hata! Blok:MiktarKontrol" & vbNewLine & "Stok:" & mstrStokKodu & vbNewLine & result, MsgBoxStyle.Critical, "HATA")
             Return False
         End If
 
@@ -504,10 +504,10 @@ Partial Public Class frm_DepoSevkTlpTaslak
                 Exit Sub
             End If
             Cursor.Current = Cursors.Default
-            MsgBox("Yazıcıya gönderildi.", 64, "BİLGİ")
+            MsgBox("Yazıcıya gönderildi.", MsgBoxStyle.Information, "BİLGİ")
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox("Hata! Blok:Yazdır " & vbNewLine & "Mesaj:" & ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:Yazdır " & vbNewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -579,7 +579,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             End If
         Catch exp As Exception
             Cursor.Current = Cursors.Default
-            MsgBox("Hata! Blok:SatirSil" & vbNewLine & "Mesaj:" & exp.Message, 16, "HATA")
+            MsgBox("Hata! Blok:SatirSil" & vbNewLine & "Mesaj:" & exp.Message, MsgBoxStyle.Critical, "HATA")
         End Try
         Cursor.Current = Cursors.Default
 

@@ -64,7 +64,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             ' above Integer.MaxValue, is no request.
             Dim intTalepNo As Integer
             If Not Integer.TryParse(If(txtTalepNo.TextLength = 13, txtTalepNo.Text.Substring(2, 10), txtTalepNo.Text), intTalepNo) Then
-                MsgBox("Evrak bulunamadı!", 48 + 0, "UYARI")
+                MsgBox("Evrak bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
                 Exit Sub
             End If
             TalepBaslikGetir(intTalepNo)
@@ -110,14 +110,14 @@ Partial Public Class frm_DepoSevkTlpTaslak
                     cmbHedefDepo.SelectedValue = DRow.Item("HEDEF_DEPO_NO")
                     DRow = Nothing
                 Else
-                    MsgBox("Evrak bulunamadı!", 48 + 0, "UYARI")
+                    MsgBox("Evrak bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
                 End If
             Else
                 txtTalepNo.Text = ""
             End If
         Else
             MsgBox("Hata! Blok:TalepBaslikGetir" & vbNewLine &
-                    "Mesaj:" & strError, 16 + 0, "HATA")
+                    "Mesaj:" & strError, MsgBoxStyle.Critical, "HATA")
         End If
     End Sub
 
@@ -140,14 +140,14 @@ Partial Public Class frm_DepoSevkTlpTaslak
                 Else
                     'Evrak bulunamadı
                     Cursor.Current = Cursors.Default
-                    MsgBox("Kayıt bulunamadı!", 48 + 0, "UYARI")
+                    MsgBox("Kayıt bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
                     FormDurumu_Yeni()
                     txtTalepNo.Text = ""
                 End If
             End If
         Else
             MsgBox("Hata! Blok:TalepDetayGetir" & vbNewLine &
-                       "Mesaj:" & strError, 16 + 0, "HATA")
+                       "Mesaj:" & strError, MsgBoxStyle.Critical, "HATA")
         End If
     End Sub
 
@@ -177,7 +177,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
 
         Catch ex As Exception
             MsgBox("Hata! Blok:DataGridGupGuncelle" & vbNewLine & _
-                   "Mesaj:" & ex.Message, 16 + 0, "HATA")
+                   "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -288,7 +288,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
         mstrRaf = txtRaf.Text.Trim
 
         If mstrRaf = "" Then
-            MsgBox("Lütfen raf giriniz!", 48 + 0, "UYARI")
+            MsgBox("Lütfen raf giriniz!", MsgBoxStyle.Exclamation, "UYARI")
             ' Unticking first stops an automatic add without a shelf. Its CheckStateChanged
             ' handler moves focus to txtBarkod, so txtRaf.Focus must come after it.
             chkMiktar.Checked = False : txtRaf.Focus()
@@ -311,7 +311,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             If DSet.Tables(0).Rows.Count > 0 Then
                 Return True
             Else
-                MsgBox("Raf sistemde tanımlı değil!", 48 + 0, "UYARI")
+                MsgBox("Raf sistemde tanımlı değil!", MsgBoxStyle.Exclamation, "UYARI")
                 txtRaf.Text = "" : txtRaf.Focus()
             End If
         Else

@@ -162,7 +162,7 @@ Public Class frm_EvrakListe
             grdCurrentTableStyle.MappingName = "value"
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:GridKolonHazirla" & vbCrLf & "Mesaj:" & ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:GridKolonHazirla" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -289,7 +289,7 @@ Public Class frm_EvrakListe
             grdCurrentTableStyle.MappingName = "value"
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:GridKolonHazirla" & vbCrLf & "Mesaj:" & ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:GridKolonHazirla" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -311,7 +311,7 @@ Public Class frm_EvrakListe
             End With
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:DatasetTabloHazirlaTeslimat" & vbCrLf & "Mesaj:" & ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:DatasetTabloHazirlaTeslimat" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -342,7 +342,7 @@ Public Class frm_EvrakListe
             End With
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:DatasetTabloHazirlaTalep" & vbCrLf & "Mesaj:" & ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:DatasetTabloHazirlaTalep" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 

@@ -48,8 +48,8 @@ Public Class frm_Main1
         'Sayfa ilk açıldığında Kullanıcı girişi istiyoruz..
         Using objFrmGirisMain As New frm_Giris()
             objFrmGirisMain.Owner = Me
-            ' A result of 1 is DialogResult.OK. The menu is built only after a successful login.
-            If objFrmGirisMain.ShowDialog() = 1 Then
+            ' The menu is built only after a successful login.
+            If objFrmGirisMain.ShowDialog() = DialogResult.OK Then
                 lblKullanici.Text = String.Format("Kullanıcı : {0}", pstrUserLongName)
                 MenuListe()
             End If
@@ -159,7 +159,7 @@ Public Class frm_Main1
         Using objFrmGirisMain As New frm_Giris()
             'Sayfa ilk açıldığında Kullanıcı girişi istiyoruz..
             objFrmGirisMain.Owner = Me
-            If objFrmGirisMain.ShowDialog() = 1 Then
+            If objFrmGirisMain.ShowDialog() = DialogResult.OK Then
                 lblKullanici.Text = String.Format("Kullanıcı : {0}", pstrUserLongName)
                 MenuListe()
             Else
@@ -316,7 +316,7 @@ Public Class frm_Main1
                 loop1 = False
                 Using objGrsFrm As New frm_Giris()
                     objGrsFrm.Owner = Me
-                    If objGrsFrm.ShowDialog() = 1 Then
+                    If objGrsFrm.ShowDialog() = DialogResult.OK Then
                         ' This repeats the whole fetch. Each failed fetch asks for login again
                         ' until it succeeds or is cancelled.
                         MenuListe()

@@ -70,7 +70,7 @@ Public Class frm_PartiListe
             End With
 
         Catch Ex As Exception
-            MsgBox("Hata! Blok:DatasetTabloHazirla" & Chr(13) & Chr(10) & "Mesaj:" & Ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "HATA")
+            MsgBox("Hata! Blok:DatasetTabloHazirla" & vbCrLf & "Mesaj:" & Ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "HATA")
         End Try
     End Sub
 
@@ -151,7 +151,7 @@ Public Class frm_PartiListe
             grdTableStyle.MappingName = "value"
 
         Catch Ex As Exception
-            MsgBox("Hata! Blok:GridKolonHazirla" & Chr(13) & Chr(10) & "Mesaj:" & Ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "HATA")
+            MsgBox("Hata! Blok:GridKolonHazirla" & vbCrLf & "Mesaj:" & Ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "HATA")
         End Try
     End Sub
 

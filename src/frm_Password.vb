@@ -76,8 +76,7 @@ Public Class frm_Password
                 ' same encrypted form.
                 If Mypassword = dtKullanici.Tables(0).Rows(0).Item("ŞİFRE") Then
                     Cursor.Current = Cursors.Default
-                    ' 36 is question icon (32) plus Yes/No (4); 6 means Yes was chosen.
-                    If MsgBox("Programdan çıkılsın mı?", 36, "Çıkış") = 6 Then
+                    If MsgBox("Programdan çıkılsın mı?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Çıkış") = MsgBoxResult.Yes Then
                         inputPanel1.Enabled = False
                         Application.Exit()
                         ' Skips the clearing below once exit is requested.
@@ -85,15 +84,15 @@ Public Class frm_Password
                     End If
                 Else
                     Cursor.Current = Cursors.Default
-                    MsgBox("Yanlış şifre!", 48, "UYARI")
+                    MsgBox("Yanlış şifre!", MsgBoxStyle.Exclamation, "UYARI")
                 End If
             Else
                 Cursor.Current = Cursors.Default
-                MsgBox("Kullanıcı bulunamadı!", 48, "UYARI")
+                MsgBox("Kullanıcı bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
             End If
         Else
             Cursor.Current = Cursors.Default
-            MsgBox("Şifre doğrulanamadı!", 48, "UYARI")
+            MsgBox("Şifre doğrulanamadı!", MsgBoxStyle.Exclamation, "UYARI")
         End If
 
         ' Clearing fires TextChanged, which disables the button again.

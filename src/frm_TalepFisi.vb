@@ -115,10 +115,10 @@ Public Class frm_TalepFisi
                         dr = Nothing
                         Return True
                     Catch ex As Exception
-                        MsgBox("Hata! Blok:EvrakGetir" + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
+                        MsgBox("Hata! Blok:EvrakGetir" + vbNewLine + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
                     End Try
                 Else
-                    MsgBox("Evrak bulunamadı!", 48, "UYARI")
+                    MsgBox("Evrak bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
                 End If
             End If
         End If
@@ -178,7 +178,7 @@ Public Class frm_TalepFisi
             dvTemp.AllowDelete = False
             grdListe.DataSource = dvTemp
         Catch ex As Exception
-            MsgBox("Hata! Blok:DatasetTabloHazirla" + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:DatasetTabloHazirla" + vbNewLine + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -240,15 +240,15 @@ Public Class frm_TalepFisi
                         ' loaded for quantity entry.
                         Exit Sub
                     Catch ex As Exception
-                        MsgBox("Hata! Blok:BarkoddanStokGetir" + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
+                        MsgBox("Hata! Blok:BarkoddanStokGetir" + vbNewLine + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
                         GoTo hata
                     End Try
                 Else
-                    MsgBox("Stok bulunamadı!", 48, "UYARI")
+                    MsgBox("Stok bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
                 End If
             End If
         Else
-            MsgBox("Hata! Blok:BarkoddanStokGetir" + vbNewLine + "Mesaj:" + sonuc, 16, "HATA")
+            MsgBox("Hata! Blok:BarkoddanStokGetir" + vbNewLine + "Mesaj:" + sonuc, MsgBoxStyle.Critical, "HATA")
         End If
 ' This is reached when the item is not found, the service fails, or reading the row throws. All
 ' three clear the scan fields.
@@ -261,9 +261,9 @@ hata:
 
         Dim myServerDateTime As Date = ServerTarihi()
 
-        ' A result equal to CDate("00:00:00"), the zero date, means the server time could not be
-        ' read. The form closes rather than use the device clock.
-        If myServerDateTime = CDate("00:00:00") Then
+        ' A result equal to Date.MinValue means the server time could not be read. The form closes
+        ' rather than use the device clock.
+        If myServerDateTime = Date.MinValue Then
             ' SUNUCU ZAMANINI ALAMADI O YÜZDEN UYGULAMADAN ÇIKIYOR
             Me.Close()
             Exit Sub
@@ -352,7 +352,7 @@ hata:
         ' sp_EB_DepoTalepEkle stay on the server unsent. If sending is chosen and fails, the form
         ' stays as it is.
         If mblnDegisiklikVar = True Then
-            If MsgBox("Evrak gönderilsin mi?", 36, "Yeni Kayıt") = MsgBoxResult.Yes Then
+            If MsgBox("Evrak gönderilsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Yeni Kayıt") = MsgBoxResult.Yes Then
                 If Button_Gonder() = False Then Exit Sub
             End If
         End If
@@ -442,7 +442,7 @@ hata:
                 .MappingName = "value"
             End With
         Catch ex As Exception
-            MsgBox("Hata! Blok:GridKolonHazirla" + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:GridKolonHazirla" + vbNewLine + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
 
     End Sub
@@ -456,7 +456,7 @@ hata:
         ElseIf cmbHedefDepo.SelectedIndex = -1 Then
             Return False
         ElseIf cmbKaynakDepo.SelectedValue = cmbHedefDepo.SelectedValue Then
-            MsgBox("Talep eden depo ile talep edilen depo aynı olamaz!", 48, "UYARI")
+            MsgBox("Talep eden depo ile talep edilen depo aynı olamaz!", MsgBoxStyle.Exclamation, "UYARI")
             Return False
         End If
         Return True
@@ -486,7 +486,7 @@ hata:
 
     Private Sub Button_Cikis()
         If mblnDegisiklikVar = True Then
-            If MsgBox("Evrak gönderilsin mi?", 36, "Çıkış") = MsgBoxResult.Yes Then
+            If MsgBox("Evrak gönderilsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Çıkış") = MsgBoxResult.Yes Then
                 ' The form closes whether or not the send succeeds. btnYeni instead stays open
                 ' when sending fails.
                 If Button_Gonder() = True Then
@@ -594,13 +594,13 @@ hata:
                     End If
                 Else
                     Cursor.Current = Cursors.Default
-                    MsgBox("Hata! Blok:ListeyeEkle" + vbNewLine + "Mesaj: İşlem iptal edildi.", 16, "HATA")
+                    MsgBox("Hata! Blok:ListeyeEkle" + vbNewLine + "Mesaj: İşlem iptal edildi.", MsgBoxStyle.Critical, "HATA")
                 End If
             End If
 
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox("Hata! Blok:ListeyeEkle" + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:ListeyeEkle" + vbNewLine + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
         ' This runs on every path, including errors, so the scan and quantity fields are always
         ' reset after an attempt.
@@ -657,12 +657,12 @@ hata:
                 ' From here on, selecting a grid row no longer enables line deletion.
                 mintFlag = 1
                 EvrakHareketleri(3, 5, txtEvrakNo.Text, 0, "", "")
-                MsgBox(txtEvrakNo.Text + " no'lu fiş gönderildi.", 64, "BİLGİ")
+                MsgBox(txtEvrakNo.Text + " no'lu fiş gönderildi.", MsgBoxStyle.Information, "BİLGİ")
 
                 Return True
 
             Else
-                MsgBox(txtEvrakNo.Text + " no'lu fişte hata oluştu.", 16, "HATA")
+                MsgBox(txtEvrakNo.Text + " no'lu fişte hata oluştu.", MsgBoxStyle.Critical, "HATA")
                 Return False
             End If
         End If
@@ -685,7 +685,7 @@ hata:
             mdblStokMiktar = CDbl(FormatNumber(MiktarHesapla2(mstrStokKodu, CInt(cmbBirim.SelectedValue), mdblStokMiktar, mintBirimPntr), 2))
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox("Hatalı miktar girişi.", 48, "UYARI")
+            MsgBox("Hatalı miktar girişi.", MsgBoxStyle.Exclamation, "UYARI")
             txtMiktar.Focus()
             Exit Sub
         End Try
@@ -694,7 +694,7 @@ hata:
         mdblStokMiktar1 = CDbl(FormatNumber(MiktarHesapla(mstrStokKodu, CInt(cmbBirim.SelectedValue), Convert.ToDouble(txtMiktar.Text)), 2))
         If mdblStokMiktar1 = 0 Then
             Cursor.Current = Cursors.Default
-            MsgBox("Miktar sıfır olamaz!", 48, "UYARI")
+            MsgBox("Miktar sıfır olamaz!", MsgBoxStyle.Exclamation, "UYARI")
         Else
             ListeyeEkle()
             Cursor.Current = Cursors.Default
@@ -791,7 +791,7 @@ hata:
             ' Evrak Hareketleri karsi yaziciya basilamadi
             EvrakHareketleri(3, 7, txtEvrakNo.Text, 0, "", "")
             Cursor.Current = Cursors.Default
-            MsgBox("Hata! Blok:Yazdır " + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:Yazdır " + vbNewLine + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -842,13 +842,13 @@ hata:
                     Return False
                 End If
             End If
-            MsgBox("Karşı yazıcıya gönderildi.", 64, "BİLGİ")
+            MsgBox("Karşı yazıcıya gönderildi.", MsgBoxStyle.Information, "BİLGİ")
             Return True
         Catch ex As System.Web.Services.Protocols.SoapException
             ' Evrak Hareketleri karsi yaziciya basilamadi
             EvrakHareketleri(3, 7, txtEvrakNo.Text, 0, "", "")
             Cursor.Current = Cursors.Default
-            MsgBox("Hata! Blok:Yazdır " + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
+            MsgBox("Hata! Blok:Yazdır " + vbNewLine + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
             Return False
         End Try
 
@@ -894,7 +894,7 @@ hata:
     Private Sub Button_EvrakSil()
 
         If txtEvrakNo.Text.Trim <> "" Then
-            If MsgBox("Evrağı silmek istediğinize emin misiniz?", 36, "EVRAK SİL") = MsgBoxResult.Yes Then
+            If MsgBox("Evrağı silmek istediğinize emin misiniz?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "EVRAK SİL") = MsgBoxResult.Yes Then
                 ' EVRAĞI SİL
                 EvrakSil()
             End If
@@ -955,11 +955,11 @@ hata:
                         lblTxtEvrakNo.Text = ""
                         mblnDegisiklikVar = False
                     End If
-                    MsgBox(mstrStokKodu + " silindi!", 64, "UYARI")
+                    MsgBox(mstrStokKodu + " silindi!", MsgBoxStyle.Information, "UYARI")
 
                 Catch ex As Exception
                     Cursor.Current = Cursors.Default
-                    MsgBox("Satır bulunamadı!", 48, "UYARI")
+                    MsgBox("Satır bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
                     BarkodTemizle()
                     Exit Sub
                 End Try
@@ -980,7 +980,7 @@ hata:
     End Sub
 
     Private Sub btnEvrakSil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEvrakSil.Click
-        If MsgBox("Evrak silinsin mi?", 36, "Evrak Sil") = MsgBoxResult.Yes Then
+        If MsgBox("Evrak silinsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Evrak Sil") = MsgBoxResult.Yes Then
             ' Temizle runs here even if the deletion did not go through, so the form resets either
             ' way.
             EvrakSil()
@@ -1007,7 +1007,7 @@ hata:
             If dsTmp.Tables(0).Rows.Count > 0 Then
 
                 ' EVRAK GONDERILMEYEN VAR
-                MsgBox("Gönderilmeyen evrağınız var.", 64, "BİLGİ")
+                MsgBox("Gönderilmeyen evrağınız var.", MsgBoxStyle.Information, "BİLGİ")
                 Dim i As Integer
                 Dim dr As DataRow = dsTmp.Tables(0).Rows(0)
                 txtEvrakNo.Text = dr.Item("EVRAK NO")
@@ -1080,18 +1080,18 @@ hata:
                 ' YAZICI1 is required. YAZICI2 and YAZICI3 are optional fallbacks.
                 If strDepoYazici1 = "" Then
                     Cursor.Current = Cursors.Default
-                    MsgBox("Karşı depo yazıcısı tanımlı değil!", 48, "UYARI")
+                    MsgBox("Karşı depo yazıcısı tanımlı değil!", MsgBoxStyle.Exclamation, "UYARI")
                     Return False
                 End If
                 Return True
             Else
                 Cursor.Current = Cursors.Default
-                MsgBox("Karşı depo yazıcısı okunamadı!", 48, "UYARI")
+                MsgBox("Karşı depo yazıcısı okunamadı!", MsgBoxStyle.Exclamation, "UYARI")
                 Return False
             End If
         Else
             Cursor.Current = Cursors.Default
-            MsgBox("Karşı depo yazıcısı okunamadı!", 48, "UYARI")
+            MsgBox("Karşı depo yazıcısı okunamadı!", MsgBoxStyle.Exclamation, "UYARI")
             Return False
         End If
 

@@ -20,8 +20,8 @@ Public Class frm_TalepFisiGiris
     End Sub
 
     Private Sub txtEvrakNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtEvrakNo.KeyDown
-        ' Key code 13 is Enter; any length other than 13 is ignored without a message.
-        If e.KeyCode = 13 Then
+        ' Any length other than 13 is ignored without a message.
+        If e.KeyCode = Keys.Enter Then
             '--------------------------------------------------------------------------------------------------
             'Girilen evrak no 13 karakter ise veri getir
             '--------------------------------------------------------------------------------------------------
