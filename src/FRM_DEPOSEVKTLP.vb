@@ -1137,7 +1137,7 @@ Public Class frm_DepoSevkTlp
                 ' document number 1234. A reply without a colon throws here, and the catch below
                 ' reports it.
                 Dim strSararmis() As String = mstrmsg.Split(":")
-                Dim evraknox As String = CType(strSararmis.GetValue(1), String)
+                Dim evraknox As String = strSararmis(1)
                 lblTxtEvrakNo.Text = evraknox
                 Cursor.Current = Cursors.Default
                 MsgBox(evraknox & " no'lu fiş kaydedildi.", MsgBoxStyle.Information, "BİLGİ")
@@ -1287,12 +1287,12 @@ Public Class frm_DepoSevkTlp
                     If dblMiktar >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                        MsgBox("Bu partiden depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
                     'Kayit Bulunamadi
-                    MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Bu partiden depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else
@@ -1326,11 +1326,11 @@ Public Class frm_DepoSevkTlp
                     If dblMiktar >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                        MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else
@@ -1645,7 +1645,6 @@ Public Class frm_DepoSevkTlp
     '#SatirSil
     '-------------
     Private Sub SatirSil()
-        Dim dblStokMiktari As Double
 
     End Sub
     '-------------

@@ -11,7 +11,6 @@ Public Class frm_DepoSayimPLRUpdate
 
 #Region "STOK DATASETI"
     Public Sub DatasetTabloHazirlaStok(ByRef dsStok As DataSet)
-        Dim x As Exception
         Try
             dsStok = New DataSet
             dsStok.Tables.Add("value")
@@ -21,16 +20,14 @@ Public Class frm_DepoSayimPLRUpdate
                 .Columns.Add("ItemCode", Type.GetType("System.String")).DefaultValue = ""
             End With
         Catch ex As Exception
-            x = ex
             MsgBox("Hata! Blok:DatasetTabloHazirlaStok" + vbCrLf +
-                    "Mesaj:" + x.Message, MsgBoxStyle.Critical, "HATA")
+                    "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 #End Region
 
 #Region "PARTİ DATASETI"
     Public Sub DatasetTabloHazirlaParti(ByRef dsParti As DataSet)
-        Dim x As Exception
         Try
             dsParti = New DataSet
             dsParti.Tables.Add("value")
@@ -41,9 +38,8 @@ Public Class frm_DepoSayimPLRUpdate
                 .Columns.Add("U_EBYS_Sira", Type.GetType("System.Int32")).DefaultValue = 0
             End With
         Catch ex As Exception
-            x = ex
             MsgBox("Hata! Blok:DatasetTabloHazirlaParti" + vbCrLf +
-                    "Mesaj:" + x.Message, MsgBoxStyle.Critical, "HATA")
+                    "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 #End Region
@@ -199,7 +195,7 @@ Public Class frm_DepoSayimPLRUpdate
 
             dataBuffer = New Byte(DataBlockSize) {}
 
-            maxVal = CInt(Fix(m_resp.ContentLength))
+            maxVal = CInt(m_resp.ContentLength)
             pbProgress.Invoke(New EventHandler(AddressOf SetProgressMax))
 
             GetCurrentDirectory()

@@ -48,7 +48,6 @@ Public Class frm_DepoSevkKontrolGirisPLR
     Private Sub Button_EvrakNo()
         Dim f_DepoSevkKontrolGiris As frm_DepoSevkKontrolPLR
         Dim strEvrakNo As String
-        Dim intIndex As Integer
 
         Cursor.Current = Cursors.WaitCursor
         txtEvrakNo.Focus()
@@ -57,9 +56,7 @@ Public Class frm_DepoSevkKontrolGirisPLR
         Using f_EvrakListe As New frm_EvrakListe
             f_EvrakListe.pstrEvrakTur = mstrEvrakTur
             f_EvrakListe.Owner = Me
-            intIndex = f_EvrakListe.ShowDialog()
-
-            If intIndex = Windows.Forms.DialogResult.OK Then
+            If f_EvrakListe.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 strEvrakNo = f_EvrakListe.pstrEvrakNo
 
                 ' The check screen opens only when the list returns OK with a non-empty document

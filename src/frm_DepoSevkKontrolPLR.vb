@@ -577,7 +577,7 @@ Public Class frm_DepoSevkKontrolPLR
                             If intPntrList = mdsListe.Tables("PARTI").Rows.Count - 1 Then
                                 'listedeki son satır
                                 drList("OKUTULAN") += dblKalanMiktar
-                                dblKalanMiktar = 0D
+                                dblKalanMiktar = 0
                             Else
                                 ' Earlier lines are only filled up to their own MIKTAR, and a line
                                 ' that is already full passes the remainder on unchanged.
@@ -588,7 +588,7 @@ Public Class frm_DepoSevkKontrolPLR
                                         drList("OKUTULAN") = drList("MIKTAR")
                                     Else
                                         drList("OKUTULAN") += dblKalanMiktar
-                                        dblKalanMiktar = 0D
+                                        dblKalanMiktar = 0
                                     End If
                                 Else
                                     'bu satırın girişi tamam sonrakine gidecek
@@ -600,7 +600,7 @@ Public Class frm_DepoSevkKontrolPLR
                         drGrup = Nothing
                         ' Stop as soon as the scanned quantity is used up, so later lines keep
                         ' their tallies.
-                        If dblKalanMiktar = 0D Then Exit For
+                        If dblKalanMiktar = 0 Then Exit For
                     Next
                 Else 'parti okutulmamış
                     blnFazla = True
@@ -1058,9 +1058,6 @@ Public Class frm_DepoSevkKontrolPLR
                 Case Keys.Back
                     Dim oDr As DataRow
                     Dim intRowID As Integer = grdGelenListe.CurrentRowIndex
-                    Dim intSatir As Integer
-                    Dim lrowFazla() As Object
-                    Dim strBarkod As String = grdGelenListe.Item(intRowID, 0)
                     Dim strParti As String
                     Dim strKodu As String = grdGelenListe.Item(intRowID, 1)
 
@@ -1107,7 +1104,6 @@ Public Class frm_DepoSevkKontrolPLR
             If e.KeyCode = Keys.Back Then
                 Dim oDr As DataRow
                 Dim intRowID As Integer = grdFazlaListe.CurrentRowIndex
-                Dim intSatir As Integer
                 Dim lrowFazla() As Object
                 Dim strBarkod As String = grdFazlaListe.Item(intRowID, 0)
                 Dim strParti As String

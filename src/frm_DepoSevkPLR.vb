@@ -1026,11 +1026,11 @@ Public Class frm_DepoSevkPLR
                     If dblKullanilabilir >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                        MsgBox("Bu partiden depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Bu partiden depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else
@@ -1064,11 +1064,11 @@ Public Class frm_DepoSevkPLR
                     If dblKullanilabilir >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                        MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else

@@ -182,7 +182,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             With dsMiktar.Tables("value")
 
                 .Columns.Add("PARTI", Type.GetType("System.String")).DefaultValue = 0
-                .Columns.Add("KULLANILABILIR", Type.GetType("System.Double")).DefaultValue = 0D
+                .Columns.Add("KULLANILABILIR", Type.GetType("System.Double")).DefaultValue = 0.0
 
 
             End With

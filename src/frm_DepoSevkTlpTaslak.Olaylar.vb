@@ -173,11 +173,10 @@ Partial Public Class frm_DepoSevkTlpTaslak
         If dizi Is Nothing Then Return True
         ' Split of an empty string yields one empty element, so an empty list means True.
         If dizi(0) = "" Then Return True
-        Dim strArrValues() As String = dizi
         Dim j As Integer
-        For j = 0 To strArrValues.GetUpperBound(0)
+        For j = 0 To dizi.GetUpperBound(0)
             ' The comparison is exact, so "01, 05" would not match "05".
-            If cmbHedefDepo.SelectedValue = strArrValues(j) Then Return False
+            If cmbHedefDepo.SelectedValue = dizi(j) Then Return False
         Next
         Return True
     End Function
@@ -257,11 +256,11 @@ Partial Public Class frm_DepoSevkTlpTaslak
                     If dblStokMiktari >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                        MsgBox("Bu partiden depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Bu partiden depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else
@@ -290,11 +289,11 @@ Partial Public Class frm_DepoSevkTlpTaslak
                     If dblStokMiktari >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                        MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else

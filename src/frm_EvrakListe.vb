@@ -93,10 +93,9 @@ Public Class frm_EvrakListe
 
     Private Sub GridKolonHazirlaTeslimat()
         Try
-            Dim grdCurrentTableStyle = Me.grdTableStyle
             Dim pclrAlternatingBackcolor As System.Drawing.Color = pclrAlternate
 
-            grdCurrentTableStyle.GridColumnStyles.Clear()
+            grdTableStyle.GridColumnStyles.Clear()
 
             Dim newEvrakNo As New DataGridCustomTextBoxColumn
             With newEvrakNo
@@ -110,7 +109,7 @@ Public Class frm_EvrakListe
                 .ReadOnly = True
 
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newEvrakNo)
+            grdTableStyle.GridColumnStyles.Add(newEvrakNo)
 
             Dim newT As New DataGridCustomTextBoxColumn
             With newT
@@ -122,7 +121,7 @@ Public Class frm_EvrakListe
                 .ReadOnly = True
 
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newT)
+            grdTableStyle.GridColumnStyles.Add(newT)
 
             Dim newMusteri As New DataGridCustomTextBoxColumn
             With newMusteri
@@ -133,7 +132,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newMusteri)
+            grdTableStyle.GridColumnStyles.Add(newMusteri)
 
             Dim newTarih As New DataGridCustomTextBoxColumn
             With newTarih
@@ -144,7 +143,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newTarih)
+            grdTableStyle.GridColumnStyles.Add(newTarih)
 
             Dim newTemsilci As New DataGridCustomTextBoxColumn
             With newTemsilci
@@ -155,11 +154,11 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newTemsilci)
+            grdTableStyle.GridColumnStyles.Add(newTemsilci)
 
             ' This must equal the DataTable name "value", or the grid ignores this style and shows
             ' default columns.
-            grdCurrentTableStyle.MappingName = "value"
+            grdTableStyle.MappingName = "value"
 
         Catch ex As Exception
             MsgBox("Hata! Blok:GridKolonHazirla" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
@@ -168,10 +167,9 @@ Public Class frm_EvrakListe
 
     Private Sub GridKolonHazirlaTalep()
         Try
-            Dim grdCurrentTableStyle = Me.grdTableStyle
             Dim pclrAlternatingBackcolor As System.Drawing.Color = pclrAlternate
 
-            grdCurrentTableStyle.GridColumnStyles.Clear()
+            grdTableStyle.GridColumnStyles.Clear()
             Dim newIdNo As New DataGridCustomTextBoxColumn
             With newIdNo
                 .Owner = Me.grdListe
@@ -183,7 +181,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newIdNo)
+            grdTableStyle.GridColumnStyles.Add(newIdNo)
 
 
             Dim newEvrakNo As New DataGridCustomTextBoxColumn
@@ -197,7 +195,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newEvrakNo)
+            grdTableStyle.GridColumnStyles.Add(newEvrakNo)
 
             Dim newOlusTarih As New DataGridCustomTextBoxColumn
             With newOlusTarih
@@ -208,7 +206,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newOlusTarih)
+            grdTableStyle.GridColumnStyles.Add(newOlusTarih)
 
 
             Dim newKaynakDepoNo As New DataGridCustomTextBoxColumn
@@ -220,7 +218,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newKaynakDepoNo)
+            grdTableStyle.GridColumnStyles.Add(newKaynakDepoNo)
 
             Dim newHedefDepoNo As New DataGridCustomTextBoxColumn
             With newHedefDepoNo
@@ -231,7 +229,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newHedefDepoNo)
+            grdTableStyle.GridColumnStyles.Add(newHedefDepoNo)
 
 
             ' This must match the condition in DatasetTabloHazirlaTalep, which adds the MIKTAR
@@ -249,7 +247,7 @@ Public Class frm_EvrakListe
                     .AlternatingBackColor = pclrAlternatingBackcolor
                     .ReadOnly = True
                 End With
-                grdCurrentTableStyle.GridColumnStyles.Add(newMiktar)
+                grdTableStyle.GridColumnStyles.Add(newMiktar)
             End If
 
             Dim newKaynakDepoAdi As New DataGridCustomTextBoxColumn
@@ -261,7 +259,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newKaynakDepoAdi)
+            grdTableStyle.GridColumnStyles.Add(newKaynakDepoAdi)
 
             Dim newHedefDepoAdi As New DataGridCustomTextBoxColumn
             With newHedefDepoAdi
@@ -272,7 +270,7 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newHedefDepoAdi)
+            grdTableStyle.GridColumnStyles.Add(newHedefDepoAdi)
 
 
             Dim newOlusAdi As New DataGridCustomTextBoxColumn
@@ -284,9 +282,9 @@ Public Class frm_EvrakListe
                 .AlternatingBackColor = pclrAlternatingBackcolor
                 .ReadOnly = True
             End With
-            grdCurrentTableStyle.GridColumnStyles.Add(newOlusAdi)
+            grdTableStyle.GridColumnStyles.Add(newOlusAdi)
 
-            grdCurrentTableStyle.MappingName = "value"
+            grdTableStyle.MappingName = "value"
 
         Catch ex As Exception
             MsgBox("Hata! Blok:GridKolonHazirla" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")

@@ -67,7 +67,7 @@ Public Class frm_Giris
         pstrParamCikisDepo = "" : pstrParamCurrentPrinter = "" : pstrParamHedefDepo = "" : pstrParamKaynakDepo = "" : pstrParamSevkDepo = ""
         pstrUserName = "" : pstrUserPwd = "" : pintUserId = 0 : pstrUserLongName = "" : pintEWS = 1
 
-        Dim strIni As String = "", intI As Integer
+        Dim strIni As String = ""
 
         WebServiceTanimla()
 

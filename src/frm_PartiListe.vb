@@ -240,10 +240,9 @@ Public Class frm_PartiListe
     End Function
 
     Private Function Cmd_StokPartiSecCumlesi() As String
-        Dim sql As String = "SELECT " & _
-                            "pl_partikodu AS PARTI FROM PARTI " & _
-                            " WHERE pl_stokkodu=@stok ORDER BY pl_sira"
-        Return sql
+        Return "SELECT " & _
+               "pl_partikodu AS PARTI FROM PARTI " & _
+               " WHERE pl_stokkodu=@stok ORDER BY pl_sira"
     End Function
 
     Private Sub btnCikis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCikis.Click

@@ -66,7 +66,7 @@ Public Class frm_Password
         parametreDeger(0) = 61
         parametreDeger(1) = pstrIniFirma
         '------------------------------web service parametreleri--------------------------------
-        pstrUserName = CStr(61)
+        pstrUserName = "61"
         pstrUserPwd = Mypassword
         WebServiceTanimla()
         dtKullanici = WebServisIslem(0, "sp_EB_Users_Authanticate", parametreAd, parametreDeger)

@@ -849,7 +849,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Bu partiden depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Bu partiden depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else
@@ -880,11 +880,11 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                     If dblMiktar >= dblEklenen Then
                         Return True
                     Else
-                        MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                        MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                         Return False
                     End If
                 Else
-                    MsgBox(String.Format("Depoda yeterli miktar yok!"), MsgBoxStyle.Information, "BİLGİ")
+                    MsgBox("Depoda yeterli miktar yok!", MsgBoxStyle.Information, "BİLGİ")
                     Return False
                 End If
             Else

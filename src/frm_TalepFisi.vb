@@ -363,7 +363,7 @@ hata:
 
         Try
 
-            Dim dgTextCol As DataGridTextBoxColumn
+            Dim dgTextCol As DataGridCustomTextBoxColumn
 
             Dim strRenk As System.Drawing.Color
             strRenk = pclrAlternate
@@ -371,7 +371,7 @@ hata:
             With grdTableStyle
                 .GridColumnStyles.Clear()
                 dgTextCol = New DataGridCustomTextBoxColumn
-                With CType(dgTextCol, DataGridCustomTextBoxColumn)
+                With dgTextCol
                     .Owner = grdListe
                     .HeaderText = "Satir No"
                     .MappingName = "SATIR_NO"
@@ -383,7 +383,7 @@ hata:
                 End With
                 .GridColumnStyles.Add(dgTextCol)
                 dgTextCol = New DataGridCustomTextBoxColumn
-                With CType(dgTextCol, DataGridCustomTextBoxColumn)
+                With dgTextCol
                     .Owner = grdListe
                     .HeaderText = "Barkod"
                     .MappingName = "BARKOD"
@@ -394,7 +394,7 @@ hata:
                 End With
                 .GridColumnStyles.Add(dgTextCol)
                 dgTextCol = New DataGridCustomTextBoxColumn
-                With CType(dgTextCol, DataGridCustomTextBoxColumn)
+                With dgTextCol
                     .Owner = grdListe
                     .HeaderText = "Kodu"
                     .MappingName = "KODU"
@@ -406,7 +406,7 @@ hata:
                 End With
                 .GridColumnStyles.Add(dgTextCol)
                 dgTextCol = New DataGridCustomTextBoxColumn
-                With CType(dgTextCol, DataGridCustomTextBoxColumn)
+                With dgTextCol
                     .Owner = grdListe
                     .HeaderText = "Adı"
                     .MappingName = "ADI"
@@ -416,7 +416,7 @@ hata:
                 End With
                 .GridColumnStyles.Add(dgTextCol)
                 dgTextCol = New DataGridCustomTextBoxColumn
-                With CType(dgTextCol, DataGridCustomTextBoxColumn)
+                With dgTextCol
                     .Owner = grdListe
                     .HeaderText = "Br."
                     .MappingName = "BIRIM"
@@ -426,7 +426,7 @@ hata:
                 End With
                 .GridColumnStyles.Add(dgTextCol)
                 dgTextCol = New DataGridCustomTextBoxColumn
-                With CType(dgTextCol, DataGridCustomTextBoxColumn)
+                With dgTextCol
                     .Owner = grdListe
                     .HeaderText = "Miktar"
                     .MappingName = "MIKTAR"

@@ -200,7 +200,6 @@ Module mod_Genel
         Dim sPrefix As String
         Dim sSufix As String
         Dim sThousandSeparator As String
-        Dim strReturn As String = ""
         Dim sNeg As String = ""
         sPrefix = ""
         sSufix = ""
@@ -293,7 +292,6 @@ Module mod_Genel
         Next
         sRes = Right("0" & Hex(xKey), 2) & sRes
         Sifrele = UCase(sRes)
-        Sifrele = Sifrele
     End Function
     '#######################################################################
     '#######################################################################
@@ -622,7 +620,7 @@ Module mod_Genel
             strParamName = strParamName & "|@PASIF"
             oval(2) = bytAktifPAsif
 
-            Dim ds As DataSet = WebServisIslem(1, "sp_EB_KullaniciFirmaGuncelle", strParamName, oval)
+            WebServisIslem(1, "sp_EB_KullaniciFirmaGuncelle", strParamName, oval)
         Catch ex As Exception
 
         End Try
@@ -1200,20 +1198,17 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function SiparisAracDurumGuncelle(ByVal dsDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisDurumGuncelle(ByVal dsDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function IrsaliyeSiparisGuncelle(ByVal dsIrsMiktar As DataSet, ByVal dsDepo As DataSet, ByVal strSipSeri As String, ByVal intSipNo As Integer, ByVal intUserNo As Integer) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
@@ -1280,14 +1275,12 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function SayimEKLKaydet(ByVal dsSayim As DataSet, ByVal dsSayimMikro As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SayimKaydet(ByVal dsSayim As DataSet, ByVal dsSayimMikro As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
@@ -1350,114 +1343,96 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function DepoSevkOnay(ByVal dsStokHar As DataSet, ByVal dsMikroStokHar As DataSet, ByVal dsFlag As DataSet, ByVal blnTeslimAlinacak As Boolean) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeKaydet(ByVal strSp As String, ByVal dsHar As DataSet, ByVal dsSipRec As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeKaydet_2(ByVal dsDepo As DataSet, ByVal dsHar As DataSet, ByVal dsSipRec As DataSet, ByVal dsSipDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeKaydet_4(ByVal dsDepo As DataSet, ByVal dsHar As DataSet, ByVal dsSipDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeKaydet_PL(ByVal dsDepo As DataSet, ByVal dsHar As DataSet, ByVal dsSipDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeKaydet_5(ByVal dsDepo As DataSet, ByVal dsHar As DataSet, ByVal dsSipDurum As DataSet, ByVal strMusteri As String, ByVal strSatici As String) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function PazarlamaSiparisKaydet(ByVal strEvrakSeri As String, ByVal intEvrakNo As Integer, ByVal bytCins As Byte, ByVal bytTip As Byte) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
 
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeSil_1(ByVal dsDepoFisSil As DataSet, ByVal dsSipDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisModulaIrsaliyeBirlestir(ByVal strEvrakSeri As String, ByVal intEvrakNo As Integer) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
 
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeGrupSil(ByVal dsDepoFisSil As DataSet, ByVal dsSipDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeSil(ByVal dsHar As DataSet, ByVal dsSip As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeBitir(ByVal dsTarih As DataSet, ByVal dsSipDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeTarihGuncelle(ByVal dsTarih As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function SiparisIrsaliyeSilSatirBazinda(ByVal dsDepo As DataSet, ByVal dsHar As DataSet, ByVal dsSip As DataSet, ByVal dsSipDurum As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
 
     End Function
     '#######################################################################
     '#######################################################################
     Public Function IrsaliyeKaydet(ByVal dsHar As DataSet, ByVal dsSip As DataSet, ByVal blnSil As Boolean) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
 
     End Function
     '#######################################################################
     '#######################################################################
     Public Function Uretim(ByVal dsIsEmri As DataSet, ByVal dsStokHar As DataSet, ByVal dsIsEmriHar As DataSet, ByVal dsMuhFis As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function Uretim_2(ByVal dsListe As DataSet, ByVal dsIsEmri As DataSet, ByVal dsStokHar As DataSet, ByVal dsIsEmriHar As DataSet, ByVal dsMuhFis As DataSet, ByVal intFirmaNo As Integer, ByVal strYil As String, ByVal intUserNo As Integer, ByVal strIsEmriKodu As String, ByVal strUrunMuhGrpKod As String, ByVal strYeniUrunKodu As String, ByVal strYeniUrunAdi As String, ByVal dblYeniUrunMiktar As Double, ByVal intYeniSevkDepo As Integer, ByVal dYeniTarih As Date, ByVal strEskiUrunKodu As String, ByVal strEskiUrunAdi As String, ByVal dblEskiUrunMiktar As Double, ByVal intEskiSevkDepo As Integer, ByVal dEskiTarih As Date, ByVal strUrunMuhKod As String) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
     Public Function UrunBozma(ByVal strSeri As String, ByVal intEvrakNo As Integer, ByVal dsStokHar As DataSet, ByVal dsMuhFis As DataSet) As String
-        Dim strResult As String = ""
-        Return strResult
+        Return ""
     End Function
     '#######################################################################
     '#######################################################################
@@ -1467,7 +1442,6 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function DepodakiMiktarKontrol(ByVal blnUyar As Boolean, ByVal blnGiris As Boolean, ByVal strStokKodu As String, ByVal strStokAdi As String, ByVal intDepo As Integer, ByVal dYeniTarih As Date, ByVal dEskiTarih As Date, ByVal dblKontrolMiktar As Double, ByVal dblKayitliMiktar As Double) As Boolean
-        Dim strParamName As String = ""
         Dim oval(6) As Object
 
 
@@ -1500,7 +1474,6 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function DepoRaftakiPartiliMiktarKontrol(ByVal blnUyar As Boolean, ByVal blnGiris As Boolean, ByVal strStokKodu As String, ByVal strStokAdi As String, ByVal intDepo As Integer, ByVal strParti As String, ByVal intLot As Integer, ByVal strRaf As String, ByVal dYeniTarih As Date, ByVal dEskiTarih As Date, ByVal dblKontrolMiktar As Double, ByVal dblKayitliMiktar As Double) As Boolean
-        Dim strParamName As String = ""
         Dim oval(9) As Object
 
 
@@ -1536,7 +1509,6 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function DepodakiPartiliMiktarKontrol(ByVal blnUyar As Boolean, ByVal blnGiris As Boolean, ByVal strStokKodu As String, ByVal strStokAdi As String, ByVal intDepo As Integer, ByVal strParti As String, ByVal dYeniTarih As Date, ByVal dEskiTarih As Date, ByVal dblKontrolMiktar As Double, ByVal dblKayitliMiktar As Double) As Boolean
-        Dim strParamName As String = ""
         Dim oval(8) As Object
 
         oval(0) = strStokKodu
@@ -1570,7 +1542,6 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function TumDepolar() As String
-        Dim strParamName As String = ""
         Dim oval(0) As Object
 
         oval(0) = ""
@@ -1684,9 +1655,7 @@ Module mod_Genel
     '#######################################################################
     '#######################################################################
     Public Function Tarih(ByVal dtarih As Date) As String
-        Dim strTarih As String = (dtarih.Year.ToString & Format(dtarih.Month, "0#") & Format(dtarih.Day, "0#"))
-        Tarih = strTarih
-        Tarih = Tarih
+        Return dtarih.Year.ToString & Format(dtarih.Month, "0#") & Format(dtarih.Day, "0#")
     End Function
     '#######################################################################
     '#######################################################################
@@ -1838,7 +1807,6 @@ Module mod_Genel
         Cmd_StokInsertCumlesi = "INSERT INTO STOK(sto_barkod,sto_stok) VALUES('" & _
     Replace(strBarkod, "'", "''") & "','" & _
     Replace(strStok, "'", "''") & "')"
-        Cmd_StokInsertCumlesi = Cmd_StokInsertCumlesi
     End Function
     '#######################################################################
     '#######################################################################
@@ -1847,31 +1815,26 @@ Module mod_Genel
     Replace(strStok, "'", "''") & "','" & _
     Replace(strParti, "'", "''") & "'," & _
     intSira & ")"
-        Cmd_LotInsertCumlesi = Cmd_LotInsertCumlesi
     End Function
     '#######################################################################
     '#######################################################################
     Public Function Cmd_StokDeleteCumlesi() As String
         Cmd_StokDeleteCumlesi = "DELETE FROM STOK"
-        Cmd_StokDeleteCumlesi = Cmd_StokDeleteCumlesi
     End Function
     '#######################################################################
     '#######################################################################
     Public Function Cmd_LotDeleteCumlesi() As String
         Cmd_LotDeleteCumlesi = "DELETE FROM PARTI"
-        Cmd_LotDeleteCumlesi = Cmd_LotDeleteCumlesi
     End Function
     '#######################################################################
     '#######################################################################
     Public Function Cmd_StokSayisiCumlesi() As String
         Cmd_StokSayisiCumlesi = "SELECT count(sto_barkod) AS SAYI FROM STOK"
-        Cmd_StokSayisiCumlesi = Cmd_StokSayisiCumlesi
     End Function
     '#######################################################################
     '#######################################################################
     Public Function Cmd_LotSayisiCumlesi() As String
         Cmd_LotSayisiCumlesi = "SELECT count(pl_partikodu) AS SAYI FROM PARTI"
-        Cmd_LotSayisiCumlesi = Cmd_LotSayisiCumlesi
     End Function
 
 End Module
