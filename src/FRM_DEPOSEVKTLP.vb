@@ -869,31 +869,31 @@ Public Class frm_DepoSevkTlp
                 Dim strSelect As String = ""
                 Dim strFilter As String = ""
                 Dim strSort As String = ""
-                Dim ds As DataSetHelper
+                Dim objHelper As DataSetHelper
 
                 '----------------------------------------------------
                 'Parti Takip Varsa ve STok Partiden Varsa Partisi İle
                 'Eğer Stokta Varsa Yoksa Partisiz yoksa Stoğu Yeni Satır
                 'Olarak Listeye Al...
                 '----------------------------------------------------
-                ds = New DataSetHelper(dsListe)
+                objHelper = New DataSetHelper(dsListe)
                 ' First finds every list row for this stock code, grouped into a table named STOK
                 ' inside dsListe.
                 strSelect = "SATIR,KODU,SATIR_TALEP"
                 strFilter = "KODU='" & mstrStokKodu & "'"
                 strSort = "SATIR,KODU,SATIR_TALEP"
-                ds.SelectGroupByInto("STOK", dsListe.Tables("value"), strSelect, strFilter, strSort, False)
+                objHelper.SelectGroupByInto("STOK", dsListe.Tables("value"), strSelect, strFilter, strSort, False)
                 If dsListe.Tables("STOK").Rows.Count > 0 Then
 
                     '---------------------------------------------
                     'Aynı stok varsa,partilide aynıysa sadece miktari toplanacak
                     '---------------------------------------------
-                    ds = New DataSetHelper(dsListe)
+                    objHelper = New DataSetHelper(dsListe)
                     ' Then it narrows to rows of this stock that also carry the same batch code.
                     strSelect = "SATIR,KODU,PARTI,SATIR_TALEP,SUM(PARTI_TALEP) PARTI_TALEP,MIKTAR"
                     strFilter = "KODU='" & mstrStokKodu & "' AND PARTI='" & mstrPartiKodu.Replace("'", "''") & "'"
                     strSort = "SATIR,KODU,PARTI,SATIR_TALEP"
-                    ds.SelectGroupByInto("PARTI", dsListe.Tables("value"), strSelect, strFilter, strSort, False)
+                    objHelper.SelectGroupByInto("PARTI", dsListe.Tables("value"), strSelect, strFilter, strSort, False)
 
                     If dsListe.Tables("PARTI").Rows.Count > 0 Then
                         Dim dr As DataRow
@@ -1071,7 +1071,7 @@ Public Class frm_DepoSevkTlp
         Dim i As Integer
         Dim strSelect As String
         Dim strGroup As String
-        Dim ds As DataSetHelper
+        Dim objHelper As DataSetHelper
         Dim strFilter As String
 
         Cursor.Current = Cursors.WaitCursor
@@ -1123,29 +1123,29 @@ Public Class frm_DepoSevkTlp
             strSelect = ""
             strGroup = ""
             strFilter = ""
-            ds = New DataSetHelper(dsJsonPost)
+            objHelper = New DataSetHelper(dsJsonPost)
             strSelect = "LineNum,ItemCode,WarehouseCode,FromWarehouseCode,BaseLine,BaseEntry,BaseType,SUM(Quantity) Quantity"
             strGroup = "LineNum,ItemCode,WarehouseCode,FromWarehouseCode,BaseLine,BaseEntry,BaseType"
             ' Rows whose quantity was zeroed by line deletion are left out of the grouped table.
             strFilter = "Quantity<>0"
-            ds.SelectGroupByInto("SATIR", dsJsonPost.Tables("stoknakli"), strSelect, strFilter, strGroup, False)
+            objHelper.SelectGroupByInto("SATIR", dsJsonPost.Tables("stoknakli"), strSelect, strFilter, strGroup, False)
 
             Dim URLAction As String = pstrSLPath & "StockTransfers"
-            Dim mstrmsg As String = WebServisSAPIslem(URLAction, "POST", dsJsonPost, "B1S-ReplaceCollectionsOnPatch", "false", Nothing)
-            If mstrmsg.StartsWith("OK") = True Then
+            Dim strCevap As String = WebServisSAPIslem(URLAction, "POST", dsJsonPost, "B1S-ReplaceCollectionsOnPatch", "false", Nothing)
+            If strCevap.StartsWith("OK") = True Then
                 ' On success the reply has the form "OK:<number>". For example, "OK:1234" gives
                 ' document number 1234. A reply without a colon throws here, and the catch below
                 ' reports it.
-                Dim strSararmis() As String = mstrmsg.Split(":")
-                Dim evraknox As String = strSararmis(1)
-                lblTxtEvrakNo.Text = evraknox
+                Dim arrCevap() As String = strCevap.Split(":")
+                Dim strEvrakNo As String = arrCevap(1)
+                lblTxtEvrakNo.Text = strEvrakNo
                 Cursor.Current = Cursors.Default
-                MsgBox(evraknox & " no'lu fiş kaydedildi.", MsgBoxStyle.Information, "BİLGİ")
+                MsgBox(strEvrakNo & " no'lu fiş kaydedildi.", MsgBoxStyle.Information, "BİLGİ")
                 FormDurumu_Sakla()
                 Return True
             Else
                 Cursor.Current = Cursors.Default
-                MsgBox(mstrmsg & vbCrLf & "Blok :Button_EvrakSakla", MsgBoxStyle.Critical, "HATA")
+                MsgBox(strCevap & vbCrLf & "Blok :Button_EvrakSakla", MsgBoxStyle.Critical, "HATA")
                 Return False
             End If
 

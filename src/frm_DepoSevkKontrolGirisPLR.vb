@@ -46,7 +46,7 @@ Public Class frm_DepoSevkKontrolGirisPLR
     End Sub
 
     Private Sub Button_EvrakNo()
-        Dim f_DepoSevkKontrolGiris As frm_DepoSevkKontrolPLR
+        Dim f_frm_DepoSevkKontrol As frm_DepoSevkKontrolPLR
         Dim strEvrakNo As String
 
         Cursor.Current = Cursors.WaitCursor
@@ -62,13 +62,13 @@ Public Class frm_DepoSevkKontrolGirisPLR
                 ' The check screen opens only when the list returns OK with a non-empty document
                 ' number.
                 If strEvrakNo <> "" Then
-                    f_DepoSevkKontrolGiris = New frm_DepoSevkKontrolPLR
-                    f_DepoSevkKontrolGiris.pstrEvrakNo = f_EvrakListe.pstrEvrakNo
-                    f_DepoSevkKontrolGiris.pintEvrakId = f_EvrakListe.pintEvrakId
-                    f_DepoSevkKontrolGiris.pstrKaynakDepo = f_EvrakListe.pstrDepoNo
-                    f_DepoSevkKontrolGiris.pstrHedefDepo = f_EvrakListe.pstrKarsiDepoNo
-                    f_DepoSevkKontrolGiris.pblnBitmisUrunMu = mblnBitmisUrunMu
-                    f_DepoSevkKontrolGiris.Show()
+                    f_frm_DepoSevkKontrol = New frm_DepoSevkKontrolPLR
+                    f_frm_DepoSevkKontrol.pstrEvrakNo = f_EvrakListe.pstrEvrakNo
+                    f_frm_DepoSevkKontrol.pintEvrakId = f_EvrakListe.pintEvrakId
+                    f_frm_DepoSevkKontrol.pstrKaynakDepo = f_EvrakListe.pstrDepoNo
+                    f_frm_DepoSevkKontrol.pstrHedefDepo = f_EvrakListe.pstrKarsiDepoNo
+                    f_frm_DepoSevkKontrol.pblnBitmisUrunMu = mblnBitmisUrunMu
+                    f_frm_DepoSevkKontrol.Show()
                     Cursor.Current = Cursors.Default
                     Me.Close()
                 End If

@@ -98,9 +98,9 @@ Public Class frm_DepoSevkKontrolPLR
             grdTableStyleGelen.GridColumnStyles.Clear()
             grdTableStyleFazla.GridColumnStyles.Clear()
 
-            Dim col1 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            Dim col2 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With col1
+            Dim colGelenBarkod As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            Dim colFazlaBarkod As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With colGelenBarkod
                 .Owner = grdGelenListe
                 .HeaderText = "Barkod"
                 .MappingName = "BARKOD"
@@ -109,7 +109,7 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            With col2
+            With colFazlaBarkod
                 .Owner = grdFazlaListe
                 .HeaderText = "Barkod"
                 .MappingName = "BARKOD"
@@ -117,13 +117,13 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            Me.grdTableStyleGelen.GridColumnStyles.Add(col1)
-            Me.grdTableStyleFazla.GridColumnStyles.Add(col2)
+            Me.grdTableStyleGelen.GridColumnStyles.Add(colGelenBarkod)
+            Me.grdTableStyleFazla.GridColumnStyles.Add(colFazlaBarkod)
 
 
-            Dim col3 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            Dim col4 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With col3
+            Dim colGelenKodu As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            Dim colFazlaKodu As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With colGelenKodu
                 .Owner = grdGelenListe
                 .HeaderText = "Stok kodu"
                 .MappingName = "KODU"
@@ -131,7 +131,7 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            With col4
+            With colFazlaKodu
                 .Owner = grdFazlaListe
                 .HeaderText = "Stok kodu"
                 .MappingName = "KODU"
@@ -139,12 +139,12 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            Me.grdTableStyleGelen.GridColumnStyles.Add(col3)
-            Me.grdTableStyleFazla.GridColumnStyles.Add(col4)
+            Me.grdTableStyleGelen.GridColumnStyles.Add(colGelenKodu)
+            Me.grdTableStyleFazla.GridColumnStyles.Add(colFazlaKodu)
 
-            Dim col5 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            Dim col6 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With col5
+            Dim colGelenAdi As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            Dim colFazlaAdi As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With colGelenAdi
                 .Owner = grdGelenListe
                 .HeaderText = "Stok Adı"
                 .MappingName = "ADI"
@@ -152,7 +152,7 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            With col6
+            With colFazlaAdi
                 .Owner = grdFazlaListe
                 .HeaderText = "Stok Adı"
                 .MappingName = "ADI"
@@ -160,11 +160,11 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            Me.grdTableStyleGelen.GridColumnStyles.Add(col5)
-            Me.grdTableStyleFazla.GridColumnStyles.Add(col6)
+            Me.grdTableStyleGelen.GridColumnStyles.Add(colGelenAdi)
+            Me.grdTableStyleFazla.GridColumnStyles.Add(colFazlaAdi)
 
-            Dim col7 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With col7
+            Dim colFazlaBirim As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With colFazlaBirim
                 .Owner = grdFazlaListe
                 .HeaderText = "Br."
                 .MappingName = "BIRIM"
@@ -172,11 +172,11 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            Me.grdTableStyleFazla.GridColumnStyles.Add(col7)
+            Me.grdTableStyleFazla.GridColumnStyles.Add(colFazlaBirim)
 
-            Dim col8 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            Dim col9 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With col8
+            Dim colGelenParti As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            Dim colFazlaParti As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With colGelenParti
                 .Owner = grdGelenListe
                 .HeaderText = "Parti"
                 .MappingName = "PARTI"
@@ -184,7 +184,7 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            With col9
+            With colFazlaParti
                 .Owner = grdFazlaListe
                 .HeaderText = "Parti"
                 .MappingName = "PARTI"
@@ -192,12 +192,12 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            Me.grdTableStyleGelen.GridColumnStyles.Add(col8)
-            Me.grdTableStyleFazla.GridColumnStyles.Add(col9)
+            Me.grdTableStyleGelen.GridColumnStyles.Add(colGelenParti)
+            Me.grdTableStyleFazla.GridColumnStyles.Add(colFazlaParti)
 
-            Dim col10 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            Dim col11 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With col10
+            Dim colGelenMiktar As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            Dim colGelenOkutulan As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With colGelenMiktar
                 .Owner = grdGelenListe
                 .HeaderText = "Miktar"
                 .MappingName = "MIKTAR"
@@ -207,7 +207,7 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            With col11
+            With colGelenOkutulan
                 .Owner = grdGelenListe
                 .HeaderText = "Okutulan"
                 .MappingName = "OKUTULAN"
@@ -217,11 +217,11 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            Me.grdTableStyleGelen.GridColumnStyles.Add(col10)
-            Me.grdTableStyleGelen.GridColumnStyles.Add(col11)
+            Me.grdTableStyleGelen.GridColumnStyles.Add(colGelenMiktar)
+            Me.grdTableStyleGelen.GridColumnStyles.Add(colGelenOkutulan)
 
-            Dim col12 As New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With col12
+            Dim colFazlaMiktar As New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With colFazlaMiktar
                 .Owner = grdFazlaListe
                 .HeaderText = "Miktar"
                 .MappingName = "MIKTAR"
@@ -231,7 +231,7 @@ Public Class frm_DepoSevkKontrolPLR
                 .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            Me.grdTableStyleFazla.GridColumnStyles.Add(col12)
+            Me.grdTableStyleFazla.GridColumnStyles.Add(colFazlaMiktar)
 
             ' A table style applies only when its MappingName equals the bound table's name, GRUP
             ' for the document grid and value for the surplus grid.
@@ -421,12 +421,12 @@ Public Class frm_DepoSevkKontrolPLR
             Dim sFilterClause As String = ""
             Dim sGroupByClause As String = ""
 
-            Dim smHelper As New DataSetHelper(mdsListe)
+            Dim objHelper As New DataSetHelper(mdsListe)
             ' Lines split over several SATIR with the same barcode, code, name and batch show as
             ' one grid row with MIKTAR and OKUTULAN summed.
             sSelectClause = "BARKOD,KODU,ADI,PARTI,SUM(MIKTAR) MIKTAR,SUM(OKUTULAN) OKUTULAN"
             sGroupByClause = "BARKOD,KODU,ADI,PARTI"
-            smHelper.SelectGroupByInto("GRUP", mdsListe.Tables("value"), sSelectClause, sFilterClause, sGroupByClause, False)
+            objHelper.SelectGroupByInto("GRUP", mdsListe.Tables("value"), sSelectClause, sFilterClause, sGroupByClause, False)
             With mdsListe.Tables("GRUP").DefaultView
                 .AllowDelete = False
                 grdGelenListe.DataSource = mdsListe.Tables("GRUP").DefaultView
@@ -539,7 +539,7 @@ Public Class frm_DepoSevkKontrolPLR
             Dim stConstring As String = ""
             Dim stFiltre As String = ""
             Dim stSort As String = ""
-            Dim dsHelper As DataSetHelper
+            Dim objHelper As DataSetHelper
             Dim drGrup As DataRow
             Dim drList As DataRow
             stConstring = "SATIR,KODU,SATIR_TALEP"
@@ -547,8 +547,8 @@ Public Class frm_DepoSevkKontrolPLR
             ' string.
             stFiltre = "KODU='" & mstrStokKodu.Replace("'", "''") & "'"
             stSort = "SATIR,KODU,SATIR_TALEP"
-            dsHelper = New DataSetHelper(mdsListe)
-            dsHelper.SelectGroupByInto("STOK", mdsListe.Tables("value"), stConstring, stFiltre, stSort, False)
+            objHelper = New DataSetHelper(mdsListe)
+            objHelper.SelectGroupByInto("STOK", mdsListe.Tables("value"), stConstring, stFiltre, stSort, False)
             ' The scanned quantity in base units is handed out over the document lines of this
             ' stock and batch in SATIR order.
             Dim dblKalanMiktar As Double = dblOkutulanMiktar
@@ -559,8 +559,8 @@ Public Class frm_DepoSevkKontrolPLR
                 stFiltre = "KODU='" & mstrStokKodu.Replace("'", "''") & "' AND PARTI='" & mstrPartiKodu.Replace("'", "''") & "'"
                 stSort = "SATIR,KODU,PARTI,SATIR_TALEP"
                 '
-                dsHelper = New DataSetHelper(mdsListe)
-                dsHelper.SelectGroupByInto("PARTI", mdsListe.Tables("value"), stConstring, stFiltre, stSort, False)
+                objHelper = New DataSetHelper(mdsListe)
+                objHelper.SelectGroupByInto("PARTI", mdsListe.Tables("value"), stConstring, stFiltre, stSort, False)
                 ' A scan whose batch is not on any line of this stock puts its whole quantity on
                 ' the surplus list and none on the document lines.
                 If mdsListe.Tables("PARTI").Rows.Count > 0 Then
@@ -914,14 +914,14 @@ Public Class frm_DepoSevkKontrolPLR
             Dim stSelectClause As String = ""
             Dim stSortClause As String = ""
             Dim stGroupByClause As String = ""
-            Dim smHelper As New DataSetHelper(dsJsonPost)
+            Dim objHelper As New DataSetHelper(dsJsonPost)
 
             stSelectClause = "ItemCode,WarehouseCode,FromWarehouseCode,SUM(Quantity) Quantity"
             stGroupByClause = "ItemCode,WarehouseCode,FromWarehouseCode"
 
             ' Adds a SATIR table to dsJsonPost holding one row per item and warehouse pair with
             ' quantities summed.
-            smHelper.SelectGroupByInto("SATIR", dsJsonPost.Tables("stoknaklikabul"), stSelectClause, stSortClause, stGroupByClause, False)
+            objHelper.SelectGroupByInto("SATIR", dsJsonPost.Tables("stoknaklikabul"), stSelectClause, stSortClause, stGroupByClause, False)
 
             Dim strJsonURL As String = pstrSLPath & "StockTransfers"
             Dim strJsonSonuc As String = WebServisSAPIslem(strJsonURL, "POST", dsJsonPost, "B1S-ReplaceCollectionsOnPatch", "false", Nothing)

@@ -1104,11 +1104,11 @@ Public Class frm_DepoSevkPLR
             Dim strGroupBy As String = ""
             Dim strWhere As String = ""
 
-            Dim oDSH = New DataSetHelper(dsJson)
+            Dim objHelper = New DataSetHelper(dsJson)
             strSelect = "MIN(LineNum) LineNum,ItemCode,FromWarehouseCode,WarehouseCode,SUM(Quantity) Quantity"
             strGroupBy = "ItemCode,FromWarehouseCode,WarehouseCode"
             strWhere = "Quantity<>0 and ItemCode ='" & mstrStokKodu & "'"
-            oDSH.SelectGroupByInto("SATIR", dsJson.Tables("stoknaklitaslak"), strSelect, strWhere, strGroupBy, False)
+            objHelper.SelectGroupByInto("SATIR", dsJson.Tables("stoknaklitaslak"), strSelect, strWhere, strGroupBy, False)
 
             ' With B1S-ReplaceCollectionsOnPatch set to false, a PATCH merges the sent lines into
             ' the existing draft instead of replacing its line collection.
@@ -1225,13 +1225,13 @@ Public Class frm_DepoSevkPLR
             Dim strGroupBy As String = ""
             Dim strWhere As String = ""
 
-            Dim oDSH = New DataSetHelper(dsJson)
+            Dim objHelper = New DataSetHelper(dsJson)
             strSelect = "ItemCode,FromWarehouseCode,WarehouseCode,min(LineNum) LineNum,sum(Quantity) Quantity"
             strGroupBy = "ItemCode,FromWarehouseCode,WarehouseCode"
             strWhere = "Quantity<>0"
             ' The grouped rows go into a table named SATIR inside dsJson. The group key leaves out
             ' BatchNumber, and rows with zero quantity are skipped.
-            oDSH.SelectGroupByInto("SATIR", dsJson.Tables("stoknaklitaslak"), strSelect, strWhere, strGroupBy, False)
+            objHelper.SelectGroupByInto("SATIR", dsJson.Tables("stoknaklitaslak"), strSelect, strWhere, strGroupBy, False)
 
 
             strServisLinki = pstrSLPath & "StockTransferDrafts"
@@ -1434,16 +1434,16 @@ Public Class frm_DepoSevkPLR
     ''' </summary>
     Private Function DIRHakKontrol(ByVal intKaynakDepo As Integer, ByVal intHedefDepo As Integer, ByVal strTur As String) As Boolean
 
-        Dim ExecuteDataset As DataSet = WebServisIslem(0, "sp_EB_DepoNakliyeDIRHakKontrol", "@DEPO|@TUR|@FIRMA", intKaynakDepo, strTur, pstrIniFirma)
+        Dim dsDirHakKont As DataSet = WebServisIslem(0, "sp_EB_DepoNakliyeDIRHakKontrol", "@DEPO|@TUR|@FIRMA", intKaynakDepo, strTur, pstrIniFirma)
 
-        If ExecuteDataset Is Nothing Then
+        If dsDirHakKont Is Nothing Then
             Return False
         Else
-            If ExecuteDataset.Tables(0).Rows.Count = 0 Then
+            If dsDirHakKont.Tables(0).Rows.Count = 0 Then
                 Return False
             End If
 
-            Return (InStr("," & ExecuteDataset.Tables(0).Rows(0).Item(0) & ",", "," & intHedefDepo.ToString() & ",", CompareMethod.Text) <> 0)
+            Return (InStr("," & dsDirHakKont.Tables(0).Rows(0).Item(0) & ",", "," & intHedefDepo.ToString() & ",", CompareMethod.Text) <> 0)
         End If
 
     End Function
@@ -1598,22 +1598,22 @@ Public Class frm_DepoSevkPLR
 
             KullaniciParametreAl()
 
-            Dim strParamaters() As Object
+            Dim objParamValues() As Object
             Dim strFormulas As String
 
             strFormulas = ""
-            ReDim strParamaters(2)
+            ReDim objParamValues(2)
 
-            ' Formula names and strParamaters are paired by position: Dockey@, FIRMAADI and
+            ' Formula names and objParamValues are paired by position: Dockey@, FIRMAADI and
             ' KULLANICI take indices 0, 1 and 2. Adding a formula means growing the ReDim too.
             strFormulas = strFormulas & "Dockey@"
-            strParamaters(0) = lblTxtEvrakNo.Text
+            objParamValues(0) = lblTxtEvrakNo.Text
 
             strFormulas = strFormulas & "|FIRMAADI"
-            strParamaters(1) = pstrFirma
+            objParamValues(1) = pstrFirma
 
             strFormulas = strFormulas & "|KULLANICI"
-            strParamaters(2) = pstrUserName
+            objParamValues(2) = pstrUserName
 
             Dim strRaporAdi As String = "rpt_StokNakli.rpt"
 
@@ -1623,7 +1623,7 @@ Public Class frm_DepoSevkPLR
                 strRaporAdi = "rpt_StokNakliTaslak.rpt"
             End If
 
-            If Not RaporCrystal_2(strRaporAdi, strFormulas, pstrParamCurrentPrinter, 1, strParamaters) Then
+            If Not RaporCrystal_2(strRaporAdi, strFormulas, pstrParamCurrentPrinter, 1, objParamValues) Then
                 Cursor.Current = Cursors.Default
                 Exit Sub
             End If
@@ -1982,11 +1982,11 @@ Public Class frm_DepoSevkPLR
 
         ' Any returned row means the shelf exists in the source warehouse. A Nothing result clears
         ' the field without a message.
-        Dim ExecuteDataset As DataSet = WebServisIslem(0, "sp_EB_DepoRafSec", "@DEPO|@RAFKODU", cmbKaynakDepo.SelectedValue, txtRaf.Text)
+        Dim dsRaf As DataSet = WebServisIslem(0, "sp_EB_DepoRafSec", "@DEPO|@RAFKODU", cmbKaynakDepo.SelectedValue, txtRaf.Text)
 
-        If Not ExecuteDataset Is Nothing Then
+        If Not dsRaf Is Nothing Then
 
-            If ExecuteDataset.Tables(0).Rows.Count > 0 Then
+            If dsRaf.Tables(0).Rows.Count > 0 Then
                 Return True
             Else
                 MsgBox("Raf sistemde tanımlı değil!", MsgBoxStyle.Exclamation, "UYARI")

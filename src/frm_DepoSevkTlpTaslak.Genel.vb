@@ -188,7 +188,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             End With
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:DatasetTabloHazirlaMiktar" + VbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
+            MsgBox("Hata! Blok:DatasetTabloHazirlaMiktar" + vbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -215,7 +215,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             End With
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:DatasetTabloHazirlaBaslik" + VbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
+            MsgBox("Hata! Blok:DatasetTabloHazirlaBaslik" + vbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -251,7 +251,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             End With
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:DatasetTabloHazirlaDetay" + VbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
+            MsgBox("Hata! Blok:DatasetTabloHazirlaDetay" + vbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
     End Sub
 
@@ -329,23 +329,23 @@ Partial Public Class frm_DepoSevkTlpTaslak
                         mblnStokPartiLotTakip = (rowBarkod.Item("PARTI_TAKIP") = "Y")
 
                         'birim doluyor
-                        Dim cunt As Int32
+                        Dim intBirimNo As Int32
                         ' Units 1 to 3 are copied into dsBirim, and blank units are skipped, so
                         ' pointers can be non-contiguous, for example 1 and 3. Unit 1 always has
                         ' factor 1. A BIRIM_2 of "KOLI" with BIRIM_2_KTSY 12 gives the row (2,
                         ' KOLI, 12).
-                        For cunt = 1 To 3
+                        For intBirimNo = 1 To 3
 
                             Dim rowBirim As DataRow
-                            If rowBarkod.Item("BIRIM_" & cunt.ToString).ToString.Trim <> "" Then
+                            If rowBarkod.Item("BIRIM_" & intBirimNo.ToString).ToString.Trim <> "" Then
                                 rowBirim = dsBirim.Tables("value").NewRow
-                                rowBirim.Item("BIRIMPNTR") = cunt
-                                rowBirim.Item("BIRIM") = rowBarkod.Item("BIRIM_" & cunt.ToString)
+                                rowBirim.Item("BIRIMPNTR") = intBirimNo
+                                rowBirim.Item("BIRIM") = rowBarkod.Item("BIRIM_" & intBirimNo.ToString)
 
-                                If cunt = 1 Then
+                                If intBirimNo = 1 Then
                                     rowBirim.Item("KATSAYI") = 1
                                 Else
-                                    rowBirim.Item("KATSAYI") = rowBarkod.Item("BIRIM_" & cunt.ToString & "_KTSY")
+                                    rowBirim.Item("KATSAYI") = rowBarkod.Item("BIRIM_" & intBirimNo.ToString & "_KTSY")
                                 End If
 
                                 dsBirim.Tables("value").Rows.Add(rowBirim)
@@ -354,7 +354,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
                         Next
                         cmbBirim.SelectedValue = mintBirimPntr
                     Catch ex As Exception
-                        MsgBox("Hata! Blok:BarkoddanStokGetir" + VbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
+                        MsgBox("Hata! Blok:BarkoddanStokGetir" + vbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
                         BarkodTemizle()
                     End Try
                     ' Only a found barcode leaves here with the item fields kept. The not-found
@@ -466,73 +466,73 @@ Partial Public Class frm_DepoSevkTlpTaslak
     ''' 48. The visible columns add up to 125 percent, or 135 percent with Raf.
     ''' </summary>
     Private Sub GridKolonHazirla_Grup()
-        Dim clrKontrol As Color
-        Dim txtKontrol As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontrolx As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontroly As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontrolz As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontrol0 As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontrol1 As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontrol2 As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontrol3 As DataGridCustomColumns.DataGridCustomTextBoxColumn
-        Dim txtKontrol4 As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim clrAlternate As Color
+        Dim grdColMiktar As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColBarkod As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColPartisiz As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColParti As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColRaf As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColBirim As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColTalep As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColAdi As DataGridCustomColumns.DataGridCustomTextBoxColumn
+        Dim grdColKodu As DataGridCustomColumns.DataGridCustomTextBoxColumn
 
         Try
-            clrKontrol = pclrAlternate
+            clrAlternate = pclrAlternate
 
             grdTableStyle.GridColumnStyles.Clear()
 
-            txtKontrolx = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontrolx
+            grdColBarkod = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColBarkod
                 .Owner = grdListe
                 .HeaderText = "Barkod"
                 .MappingName = "BARKOD"
                 ' A width of 0 keeps Barkod hidden while the column stays mapped.
                 .Width = 0
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontrolx)
+            grdTableStyle.GridColumnStyles.Add(grdColBarkod)
 
-            txtKontrol3 = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontrol3
+            grdColAdi = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColAdi
                 .Owner = grdListe
                 .HeaderText = "Adı"
                 .MappingName = "ADI"
                 .Width = 0
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontrol3)
+            grdTableStyle.GridColumnStyles.Add(grdColAdi)
 
-            txtKontrol4 = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontrol4
+            grdColKodu = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColKodu
                 .Owner = grdListe
                 .HeaderText = "Kodu"
                 .MappingName = "KODU"
                 .Width = CInt(grdListe.Width * 30 / 100)
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontrol4)
+            grdTableStyle.GridColumnStyles.Add(grdColKodu)
 
-            txtKontrolz = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontrolz
+            grdColParti = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColParti
                 .Owner = grdListe
                 .HeaderText = "Parti"
                 .MappingName = "PARTI"
                 .Width = CInt(grdListe.Width * 20 / 100)
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontrolz)
+            grdTableStyle.GridColumnStyles.Add(grdColParti)
 
-            txtKontrol2 = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontrol2
+            grdColTalep = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColTalep
                 .Owner = grdListe
                 .HeaderText = "Talep Edilen"
                 ' "Talep Edilen" shows the per-batch request PARTI_TALEP, not the line total
@@ -541,69 +541,69 @@ Partial Public Class frm_DepoSevkTlpTaslak
                 .Format = "#,##0.0000"
                 .Width = CInt(grdListe.Width * 25 / 100)
                 .Alignment = HorizontalAlignment.Right
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontrol2)
+            grdTableStyle.GridColumnStyles.Add(grdColTalep)
 
-            txtKontrol = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontrol
+            grdColMiktar = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColMiktar
                 .Owner = grdListe
                 .HeaderText = "Verilen"
                 .MappingName = "MIKTAR"
                 .Format = "#,##0.0000"
                 .Width = CInt(grdListe.Width * 25 / 100)
                 .Alignment = HorizontalAlignment.Right
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontrol)
+            grdTableStyle.GridColumnStyles.Add(grdColMiktar)
 
-            txtKontrol1 = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontrol1
+            grdColBirim = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColBirim
                 .Owner = grdListe
                 .HeaderText = "Br"
                 .MappingName = "BIRIM"
                 .Width = CInt(grdListe.Width * 5 / 100)
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontrol1)
+            grdTableStyle.GridColumnStyles.Add(grdColBirim)
 
-            txtKontroly = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-            With txtKontroly
+            grdColPartisiz = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+            With grdColPartisiz
                 .Owner = grdListe
                 .HeaderText = "Partisiz"
                 .MappingName = "PARTISIZ"
                 .Width = CInt(grdListe.Width * 20 / 100)
-                .AlternatingBackColor = clrKontrol
+                .AlternatingBackColor = clrAlternate
 
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(txtKontroly)
+            grdTableStyle.GridColumnStyles.Add(grdColPartisiz)
 
             If pblnRafTakibi Then
-                txtKontrol0 = New DataGridCustomColumns.DataGridCustomTextBoxColumn
-                With txtKontrol0
+                grdColRaf = New DataGridCustomColumns.DataGridCustomTextBoxColumn
+                With grdColRaf
                     .Owner = grdListe
                     .HeaderText = "Raf"
                     .MappingName = "RAF"
                     .Width = CInt(grdListe.Width * 10 / 100)
-                    .AlternatingBackColor = clrKontrol
+                    .AlternatingBackColor = clrAlternate
 
                     .ReadOnly = True
                 End With
-                grdTableStyle.GridColumnStyles.Add(txtKontrol0)
+                grdTableStyle.GridColumnStyles.Add(grdColRaf)
             End If
 
             ' This style applies only while the grid shows a table named GRUP.
             grdTableStyle.MappingName = "GRUP"
 
         Catch ex As Exception
-            MsgBox("Hata! Blok:GridKolonHazirla_Grup" + VbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
+            MsgBox("Hata! Blok:GridKolonHazirla_Grup" + vbCrLf + "Mesaj:" + ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
 
     End Sub

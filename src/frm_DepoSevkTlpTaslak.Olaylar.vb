@@ -29,10 +29,10 @@ Partial Public Class frm_DepoSevkTlpTaslak
         Cursor.Current = Cursors.WaitCursor
         Try
             Dim iRow As Integer
-            Dim dsRows As DataRow
+            Dim drListe As DataRow
             For iRow = 0 To dsListe.Tables.Item("value").Rows.Count - 1
                 'kalemler ekleniyor.
-                dsRows = dsListe.Tables.Item("value").Rows(iRow)
+                drListe = dsListe.Tables.Item("value").Rows(iRow)
                 Dim LineRows As DataRow
                 LineRows = dsJsonPost.Tables("stoknaklitaslak").NewRow
                 ' The header values are repeated on every line row. Date drops the time part.
@@ -42,21 +42,21 @@ Partial Public Class frm_DepoSevkTlpTaslak
                 LineRows("U_EBYS_CreateUserName") = pstrUserLongName
                 LineRows("FromWarehouse") = cmbKaynakDepo.SelectedValue
                 LineRows("ToWarehouse") = cmbHedefDepo.SelectedValue
-                LineRows("LineNum") = dsRows("SATIR")
-                LineRows("ItemCode") = dsRows("KODU")
+                LineRows("LineNum") = drListe("SATIR")
+                LineRows("ItemCode") = drListe("KODU")
                 LineRows("WarehouseCode") = 15
                 LineRows("FromWarehouseCode") = cmbKaynakDepo.SelectedValue
-                LineRows("BatchNumber") = dsRows("PARTI")
-                LineRows("Quantity") = dsRows("MIKTAR")
+                LineRows("BatchNumber") = drListe("PARTI")
+                LineRows("Quantity") = drListe("MIKTAR")
                 dsJsonPost.Tables("stoknaklitaslak").Rows.Add(LineRows)
-                dsRows = Nothing
+                drListe = Nothing
             Next
             '---Partiler Gruplandırılıyor--
             Dim strSelect, strGroupBy, strFilter As String
             strSelect = ""
             strGroupBy = ""
             strFilter = ""
-            Dim myDST As New DataSetHelper(dsJsonPost)
+            Dim objHelper As New DataSetHelper(dsJsonPost)
 
             ' Lines are summed per LineNum, ItemCode and both warehouse codes. Two scans of one
             ' line with 2 and 3 give one row of 5. BatchNumber is not in the grouping, so the
@@ -65,7 +65,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
             strGroupBy = "LineNum,ItemCode,FromWarehouseCode,WarehouseCode"
             ' Lines whose quantity was set to 0 in the list are left out here.
             strFilter = "Quantity<>0"
-            myDST.SelectGroupByInto("SATIR", dsJsonPost.Tables("stoknaklitaslak"), strSelect, strFilter, strGroupBy, False)
+            objHelper.SelectGroupByInto("SATIR", dsJsonPost.Tables("stoknaklitaslak"), strSelect, strFilter, strGroupBy, False)
 
             Dim sURI As String = pstrSLPath & "StockTransferDrafts(" & txtTalepNo.Text & ")"
             ' B1S-ReplaceCollectionsOnPatch makes the Service Layer replace the draft's line
@@ -202,20 +202,20 @@ Partial Public Class frm_DepoSevkTlpTaslak
             strText &= "<tr style='font-weight: bold'><td>NO</td><td style='padding-left: 5px;'>STOK KODU</td><td style='padding-left: 5px;'>STOK ADI</td><td style='padding-left: 5px;'>LOT</td><td style='padding-left: 5px;'>BIRIM</td><td style='text-align: right;padding-right: 5px;padding-left: 5px;'>MIKTAR</td></tr>"
             strText &= "<tr><td colspan='6'><hr/></td></tr>"
 
-            Dim dsRows As DataRow
+            Dim drListe As DataRow
             Dim i As Integer
             ' The columns here are read by their spaced names ("SATIR NO", "PARTI KODU"), not by
             ' the names the save uses.
             For i = 0 To dsListe.Tables.Item(0).Rows.Count - 1
-                dsRows = dsListe.Tables.Item(0).Rows(i)
-                strText += "<tr><td valign='top'>" & dsRows.Item("SATIR NO") & "</td>" & _
-                "<td valign='top' style='padding-left: 5px;'>" & dsRows.Item("STOK KODU") & "</td>" & _
-                "<td valign='top' style='padding-left: 5px;'>" & dsRows.Item("STOK ADI") & "</td>" & _
-                "<td valign='top' style='padding-left: 5px;'>" & dsRows.Item("PARTI KODU") & "</td>" & _
-                "<td valign='top' style='padding-left: 5px;'>" & dsRows.Item("BIRIM") & "</td>" & _
-                "<td valign='top' style='text-align: right;padding-right: 5px;'>" & Format(dsRows.Item("MIKTAR"), "N4") & "</td>" & _
+                drListe = dsListe.Tables.Item(0).Rows(i)
+                strText += "<tr><td valign='top'>" & drListe.Item("SATIR NO") & "</td>" & _
+                "<td valign='top' style='padding-left: 5px;'>" & drListe.Item("STOK KODU") & "</td>" & _
+                "<td valign='top' style='padding-left: 5px;'>" & drListe.Item("STOK ADI") & "</td>" & _
+                "<td valign='top' style='padding-left: 5px;'>" & drListe.Item("PARTI KODU") & "</td>" & _
+                "<td valign='top' style='padding-left: 5px;'>" & drListe.Item("BIRIM") & "</td>" & _
+                "<td valign='top' style='text-align: right;padding-right: 5px;'>" & Format(drListe.Item("MIKTAR"), "N4") & "</td>" & _
                 "</tr>"
-                dsRows = Nothing
+                drListe = Nothing
             Next
         Catch exp As Exception
             strText = ""

@@ -154,19 +154,15 @@ Partial Public Class frm_DepoSevkTlpTaslak
 
     Private Sub GridGrupGuncelle()
         Try
-            Dim str1 As String = ""
-            Dim str2 As String
-            Dim strg As String = ""
-            str2 = ""
-            Dim DS As New DataSetHelper(dsListe)
+            Dim objHelper As New DataSetHelper(dsListe)
 
             ' Lines with the same barcode, code, name, batch and PARTISIZ are merged into one grid
             ' row, with PARTI_TALEP and MIKTAR summed. For example, two lines of 5 and 3 for the
             ' same barcode and batch show as one row of 8.
-            str1 = "BARKOD,KODU,ADI,PARTI,PARTISIZ,SUM(PARTI_TALEP) PARTI_TALEP,SUM(MIKTAR) MIKTAR"
-            str2 = "BARKOD,KODU,ADI,PARTI,PARTISIZ"
+            Dim strSelect As String = "BARKOD,KODU,ADI,PARTI,PARTISIZ,SUM(PARTI_TALEP) PARTI_TALEP,SUM(MIKTAR) MIKTAR"
+            Dim strGroupBy As String = "BARKOD,KODU,ADI,PARTI,PARTISIZ"
 
-            DS.SelectGroupByInto("GRUP", dsListe.Tables("value"), str1, strg, str2, False)
+            objHelper.SelectGroupByInto("GRUP", dsListe.Tables("value"), strSelect, "", strGroupBy, False)
 
             Dim dView As DataView
             dView = dsListe.Tables("GRUP").DefaultView()

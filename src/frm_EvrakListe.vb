@@ -93,7 +93,7 @@ Public Class frm_EvrakListe
 
     Private Sub GridKolonHazirlaTeslimat()
         Try
-            Dim pclrAlternatingBackcolor As System.Drawing.Color = pclrAlternate
+            Dim clrAlternate As System.Drawing.Color = pclrAlternate
 
             grdTableStyle.GridColumnStyles.Clear()
 
@@ -105,23 +105,23 @@ Public Class frm_EvrakListe
                 ' Widths are percentages of the grid width. At 240 px, 20% gives 48. The delivery
                 ' columns add up to 125%, so the grid scrolls sideways.
                 .Width = Me.grdListe.Width * 20 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
 
             End With
             grdTableStyle.GridColumnStyles.Add(newEvrakNo)
 
-            Dim newT As New DataGridCustomTextBoxColumn
-            With newT
+            Dim newSiparisNo As New DataGridCustomTextBoxColumn
+            With newSiparisNo
                 .Owner = Me.grdListe
                 .HeaderText = "Sipariş No"
                 .MappingName = "SIPARIS_NO"
                 .Width = Me.grdListe.Width * 20 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
 
             End With
-            grdTableStyle.GridColumnStyles.Add(newT)
+            grdTableStyle.GridColumnStyles.Add(newSiparisNo)
 
             Dim newMusteri As New DataGridCustomTextBoxColumn
             With newMusteri
@@ -129,7 +129,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Müşteri"
                 .MappingName = "MUSTERI"
                 .Width = Me.grdListe.Width * 25 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newMusteri)
@@ -140,7 +140,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Teslim Tarihi"
                 .MappingName = "TESLIM_TARIHI"
                 .Width = Me.grdListe.Width * 30 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newTarih)
@@ -151,7 +151,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Temsilci"
                 .MappingName = "TEMSILCI"
                 .Width = Me.grdListe.Width * 30 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newTemsilci)
@@ -167,7 +167,7 @@ Public Class frm_EvrakListe
 
     Private Sub GridKolonHazirlaTalep()
         Try
-            Dim pclrAlternatingBackcolor As System.Drawing.Color = pclrAlternate
+            Dim clrAlternate As System.Drawing.Color = pclrAlternate
 
             grdTableStyle.GridColumnStyles.Clear()
             Dim newIdNo As New DataGridCustomTextBoxColumn
@@ -178,7 +178,7 @@ Public Class frm_EvrakListe
                 ' Zero width hides the column, but it still counts in the indexes Button_Sec
                 ' reads.
                 .Width = 0
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newIdNo)
@@ -192,7 +192,7 @@ Public Class frm_EvrakListe
                 ' For this layout the visible columns total 100%. "Stok Nakli" adds MIKTAR at 25%,
                 ' for 125%.
                 .Width = Me.grdListe.Width * 15 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newEvrakNo)
@@ -203,7 +203,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Tarih"
                 .MappingName = "TARIH"
                 .Width = Me.grdListe.Width * 20 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newOlusTarih)
@@ -215,7 +215,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Kaynak Depo No"
                 .MappingName = "KAYNAK_DEPO_NO"
                 .Width = 0
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newKaynakDepoNo)
@@ -226,7 +226,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Hedef Depo No"
                 .MappingName = "HEDEF_DEPO_NO"
                 .Width = 0
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newHedefDepoNo)
@@ -244,7 +244,7 @@ Public Class frm_EvrakListe
                     .Format = "#,##0.00"
                     .Width = Me.grdListe.Width * 25 / 100
                     .Alignment = HorizontalAlignment.Right
-                    .AlternatingBackColor = pclrAlternatingBackcolor
+                    .AlternatingBackColor = clrAlternate
                     .ReadOnly = True
                 End With
                 grdTableStyle.GridColumnStyles.Add(newMiktar)
@@ -256,7 +256,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Kaynak Depo"
                 .MappingName = "KAYNAK_DEPO_ADI"
                 .Width = Me.grdListe.Width * 20 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newKaynakDepoAdi)
@@ -267,7 +267,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Hedef Depo"
                 .MappingName = "HEDEF_DEPO_ADI"
                 .Width = Me.grdListe.Width * 20 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newHedefDepoAdi)
@@ -279,7 +279,7 @@ Public Class frm_EvrakListe
                 .HeaderText = "Oluşturan"
                 .MappingName = "OLUSTURAN_ADI"
                 .Width = Me.grdListe.Width * 25 / 100
-                .AlternatingBackColor = pclrAlternatingBackcolor
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
             grdTableStyle.GridColumnStyles.Add(newOlusAdi)
@@ -346,9 +346,9 @@ Public Class frm_EvrakListe
 
     Private Function EvrakListesi() As Boolean
 
-        Dim pstrID As String = ""
-        Dim pstrGetURL As String = ""
-        Dim pstrResult As String
+        Dim strFiltre As String = ""
+        Dim strURL As String = ""
+        Dim strSonuc As String
         Dim dvwListe As DataView
 
         ' Old rows and the binding are cleared so the grid does not show or redraw stale rows
@@ -358,33 +358,33 @@ Public Class frm_EvrakListe
 
         Select Case pstrEvrakTur
             Case "Teslimat"
-                ' pstrID is still empty here, so deliveries are fetched with no warehouse filter.
-                pstrGetURL = pstrSLGETViewPath & "EBYS_CAL_DEL_DRF_LIST" & pstrID
+                ' strFiltre is still empty here, so deliveries are fetched with no warehouse filter.
+                strURL = pstrSLGETViewPath & "EBYS_CAL_DEL_DRF_LIST" & strFiltre
             Case "Talep"
                 ' pstrParamCalistigiDepo is a comma-separated code list. For example, "01,03"
                 ' becomes (KAYNAK_DEPO_NO eq '01' or KAYNAK_DEPO_NO eq '03'). Quotes are doubled
                 ' before commas are replaced; the other order would double the quotes this step
                 ' inserts.
-                pstrID = "?$filter=(KAYNAK_DEPO_NO eq '" & pstrParamCalistigiDepo.Replace("'", "''").Replace(",", "' or KAYNAK_DEPO_NO eq '") & "')"
-                pstrGetURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_REQ_LIST" & pstrID
+                strFiltre = "?$filter=(KAYNAK_DEPO_NO eq '" & pstrParamCalistigiDepo.Replace("'", "''").Replace(",", "' or KAYNAK_DEPO_NO eq '") & "')"
+                strURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_REQ_LIST" & strFiltre
             Case "Stok Nakli"
-                pstrID = "?$filter=(HEDEF_DEPO_NO eq '" & pstrParamCalistigiDepo.Replace("'", "''").Replace(",", "' or HEDEF_DEPO_NO eq '") & "') and HEDEF_DEPO_NO ne '07'"
-                pstrGetURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_LIST" & pstrID
+                strFiltre = "?$filter=(HEDEF_DEPO_NO eq '" & pstrParamCalistigiDepo.Replace("'", "''").Replace(",", "' or HEDEF_DEPO_NO eq '") & "') and HEDEF_DEPO_NO ne '07'"
+                strURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_LIST" & strFiltre
             Case "Stok Nakli Taslak"
-                pstrID = "?$filter=(KAYNAK_DEPO_NO eq '" & pstrParamCalistigiDepo.Replace("'", "''").Replace(",", "' or KAYNAK_DEPO_NO eq '") & "') and HEDEF_DEPO_NO ne '07'"
-                pstrGetURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_DRF_LIST" & pstrID
+                strFiltre = "?$filter=(KAYNAK_DEPO_NO eq '" & pstrParamCalistigiDepo.Replace("'", "''").Replace(",", "' or KAYNAK_DEPO_NO eq '") & "') and HEDEF_DEPO_NO ne '07'"
+                strURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_DRF_LIST" & strFiltre
 
             Case "Stok Nakli Taslak 2"
                 ' This uses the same view as "Stok Nakli Taslak", which excludes '07'. This case
                 ' lists only '07' and has no working-warehouse filter.
-                pstrID = "?$filter=HEDEF_DEPO_NO eq '07'"
-                pstrGetURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_DRF_LIST" & pstrID
+                strFiltre = "?$filter=HEDEF_DEPO_NO eq '07'"
+                strURL = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_DRF_LIST" & strFiltre
         End Select
 
-        pstrResult = WebServisSAPIslem(pstrGetURL, "GET", dsListe, "", "", Nothing)
+        strSonuc = WebServisSAPIslem(strURL, "GET", dsListe, "", "", Nothing)
 
         ' Any result not starting with "OK" returns False, and Load then closes the form.
-        If pstrResult.StartsWith("OK") = True Then
+        If strSonuc.StartsWith("OK") = True Then
             If Not dsListe Is Nothing Then
                 dvwListe = dsListe.Tables("value").DefaultView
                 dvwListe.AllowDelete = False

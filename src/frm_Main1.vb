@@ -258,28 +258,28 @@ Public Class frm_Main1
         Dim loop1 As Boolean = True
         While loop1
             Dim returnvalue As DataSet
-            Dim lnk, lnk2 As Integer
+            Dim intSatir, intYukseklik As Integer
             Dim objParam(2) As Object
             Dim paramName As String
             paramName = "@UName|@Company|@Module"
             objParam(0) = pstrUserName
             objParam(1) = pstrIniFirma
             objParam(2) = "Terminal"
-            lnk = 0
+            intSatir = 0
             returnvalue = WebServisIslem(0, "sp_EB_Users_MenuSelect", paramName, objParam)
 
             If returnvalue IsNot Nothing Then
-                lnk2 = 0
+                intYukseklik = 0
                 ' Both start as unattached panels, so removing the placeholder before the first
                 ' root does nothing.
                 Dim pnlAltMenu, lnkRoot As New Panel
                 Dim mnuName, mnuText As String
-                For lnk = 0 To returnvalue.Tables(0).Rows.Count - 1
-                    mnuName = returnvalue.Tables(0).Rows(lnk).Item("Name")
-                    mnuText = returnvalue.Tables(0).Rows(lnk).Item("Name")
+                For intSatir = 0 To returnvalue.Tables(0).Rows.Count - 1
+                    mnuName = returnvalue.Tables(0).Rows(intSatir).Item("Name")
+                    mnuText = returnvalue.Tables(0).Rows(intSatir).Item("Name")
                     ' RowNumber 0 marks a root. Rows must arrive with each root before its
                     ' children.
-                    If returnvalue.Tables(0).Rows(lnk).Item("RowNumber") = 0 Then
+                    If returnvalue.Tables(0).Rows(intSatir).Item("RowNumber") = 0 Then
                         'Kök Menü
                         If pnlAltMenu.Controls.Count = 0 Then
                             ' A root that got no children is removed from the menu.
@@ -295,16 +295,16 @@ Public Class frm_Main1
                         pnlMenu.Controls.Add(lnkRoot)
 
                         pnlAltMenu = RootEkle(lnkRoot, mnuName, mnuText)
-                        lnk2 = 0
+                        intYukseklik = 0
                     Else
                         'Alt Menü
-                        lnk2 += btnCikis.Height
+                        intYukseklik += btnCikis.Height
                         ChildEkle(pnlAltMenu, mnuName, mnuText)
                     End If
 
                     ' The height is the header plus one row per child so far. Example: height 21
                     ' with 2 children gives 42+21=63.
-                    lnkRoot.Height = lnk2 + btnCikis.Height
+                    lnkRoot.Height = intYukseklik + btnCikis.Height
                 Next
                 ' The same empty-root check for the last root.
                 If pnlAltMenu.Controls.Count = 0 Then

@@ -167,13 +167,13 @@ Public Class frm_PartiListe
 
         ' Single quotes are doubled to escape them inside the OData string literal, so O'K becomes
         ' 'O''K'.
-        Dim pstrSLQuery As String = "?$filter=DEPO_NO eq '" & Replace(pstrDepoNo, "'", "''") & "' and KODU eq '" & Replace(pstrStok, "'", "''") & "'"
-        Dim pstrSLURL As String = pstrSLGETViewPath & "EBYS_CAL_DEL_DRF_BATCH_QTY_CTRL" & pstrSLQuery
+        Dim strFiltre As String = "?$filter=DEPO_NO eq '" & Replace(pstrDepoNo, "'", "''") & "' and KODU eq '" & Replace(pstrStok, "'", "''") & "'"
+        Dim strURL As String = pstrSLGETViewPath & "EBYS_CAL_DEL_DRF_BATCH_QTY_CTRL" & strFiltre
 
-        Dim pstrSonuc As String = mod_Genel.WebServisSAPIslem(pstrSLURL, "GET", dsListe, "", "", Nothing)
+        Dim strSonuc As String = mod_Genel.WebServisSAPIslem(strURL, "GET", dsListe, "", "", Nothing)
         ' Only a result starting with "OK" counts as success. Any other text leaves the grid
         ' unbound.
-        If pstrSonuc.StartsWith("OK") Then
+        If strSonuc.StartsWith("OK") Then
             If dsListe IsNot Nothing Then
                 Dim dt As Data.DataTable = dsListe.Tables("value")
                 Dim dv As Data.DataView = dt.DefaultView

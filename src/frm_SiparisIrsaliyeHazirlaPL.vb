@@ -531,7 +531,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         Dim strColumn As String = ""
                         Dim strFilter As String = ""
                         Dim strGroup As String = ""
-                        Dim ds As New DataSetHelper(dsListe)
+                        Dim objHelper As New DataSetHelper(dsListe)
 
                         ' Gives one row per draft line. Each batch row of a line repeats the
                         ' line's ordered amount, so MAX keeps it once while SUM adds up the picked
@@ -539,7 +539,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         strColumn = "SATIR,KODU,ADI,MAX(T_MIKTAR) T_MIKTAR,SUM(P_MIKTAR) P_MIKTAR"
                         strFilter = "KODU='" & mstrStokKodu & "'"
                         strGroup = "SATIR,KODU,ADI"
-                        ds.SelectGroupByInto("STOK", dsListe.Tables("value"), strColumn, strFilter, strGroup, False)
+                        objHelper.SelectGroupByInto("STOK", dsListe.Tables("value"), strColumn, strFilter, strGroup, False)
 
                         If Not mblnMiktarOtomatik Then
                             Dim dblMiktar As Double = CDbl(DegerGetirDouble(dsListe.Tables("STOK").Compute("SUM(T_MIKTAR)", "")))
@@ -590,14 +590,14 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                 Dim strColumn As String = ""
                 Dim strFilter As String = ""
                 Dim strGroup As String = ""
-                Dim ds As New DataSetHelper(dsListe)
+                Dim objHelper As New DataSetHelper(dsListe)
 
                 ' Grouping by line gives one row per line holding this batch. Removal and deletion
                 ' walk these rows.
                 strColumn = "SATIR,KODU,PARTI,SUM(P_MIKTAR) P_MIKTAR"
                 strFilter = "KODU='" & mstrStokKodu & "' AND PARTI='" & mstrPartiKodu & "'"
                 strGroup = "SATIR,KODU,PARTI"
-                ds.SelectGroupByInto("PARTI", dsListe.Tables("value"), strColumn, strFilter, strGroup, False)
+                objHelper.SelectGroupByInto("PARTI", dsListe.Tables("value"), strColumn, strFilter, strGroup, False)
 
                 ' The STOK table comes from BarkoddanStokGetir for the same scan.
                 If dsListe.Tables("STOK").Rows.Count > 0 Then
@@ -713,10 +713,10 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                                 Continue For
                             End If
 
-                            Dim drKontrol(2) As Object
-                            drKontrol(0) = dr.Item("SATIR")
-                            drKontrol(1) = dr.Item("KODU")
-                            drKontrol(2) = mstrPartiKodu
+                            Dim arrKey(2) As Object
+                            arrKey(0) = dr.Item("SATIR")
+                            arrKey(1) = dr.Item("KODU")
+                            arrKey(2) = mstrPartiKodu
 
                             If dblMiktar - dblEklenen > dr.Item("T_MIKTAR") - dr.Item("P_MIKTAR") Then
                                 dblEklenecek = dr.Item("T_MIKTAR") - dr.Item("P_MIKTAR")
@@ -729,12 +729,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                             ' unbatched row, is updated after the PATCH. Only when neither exists
                             ' is a new row prepared, and it is kept by line number until Sakla
                             ' succeeds.
-                            If Not dsListe.Tables("value").Rows.Contains(drKontrol) Then
+                            If Not dsListe.Tables("value").Rows.Contains(arrKey) Then
                                 'Eðer satýrý silinmiþ ise onu ekleme burda sadece stoða ait kayýtlar var.
-                                drKontrol(0) = dr.Item("SATIR")
-                                drKontrol(1) = dr.Item("KODU")
-                                drKontrol(2) = ""
-                                If Not dsListe.Tables("value").Rows.Contains(drKontrol) Then
+                                arrKey(0) = dr.Item("SATIR")
+                                arrKey(1) = dr.Item("KODU")
+                                arrKey(2) = ""
+                                If Not dsListe.Tables("value").Rows.Contains(arrKey) Then
                                     drList = dsListe.Tables("value").NewRow
                                     drList("SATIR") = dr.Item("SATIR") 'Satýr numarasýnda ilk satýrda yok ise yeni eklenir
                                     drList("KODU") = mstrStokKodu
@@ -781,21 +781,21 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                     For j As Integer = 0 To dsJson.Tables("teslimat").Rows.Count - 1
                         Dim dr As DataRow = dsJson.Tables("teslimat").Rows(j)
                         Try
-                            Dim drKontrol(2) As Object
-                            drKontrol(0) = dr.Item("LineNum")
-                            drKontrol(1) = dr.Item("ItemCode")
-                            drKontrol(2) = dr.Item("BatchNumber")
-                            If dsListe.Tables("value").Rows.Contains(drKontrol) Then
-                                drY = dsListe.Tables("value").Rows.Find(drKontrol)
+                            Dim arrKey(2) As Object
+                            arrKey(0) = dr.Item("LineNum")
+                            arrKey(1) = dr.Item("ItemCode")
+                            arrKey(2) = dr.Item("BatchNumber")
+                            If dsListe.Tables("value").Rows.Contains(arrKey) Then
+                                drY = dsListe.Tables("value").Rows.Find(arrKey)
                                 drY("P_MIKTAR") += dr("Quantity")
                                 drY("PARTI") = dr.Item("BatchNumber")
                             Else
                                 'Eðer satýrý silinmiþ ise onu ekleme burda sadece stoða ait kayýtlar var.
-                                drKontrol(2) = ""
+                                arrKey(2) = ""
                                 ' The line's unbatched row is taken over by the batch. Setting its
                                 ' PARTI changes its key to line, stock and batch.
-                                If dsListe.Tables("value").Rows.Contains(drKontrol) Then
-                                    drY = dsListe.Tables("value").Rows.Find(drKontrol)
+                                If dsListe.Tables("value").Rows.Contains(arrKey) Then
+                                    drY = dsListe.Tables("value").Rows.Find(arrKey)
                                     drY("P_MIKTAR") += dr("Quantity")
                                     drY("PARTI") = dr.Item("BatchNumber")
                                 Else
@@ -993,10 +993,10 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         Dim dr As DataRow = dsListe.Tables("PARTI").Rows(i)
                         If dr.Item("P_MIKTAR") = 0 Then Continue For
 
-                        Dim drKontrol(2) As Object
-                        drKontrol(0) = dr.Item("SATIR")
-                        drKontrol(1) = dr.Item("KODU")
-                        drKontrol(2) = mstrPartiKodu
+                        Dim arrKey(2) As Object
+                        arrKey(0) = dr.Item("SATIR")
+                        arrKey(1) = dr.Item("KODU")
+                        arrKey(2) = mstrPartiKodu
 
                         If dblMiktar - dblToplanan >= dr.Item("P_MIKTAR") Then
                             dblEklenen = dr.Item("P_MIKTAR")
@@ -1004,7 +1004,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                             dblEklenen = dblMiktar - dblToplanan
                         End If
                         ' Only lines that hold a row for this exact batch are sent.
-                        If dsListe.Tables("value").Rows.Contains(drKontrol) Then
+                        If dsListe.Tables("value").Rows.Contains(arrKey) Then
                             Dim dr2 As DataRow = dsJson.Tables("teslimat").NewRow
                             dr2("DocEntry") = CInt(txtTeslimatNo.Text)
                             dr2("LineNum") = dr.Item("SATIR")
@@ -1032,12 +1032,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             If Sakla() Then
                 For j As Integer = 0 To dsJson.Tables("teslimat").Rows.Count - 1
                     Dim dr As DataRow = dsJson.Tables("teslimat").Rows(j)
-                    Dim drKontrol(2) As Object
-                    drKontrol(0) = dr.Item("LineNum")
-                    drKontrol(1) = dr.Item("ItemCode")
-                    drKontrol(2) = dr.Item("BatchNumber")
-                    If dsListe.Tables("value").Rows.Contains(drKontrol) Then
-                        drList = dsListe.Tables("value").Rows.Find(drKontrol)
+                    Dim arrKey(2) As Object
+                    arrKey(0) = dr.Item("LineNum")
+                    arrKey(1) = dr.Item("ItemCode")
+                    arrKey(2) = dr.Item("BatchNumber")
+                    If dsListe.Tables("value").Rows.Contains(arrKey) Then
+                        drList = dsListe.Tables("value").Rows.Find(arrKey)
                         drList("P_MIKTAR") += dr("Quantity") 'Önemli
                     End If
                 Next
@@ -1073,12 +1073,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             dsJson.Tables("teslimat").Rows.Clear()
 
             'Span aldýðý için burda tekrar parti kontrolü yapýcak.
-            Dim ds As New DataSetHelper(dsListe)
+            Dim objHelper As New DataSetHelper(dsListe)
             Dim strColumns As String = "SATIR,KODU,PARTI,P_MIKTAR"
             Dim strFilter As String = "KODU='" & mstrStokKodu & "'"
             Dim strGroup As String = "SATIR,KODU,PARTI,P_MIKTAR"
 
-            ds.SelectGroupByInto("STOKSIL", dsListe.Tables("value"), strColumns, strFilter, strGroup, False)
+            objHelper.SelectGroupByInto("STOKSIL", dsListe.Tables("value"), strColumns, strFilter, strGroup, False)
             If dsListe.Tables("STOKSIL").Rows.Count > 0 Then
                 For i As Integer = 0 To dsListe.Tables("STOKSIL").Rows.Count - 1
                     Dim dr As DataRow = dsListe.Tables("STOKSIL").Rows(i)
@@ -1088,12 +1088,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         Continue For
                     End If
 
-                    Dim drKontrol(2) As Object
-                    drKontrol(0) = dr.Item("SATIR")
-                    drKontrol(1) = dr.Item("KODU")
-                    drKontrol(2) = dr.Item("PARTI")
+                    Dim arrKey(2) As Object
+                    arrKey(0) = dr.Item("SATIR")
+                    arrKey(1) = dr.Item("KODU")
+                    arrKey(2) = dr.Item("PARTI")
 
-                    If dsListe.Tables("value").Rows.Contains(drKontrol) Then
+                    If dsListe.Tables("value").Rows.Contains(arrKey) Then
                         Dim dr2 As DataRow = dsJson.Tables("teslimat").NewRow
                         dr2("DocEntry") = CInt(txtTeslimatNo.Text)
                         dr2("LineNum") = dr.Item("SATIR")
@@ -1112,12 +1112,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             If Sakla() Then
                 For j As Integer = 0 To dsJson.Tables("teslimat").Rows.Count - 1
                     Dim dr As DataRow = dsJson.Tables("teslimat").Rows(j)
-                    Dim drKontrol(2) As Object
-                    drKontrol(0) = dr.Item("LineNum")
-                    drKontrol(1) = dr.Item("ItemCode")
-                    drKontrol(2) = dr.Item("BatchNumber")
-                    If dsListe.Tables("value").Rows.Contains(drKontrol) Then
-                        drList = dsListe.Tables("value").Rows.Find(drKontrol)
+                    Dim arrKey(2) As Object
+                    arrKey(0) = dr.Item("LineNum")
+                    arrKey(1) = dr.Item("ItemCode")
+                    arrKey(2) = dr.Item("BatchNumber")
+                    If dsListe.Tables("value").Rows.Contains(arrKey) Then
+                        drList = dsListe.Tables("value").Rows.Find(arrKey)
                         drList("P_MIKTAR") = 0
                     End If
                 Next
@@ -1154,13 +1154,13 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         Continue For
                     End If
 
-                    Dim drKontrol(2) As Object
-                    drKontrol(0) = dr.Item("SATIR")
-                    drKontrol(1) = dr.Item("KODU")
+                    Dim arrKey(2) As Object
+                    arrKey(0) = dr.Item("SATIR")
+                    arrKey(1) = dr.Item("KODU")
                     ' The key uses the current batch, so only rows of that batch are matched.
-                    drKontrol(2) = mstrPartiKodu
+                    arrKey(2) = mstrPartiKodu
 
-                    If dsListe.Tables("value").Rows.Contains(drKontrol) Then
+                    If dsListe.Tables("value").Rows.Contains(arrKey) Then
                         Dim dr2 As DataRow = dsJson.Tables("teslimat").NewRow
                         dr2("DocEntry") = CInt(txtTeslimatNo.Text)
                         dr2("LineNum") = dr.Item("SATIR")
@@ -1179,12 +1179,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             If Sakla() Then
                 For j As Integer = 0 To dsJson.Tables("teslimat").Rows.Count - 1
                     Dim dr As DataRow = dsJson.Tables("teslimat").Rows(j)
-                    Dim drKontrol(2) As Object
-                    drKontrol(0) = dr.Item("LineNum")
-                    drKontrol(1) = dr.Item("ItemCode")
-                    drKontrol(2) = dr.Item("BatchNumber")
-                    If dsListe.Tables("value").Rows.Contains(drKontrol) Then
-                        drList = dsListe.Tables("value").Rows.Find(drKontrol)
+                    Dim arrKey(2) As Object
+                    arrKey(0) = dr.Item("LineNum")
+                    arrKey(1) = dr.Item("ItemCode")
+                    arrKey(2) = dr.Item("BatchNumber")
+                    If dsListe.Tables("value").Rows.Contains(arrKey) Then
+                        drList = dsListe.Tables("value").Rows.Find(arrKey)
                         drList("P_MIKTAR") = 0
                     End If
                 Next
@@ -1330,14 +1330,14 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
         Dim drY As DataRow
 
         'Seçili satýr deðiþtiðinde stokadý görünsün firmalar için isteniyor.
-        Dim drKontrol(2) As Object
+        Dim arrKey(2) As Object
         ' These indexes follow the column order in GridKolonHazirla: 4 is SATIR, 0 is KODU and 2
         ' is PARTI.
-        drKontrol(0) = grdListe(grdListe.CurrentCell.RowNumber, 4)
-        drKontrol(1) = grdListe(grdListe.CurrentCell.RowNumber, 0)
-        drKontrol(2) = grdListe(grdListe.CurrentCell.RowNumber, 2)
+        arrKey(0) = grdListe(grdListe.CurrentCell.RowNumber, 4)
+        arrKey(1) = grdListe(grdListe.CurrentCell.RowNumber, 0)
+        arrKey(2) = grdListe(grdListe.CurrentCell.RowNumber, 2)
         ' Tables(0) is the "value" table. When no row is found, the name label is blanked.
-        drY = dsListe.Tables(0).Rows.Find(drKontrol)
+        drY = dsListe.Tables(0).Rows.Find(arrKey)
 
         'En baþta label kapalý gelir iþlem sýrasýnda açýlmazsa eðer için açýyoruz.
         If Not lblStokAdi.Visible Then lblStokAdi.Visible = True

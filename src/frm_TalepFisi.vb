@@ -56,7 +56,7 @@ Public Class frm_TalepFisi
     ''' and BarkodTemizle read dsListe.Tables(0) and clear dsBirim. If the first warehouse combo
     ''' cannot be filled, the form closes before anything else is set up.
     ''' </summary>
-    Private Sub frm_DepoSevk_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_TalepFisi_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' KULLANICI PARAMETRE AL
         KullaniciParametreAl()
         ' GRID KOLON HAZIRLA
@@ -365,8 +365,8 @@ hata:
 
             Dim dgTextCol As DataGridCustomTextBoxColumn
 
-            Dim strRenk As System.Drawing.Color
-            strRenk = pclrAlternate
+            Dim clrAlternate As System.Drawing.Color
+            clrAlternate = pclrAlternate
 
             With grdTableStyle
                 .GridColumnStyles.Clear()
@@ -378,7 +378,7 @@ hata:
                     ' Width 0 hides SATIR_NO, but it stays as grid column 0. btnSatirSil reads it
                     ' by that index.
                     .Width = 0
-                    .AlternatingBackColor = strRenk
+                    .AlternatingBackColor = clrAlternate
                     .ReadOnly = True
                 End With
                 .GridColumnStyles.Add(dgTextCol)
@@ -389,7 +389,7 @@ hata:
                     .MappingName = "BARKOD"
                     ' BARKOD is hidden the same way and stays as column 1.
                     .Width = 0
-                    .AlternatingBackColor = strRenk
+                    .AlternatingBackColor = clrAlternate
                     .ReadOnly = True
                 End With
                 .GridColumnStyles.Add(dgTextCol)
@@ -401,7 +401,7 @@ hata:
                     ' The visible columns take 30, 20, 15 and 25 percent of the grid width. On a
                     ' 240 px grid that is 72, 48, 36 and 60 px, 216 px in total.
                     .Width = grdListe.Width * 30 / 100
-                    .AlternatingBackColor = strRenk
+                    .AlternatingBackColor = clrAlternate
                     .ReadOnly = True
                 End With
                 .GridColumnStyles.Add(dgTextCol)
@@ -411,7 +411,7 @@ hata:
                     .HeaderText = "Adı"
                     .MappingName = "ADI"
                     .Width = grdListe.Width * 20 / 100
-                    .AlternatingBackColor = strRenk
+                    .AlternatingBackColor = clrAlternate
                     .ReadOnly = True
                 End With
                 .GridColumnStyles.Add(dgTextCol)
@@ -421,7 +421,7 @@ hata:
                     .HeaderText = "Br."
                     .MappingName = "BIRIM"
                     .Width = grdListe.Width * 15 / 100
-                    .AlternatingBackColor = strRenk
+                    .AlternatingBackColor = clrAlternate
                     .ReadOnly = True
                 End With
                 .GridColumnStyles.Add(dgTextCol)
@@ -433,7 +433,7 @@ hata:
                     .Format = "#,##0.00"
                     .Width = grdListe.Width * 25 / 100
                     .Alignment = HorizontalAlignment.Right
-                    .AlternatingBackColor = strRenk
+                    .AlternatingBackColor = clrAlternate
                     .ReadOnly = True
                 End With
                 .GridColumnStyles.Add(dgTextCol)

@@ -11,7 +11,7 @@ Public Class frm_TalepFisiGiris
         If e.KeyCode = Keys.F3 Then Me.Close()
     End Sub
 
-    Private Sub frm_DepoSevkKontrolGiris_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_TalepFisiGiris_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '================================================================================
         '[Dataset tabloyu hazırla]
         '================================================================================

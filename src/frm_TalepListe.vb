@@ -66,43 +66,43 @@ Public Class frm_TalepListe
     Private Sub GridKolonHazirla()
         Try
             'Grid görünümünü hazırlıyoruz.
-            Dim pclrAlternateRenk As Color = pclrAlternate
+            Dim clrAlternate As Color = pclrAlternate
 
             grdTableStyle.GridColumnStyles.Clear()
 
-            Dim pgrdtxtEvrakNo As New DataGridCustomTextBoxColumn
-            With pgrdtxtEvrakNo
+            Dim grdColEvrakNo As New DataGridCustomTextBoxColumn
+            With grdColEvrakNo
                 .Owner = grdListe
                 .HeaderText = "Evrak No"
                 .MappingName = "EVRAK_NO"
                 ' Widths are shares of the grid width; at 240 px this gives 84, 48 and 48.
                 .Width = CType(grdListe.Width * 35 / 100, Integer)
-                .AlternatingBackColor = pclrAlternateRenk
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(pgrdtxtEvrakNo)
+            grdTableStyle.GridColumnStyles.Add(grdColEvrakNo)
 
-            Dim pgrdtxtKaynak As New DataGridCustomTextBoxColumn
-            With pgrdtxtKaynak
+            Dim grdColKaynak As New DataGridCustomTextBoxColumn
+            With grdColKaynak
                 .Owner = grdListe
                 .HeaderText = "Kaynak Depo"
                 .MappingName = "KAYNAK_DEPO"
                 .Width = CType(grdListe.Width * 20 / 100, Integer)
-                .AlternatingBackColor = pclrAlternateRenk
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(pgrdtxtKaynak)
+            grdTableStyle.GridColumnStyles.Add(grdColKaynak)
 
-            Dim pgrdtxtHedef As New DataGridCustomTextBoxColumn
-            With pgrdtxtHedef
+            Dim grdColHedef As New DataGridCustomTextBoxColumn
+            With grdColHedef
                 .Owner = grdListe
                 .HeaderText = "Hedef Depo"
                 .MappingName = "HEDEF_DEPO"
                 .Width = CType(grdListe.Width * 20 / 100, Integer)
-                .AlternatingBackColor = pclrAlternateRenk
+                .AlternatingBackColor = clrAlternate
                 .ReadOnly = True
             End With
-            grdTableStyle.GridColumnStyles.Add(pgrdtxtHedef)
+            grdTableStyle.GridColumnStyles.Add(grdColHedef)
 
             ' Must match the table name set in DatasetTabloHazirla and read in
             ' StokNakliTalepListesi, or the grid falls back to its default columns.
@@ -118,19 +118,19 @@ Public Class frm_TalepListe
         grdListe.DataSource = Nothing
 
         ' Doubling single quotes keeps a name with an apostrophe inside the OData string literal.
-        Dim pstrFilter As String = "?$filter=OLUSTURAN eq '" & Replace(pstrUserLongName, "'", "''") & "'"
-        Dim pstrSAPPath As String = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_REQ_LIST" & pstrFilter
+        Dim strFiltre As String = "?$filter=OLUSTURAN eq '" & Replace(pstrUserLongName, "'", "''") & "'"
+        Dim strURL As String = pstrSLGETViewPath & "EBYS_CAL_STK_TRF_REQ_LIST" & strFiltre
 
-        Dim pstrErrMsg As String = WebServisSAPIslem(pstrSAPPath, "GET", dsListe, "", "", Nothing)
+        Dim strSonuc As String = WebServisSAPIslem(strURL, "GET", dsListe, "", "", Nothing)
         ' Only a reply starting with "OK" counts as success; any other text means no list, and
         ' Load closes the form.
-        If pstrErrMsg.StartsWith("OK") Then
+        If strSonuc.StartsWith("OK") Then
             If Not dsListe Is Nothing Then
                 If dsListe.Tables.Count > 0 Then
-                    Dim pdvList As DataView = dsListe.Tables("value").DefaultView
+                    Dim dvListe As DataView = dsListe.Tables("value").DefaultView
                     ' Rows come from the service, so the grid must not delete them.
-                    pdvList.AllowDelete = False
-                    grdListe.DataSource = pdvList
+                    dvListe.AllowDelete = False
+                    grdListe.DataSource = dvListe
                     ' The index is -1 when the list is empty, so only a real row is selected.
                     If grdListe.CurrentRowIndex >= 0 Then
                         grdListe.Select(grdListe.CurrentRowIndex)
@@ -163,7 +163,7 @@ Public Class frm_TalepListe
     End Sub
 
     Private Sub grdListe_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdListe.DoubleClick
-        Call button_Sec()
+        Call Button_Sec()
     End Sub
 
     Private Sub Button_Sec()
@@ -187,7 +187,7 @@ Public Class frm_TalepListe
 
     Private Sub grdListe_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdListe.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Call button_Sec()
+            Call Button_Sec()
         End If
     End Sub
 End Class

@@ -965,9 +965,9 @@ Module mod_Genel
     Public Function CihazBilgileriAl() As Boolean
         Try
             pstrDeviceName = System.Net.Dns.GetHostName()
-            Dim strIps As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName())
-            Dim strIp() As System.Net.IPAddress = strIps.AddressList
-            pstrIP = strIp(0).ToString
+            Dim objHostEntry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName())
+            Dim arrIp() As System.Net.IPAddress = objHostEntry.AddressList
+            pstrIP = arrIp(0).ToString
             Dim oNetworkInterface As OpenNETCF.Net.NetworkInformation.INetworkInterface
             For Each oNetworkInterface In OpenNETCF.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
                 If oNetworkInterface.CurrentIpAddress.ToString.StartsWith("10.0") Then
@@ -1756,8 +1756,8 @@ Module mod_Genel
                     Using daax As System.Data.SqlServerCe.SqlCeDataAdapter = New System.Data.SqlServerCe.SqlCeDataAdapter(cmdx)
                         daax.Fill(dsx)
                         If dsx.Tables(0).Rows(0)(0) > 0 Then
-                            Dim dblErrorStokTablo As Integer = 61948 'min 61948
-                            If dsx.Tables(0).Rows(0)(0) < dblErrorStokTablo Then
+                            Dim intMinStokSayisi As Integer = 61948 'min 61948
+                            If dsx.Tables(0).Rows(0)(0) < intMinStokSayisi Then
                                 Return False
                             Else
                                 Return True
@@ -1787,8 +1787,8 @@ Module mod_Genel
                 Using daax As System.Data.SqlServerCe.SqlCeDataAdapter = New System.Data.SqlServerCe.SqlCeDataAdapter(cmdx)
                     daax.Fill(dsx)
                     If dsx.Tables(0).Rows(0)(0) > 0 Then
-                        Dim dblErrorLotTablo As Integer = 43662
-                        If dsx.Tables(0).Rows(0)(0) < dblErrorLotTablo Then
+                        Dim intMinLotSayisi As Integer = 43662
+                        If dsx.Tables(0).Rows(0)(0) < intMinLotSayisi Then
                             Return False
                         Else
                             Return True
