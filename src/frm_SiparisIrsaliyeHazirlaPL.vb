@@ -6,18 +6,18 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
         FarkTamamlandi = 3
     End Enum
     Private mblnMiktarOtomatik As Boolean = False
-    Private dsBirim As New DataSet 'Biriminin seçileceði ComboBox için
-    Private dsBaslik As New DataSet 'Baþlýk bilgilerinin olduðu dataset
+    Private dsBirim As New DataSet 'Biriminin seçileceği ComboBox için
+    Private dsBaslik As New DataSet 'Başlık bilgilerinin olduğu dataset
     Private dsMiktar As New DataSet 'Miktar kontrolü dataset
-    Private dsListe As New DataSet 'Listeye eklenen stoklar ve kalan miktarlarýn olduðu dataset
-    Private dsBarkod As New DataSet 'Barkoddan sorgulanan listenin olduðu dataset
-    Private dsJson As New DataSet 'Json formatýnda saklanacak bilgilerin olduðu dataset
+    Private dsListe As New DataSet 'Listeye eklenen stoklar ve kalan miktarların olduğu dataset
+    Private dsBarkod As New DataSet 'Barkoddan sorgulanan listenin olduğu dataset
+    Private dsJson As New DataSet 'Json formatında saklanacak bilgilerin olduğu dataset
     Private dsDepo As New DataSet
     Private dsFark As DataSet 'fark raporu için
 
     Private blnIrsHazir As Boolean = False
     Private blnIrsTarihGuncelle As Boolean = True
-    'Barkoddan okunmasý durumunda bilgileri tutacak alanlar
+    'Barkoddan okunması durumunda bilgileri tutacak alanlar
     Private mintBirimPntr As Integer = 0
     ''' <summary>
     ''' First 13 characters of the last scan.
@@ -34,7 +34,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     Private mstrPartiKodu As String = ""
     Private mstrRaf As String = ""
     Private mblnStokPartiLotTakip As Boolean = False
-    Private drList As DataRow 'Eklerken veya çýkarken son deðer alma için global olmalý
+    Private drList As DataRow 'Eklerken veya çıkarken son değer alma için global olmalı
     Private dsStokHar As DataSet
     Private dsTarih As DataSet
     Private blnIlkKontrol As Boolean = False
@@ -66,7 +66,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
         GenelParametreler()
 
-        'Genel kullanýlacak datasetlerin hazýrlandýðý yer
+        'Genel kullanılacak datasetlerin hazırlandığı yer
         DatasetTabloHazirlaJson()
         DatasetTabloHazirlaBirim(dsBirim, cmbBirim)
         DatasetTabloHazirlaBarkod(dsBarkod)
@@ -99,7 +99,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     ''' pblnGuncelle is set.
     ''' </summary>
     Private Sub Temizle()
-        'Formdaki tüm alanlarý eski haline getirecek
+        'Formdaki tüm alanları eski haline getirecek
         If Not VersiyonKontrol() Then
             Exit Sub
         ElseIf pblnGuncelle Then
@@ -191,12 +191,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             dsJson = New DataSet
             dsJson.Tables.Add("teslimat")
             With dsJson.Tables("teslimat")
-                .Columns.Add("DocEntry", Type.GetType("System.Int32")).DefaultValue = 0 'Evrak numarasý
-                .Columns.Add("LineNum", Type.GetType("System.Int32")).DefaultValue = 0 'Satýr
+                .Columns.Add("DocEntry", Type.GetType("System.Int32")).DefaultValue = 0 'Evrak numarası
+                .Columns.Add("LineNum", Type.GetType("System.Int32")).DefaultValue = 0 'Satır
                 .Columns.Add("ItemCode", Type.GetType("System.String")).DefaultValue = "" 'Stok kodu
                 .Columns.Add("BatchNumber", Type.GetType("System.String")).DefaultValue = "" 'Parti
                 .Columns.Add("Quantity", Type.GetType("System.Double")).DefaultValue = 0 'Miktar
-                .Columns.Add("BaseLineNumber", Type.GetType("System.Int32")).DefaultValue = 0 'Sipariþ verilen'de bir numara
+                .Columns.Add("BaseLineNumber", Type.GetType("System.Int32")).DefaultValue = 0 'Sipariş verilen'de bir numara
                 .Columns.Add("U_EBYS_CreateUserCode", Type.GetType("System.String")).DefaultValue = ""
                 .Columns.Add("U_EBYS_CreateUserName", Type.GetType("System.String")).DefaultValue = ""
             End With
@@ -206,8 +206,8 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     End Sub
 
     Private Sub DatasetTabloHazirlaMiktar()
-        'Veriler Düþürülmesi istenen stok'a ait depo miktarýný kontrol için tutulan dataset
-        'yapýsýdýr. Barkod vs okutulan her stok için kullanýcak.
+        'Veriler Düşürülmesi istenen stok'a ait depo miktarını kontrol için tutulan dataset
+        'yapısıdır. Barkod vs okutulan her stok için kullanıcak.
         Try
             dsMiktar = New DataSet
             dsMiktar.Tables.Add("value")
@@ -224,16 +224,16 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
     Private Sub DatasetTabloHazirlaBaslik()
         Try
-            'Baþlýk bilgilerinin tutulacaðý dataset hazýrlanýyor.
+            'Başlık bilgilerinin tutulacağı dataset hazırlanıyor.
             dsBaslik = New DataSet
             dsBaslik.Tables.Add("value")
 
             With dsBaslik.Tables("value")
-                .Columns.Add("EVRAK_NO", Type.GetType("System.Int32")).DefaultValue = 0 'Evrak numarasý
-                .Columns.Add("SIPARIS_NO", Type.GetType("System.String")).DefaultValue = "" 'Sipariþ no
-                .Columns.Add("TESLIM_TARIHI", Type.GetType("System.DateTime")).DefaultValue = Now.Date 'Irsaliyenin hazýr olma tarihi
-                .Columns.Add("MUSTERI", Type.GetType("System.String")).DefaultValue = "" 'Müþteri
-                .Columns.Add("TEMSILCI", Type.GetType("System.String")).DefaultValue = 0.0 'Sipariþi oluþturan kullanýcýnýn no'su
+                .Columns.Add("EVRAK_NO", Type.GetType("System.Int32")).DefaultValue = 0 'Evrak numarası
+                .Columns.Add("SIPARIS_NO", Type.GetType("System.String")).DefaultValue = "" 'Sipariş no
+                .Columns.Add("TESLIM_TARIHI", Type.GetType("System.DateTime")).DefaultValue = Now.Date 'Irsaliyenin hazır olma tarihi
+                .Columns.Add("MUSTERI", Type.GetType("System.String")).DefaultValue = "" 'Müşteri
+                .Columns.Add("TEMSILCI", Type.GetType("System.String")).DefaultValue = 0.0 'Siparişi oluşturan kullanıcının no'su
                 .Columns.Add("DEPO_NO", Type.GetType("System.String")).DefaultValue = ""
             End With
         Catch ex As Exception
@@ -242,7 +242,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     End Sub
 
     Private Sub DatasetTabloHazirlaDetay()
-        'Ürünler tutulmaktadýr.
+        'Ürünler tutulmaktadır.
         Try
             dsListe = New DataSet
             dsListe.Tables.Add("value")
@@ -281,7 +281,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     ''' stay readable without being shown.
     ''' </summary>
     Private Sub GridKolonHazirla()
-        'Datagridview kolonlarýnýn oluþturulduðu yer
+        'Datagridview kolonlarının oluşturulduğu yer
         Try
             Dim clrAlternate As Color = pclrAlternate
 
@@ -377,8 +377,8 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     End Sub
 
     Private Sub txtBarkod_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBarkod.GotFocus
-        'Miktar otomatik ise stokAdý kapatýlýr. Tamam denilince auto selectten sonra birþey yapmayacaðý
-        'için burda kapatýyoruz.
+        'Miktar otomatik ise stokAdı kapatılır. Tamam denilince auto selectten sonra birşey yapmayacağı
+        'için burda kapatıyoruz.
         If mblnMiktarOtomatik And lblStokAdi.Visible Then lblStokAdi.Visible = False
         If grdListe.CurrentRowIndex > -1 Then grdListe.UnSelect(grdListe.CurrentRowIndex)
     End Sub
@@ -393,7 +393,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     ''' example, 16 characters give a 13-character barcode and a 3-character batch.
     ''' </summary>
     Private Sub BarkodOkundu()
-        'Burdaki iþlemimiz okutulan barkoda göre stok kodu ve parti kodunu belirlemektir.
+        'Burdaki işlemimiz okutulan barkoda göre stok kodu ve parti kodunu belirlemektir.
         BarkodTemizle1()
 
         'Barkodun ilk 13 karakteri stok kodu ise parti kayitlidir.
@@ -405,7 +405,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             Exit Sub
         End If
 
-        'Partili kayýtlarda 14. karakterden baþlar.
+        'Partili kayıtlarda 14. karakterden başlar.
         If txtBarkod.TextLength > 13 Then
             mstrPartiKodu = txtBarkod.Text.Substring(13)
         Else
@@ -416,7 +416,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             End If
         End If
 
-        'Daha önce okutulan parti kodlarý ayný barkoda geldiðinde kayýp oluyordu.
+        'Daha önce okutulan parti kodları aynı barkoda geldiğinde kayıp oluyordu.
         txtBarkod.Text = mstrStokBarkodu
 
         If BarkoddanStokGetir() Then
@@ -509,7 +509,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         ' Any value other than "Y" means no batch tracking.
                         mblnStokPartiLotTakip = (drBarkod("PARTI_TAKIP") = "Y")
 
-                        'Pointer deðerine göre sonradan güncellenen BIRIM_3'ü 2 için 3'de olsa okuyabilmek için yapýyoruz.
+                        'Pointer değerine göre sonradan güncellenen BIRIM_3'ü 2 için 3'de olsa okuyabilmek için yapıyoruz.
                         For i As Integer = 1 To 3
                             ' Units with a blank name are left out, so unit 3 can be offered
                             ' without unit 2. Unit 1 always gets factor 1.
@@ -611,7 +611,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                     btnCikar.Enabled = dblPMiktar > 0
                     btnStokSil.Enabled = True
                 Else
-                    'Silme iþleminde ilk parti kalktýktan sonra list'e tekrar eklenmiyordu.
+                    'Silme işleminde ilk parti kalktıktan sonra list'e tekrar eklenmiyordu.
                     MsgBox("Stok listede yok!")
                     BarkodTemizle()
                     Return False
@@ -634,7 +634,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     ''' </summary>
     Private Sub ListeyeEkle()
         Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
-        'mblnMiktarOtomatik deðiþkenine göre iþlem yapýlacak.
+        'mblnMiktarOtomatik değişkenine göre işlem yapılacak.
 
         Dim drY As DataRow
         Try
@@ -693,7 +693,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                 Dim intSTokKolon As Integer = -1
                 Dim dicYeniSatir As New Dictionary(Of Integer, DataRow)
                 If dsListe.Tables("STOK").Rows.Count > 0 Then
-                    'Miktarý listede eklenmiþ miktardan kontrol et.
+                    'Miktarı listede eklenmiş miktardan kontrol et.
                     Dim dblMiktar2 As Double = CDbl(DegerGetirDouble(dsListe.Tables("STOK").Compute("SUM(T_MIKTAR)", "")))
                     Dim dblPMiktar As Double = CDbl(DegerGetirDouble(dsListe.Tables("STOK").Compute("SUM(P_MIKTAR)", "")))
                     Dim dblKalan As Double = dblMiktar2 - dblPMiktar
@@ -708,7 +708,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                         ' gets 3.
                         For i As Integer = 0 To dsListe.Tables("STOK").Rows.Count - 1
                             Dim dr As DataRow = dsListe.Tables("STOK").Rows(i)
-                            'Eðer asýl miktar ve girilen miktar eþit ise atla.
+                            'Eğer asıl miktar ve girilen miktar eşit ise atla.
                             If dr.Item("T_MIKTAR") - dr.Item("P_MIKTAR") = 0 Then
                                 Continue For
                             End If
@@ -730,13 +730,13 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                             ' is a new row prepared, and it is kept by line number until Sakla
                             ' succeeds.
                             If Not dsListe.Tables("value").Rows.Contains(arrKey) Then
-                                'Eðer satýrý silinmiþ ise onu ekleme burda sadece stoða ait kayýtlar var.
+                                'Eğer satırı silinmiş ise onu ekleme burda sadece stoğa ait kayıtlar var.
                                 arrKey(0) = dr.Item("SATIR")
                                 arrKey(1) = dr.Item("KODU")
                                 arrKey(2) = ""
                                 If Not dsListe.Tables("value").Rows.Contains(arrKey) Then
                                     drList = dsListe.Tables("value").NewRow
-                                    drList("SATIR") = dr.Item("SATIR") 'Satýr numarasýnda ilk satýrda yok ise yeni eklenir
+                                    drList("SATIR") = dr.Item("SATIR") 'Satır numarasında ilk satırda yok ise yeni eklenir
                                     drList("KODU") = mstrStokKodu
                                     drList("ADI") = mstrStokAdi
                                     drList("T_MIKTAR") = dr.Item("T_MIKTAR")
@@ -758,8 +758,8 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                             dr2("U_EBYS_CreateUserCode") = pstrUserName
                             dr2("U_EBYS_CreateUserName") = pstrUserLongName
                             dsJson.Tables("teslimat").Rows.Add(dr2)
-                            'Ýþlem miktarý toplam miktar ile eþitse tamamýný göndericez iþlem baþarýlý. 
-                            'Üzerine ekleme!! yapýyorsanda toplamý dondur. Çünkü onlarý geri alýcaz.
+                            'İşlem miktarı toplam miktar ile eşitse tamamını göndericez işlem başarılı. 
+                            'Üzerine ekleme!! yapıyorsanda toplamı dondur. Çünkü onları geri alıcaz.
                             dblEklenen += dblEklenecek
                             ' Stops once the whole request is placed, so later lines are left
                             ' untouched.
@@ -790,7 +790,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                                 drY("P_MIKTAR") += dr("Quantity")
                                 drY("PARTI") = dr.Item("BatchNumber")
                             Else
-                                'Eðer satýrý silinmiþ ise onu ekleme burda sadece stoða ait kayýtlar var.
+                                'Eğer satırı silinmiş ise onu ekleme burda sadece stoğa ait kayıtlar var.
                                 arrKey(2) = ""
                                 ' The line's unbatched row is taken over by the batch. Setting its
                                 ' PARTI changes its key to line, stock and batch.
@@ -939,7 +939,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     ''' </summary>
     Private Sub ListedenCikar()
         Try
-            'dblKontrolMiktar her zaman bir olacaktýr. eðer ki barkod deðilde listede seçilen satýr ise ve çýkarýlmayacaksa.
+            'dblKontrolMiktar her zaman bir olacaktır. eğer ki barkod değilde listede seçilen satır ise ve çıkarılmayacaksa.
 
             If mstrStokKodu = "" Then
                 Exit Try
@@ -968,7 +968,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                 BarkodTemizle()
                 Exit Sub
             End If
-            'Sýfýr miktar kalmasý durumunda
+            'Sıfır miktar kalması durumunda
 
             If dblKontrolMiktar = 0 Then
                 If Not chkMiktar.Checked Then
@@ -978,9 +978,9 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                 BarkodTemizle()
                 Exit Sub
             End If
-            'Satýr silindiðinde kaydý bulamýyordu.
+            'Satır silindiğinde kaydı bulamıyordu.
             dsJson.Tables("teslimat").Rows.Clear()
-            'Span aldýðý için burda tekrar parti kontrolü yapýcak.
+            'Span aldığı için burda tekrar parti kontrolü yapıcak.
             If dsListe.Tables("PARTI").Rows.Count > 0 Then
                 Dim dblTopMiktar As Double = CDbl(DegerGetirDouble(dsListe.Tables("PARTI").Compute("SUM(P_MIKTAR)", "")))
                 ' No more than the batch's total picked amount can be taken off.
@@ -1072,7 +1072,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
         If MsgBox(mstrStokKodu & " kodlu stoğun " & mstrPartiKodu & " partisini silmek istediğinize emin misiniz?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "STOK PARTİ SİL") = MsgBoxResult.Yes Then
             dsJson.Tables("teslimat").Rows.Clear()
 
-            'Span aldýðý için burda tekrar parti kontrolü yapýcak.
+            'Span aldığı için burda tekrar parti kontrolü yapıcak.
             Dim objHelper As New DataSetHelper(dsListe)
             Dim strColumns As String = "SATIR,KODU,PARTI,P_MIKTAR"
             Dim strFilter As String = "KODU='" & mstrStokKodu & "'"
@@ -1083,7 +1083,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                 For i As Integer = 0 To dsListe.Tables("STOKSIL").Rows.Count - 1
                     Dim dr As DataRow = dsListe.Tables("STOKSIL").Rows(i)
 
-                    'Eðer satýr partisiz ise atla
+                    'Eğer satır partisiz ise atla
                     If dr.Item("P_MIKTAR") = 0 Then
                         Continue For
                     End If
@@ -1133,7 +1133,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     ''' Afterwards those rows are set to zero locally but stay in dsListe.
     ''' </summary>
     Private Sub Button_Sil()
-        'Satýr silindiðinde kaydý bulamýyordu.
+        'Satır silindiğinde kaydı bulamıyordu.
         If Not btnSil.Enabled Then Exit Sub
 
         If dtpTeslimTarihi.Value.Date < pdGnParTarihLimit Then
@@ -1144,12 +1144,12 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
         If MsgBox(mstrStokKodu & " kodlu stoğun " & mstrPartiKodu & " partisini silmek istediğinize emin misiniz?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "STOK PARTİ SİL") = MsgBoxResult.Yes Then
             dsJson.Tables("teslimat").Rows.Clear()
 
-            'Span aldýðý için burda tekrar parti kontrolü yapýcak.
+            'Span aldığı için burda tekrar parti kontrolü yapıcak.
             If dsListe.Tables("PARTI").Rows.Count > 0 Then
                 For i As Integer = 0 To dsListe.Tables("PARTI").Rows.Count - 1
                     Dim dr As DataRow = dsListe.Tables("PARTI").Rows(i)
 
-                    'Eðer satýr partisiz ise atla
+                    'Eğer satır partisiz ise atla
                     If dr.Item("P_MIKTAR") = 0 Then
                         Continue For
                     End If
@@ -1208,7 +1208,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
             mstrPartiKodu = txtParti.Text.Trim
         End If
 
-        'Manuel kullanýmda miktar focus aldýðý zaman listede var mý yok mu kontrol etsin.
+        'Manuel kullanımda miktar focus aldığı zaman listede var mı yok mu kontrol etsin.
         ListedeVarYok()
     End Sub
 
@@ -1329,7 +1329,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
         Dim drY As DataRow
 
-        'Seçili satýr deðiþtiðinde stokadý görünsün firmalar için isteniyor.
+        'Seçili satır değiştiğinde stokadı görünsün firmalar için isteniyor.
         Dim arrKey(2) As Object
         ' These indexes follow the column order in GridKolonHazirla: 4 is SATIR, 0 is KODU and 2
         ' is PARTI.
@@ -1339,7 +1339,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
         ' Tables(0) is the "value" table. When no row is found, the name label is blanked.
         drY = dsListe.Tables(0).Rows.Find(arrKey)
 
-        'En baþta label kapalý gelir iþlem sýrasýnda açýlmazsa eðer için açýyoruz.
+        'En başta label kapalı gelir işlem sırasında açılmazsa eğer için açıyoruz.
         If Not lblStokAdi.Visible Then lblStokAdi.Visible = True
 
         If Not drY Is Nothing Then
@@ -1361,7 +1361,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     End Function
 
     Private Function KayitKontrol() As Boolean
-        'Kayýt yapýlmadan önce kontrol edilmesi gereken alanlarýn kontrol edildiði yer
+        'Kayıt yapılmadan önce kontrol edilmesi gereken alanların kontrol edildiği yer
         blnIlkKontrol = True
 
         If txtSipCariAdi.Text = "" Then
@@ -1381,7 +1381,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
     End Function
 
     Private Function IrsaliyeVarYok() As Boolean
-        'Deðiþiklik olmayan stok olup olmadýðýný bulmak için
+        'Değişiklik olmayan stok olup olmadığını bulmak için
         For i As Integer = 0 To dsListe.Tables(0).Rows.Count - 1
             If dsListe.Tables(0).Rows(i).Item("IRSALIYE MIKTAR") > 0 Then
                 Return True
@@ -1493,7 +1493,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                     mstrPartiKodu = txtParti.Text.Trim
                 End If
 
-                'Ayný parti-lot kodu olmalý
+                'Aynı parti-lot kodu olmalı
                 If Not ListedeVarYok() Then Exit Sub
 
                 If Not mblnMiktarOtomatik Then
