@@ -283,7 +283,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
 #Region " Barkod Okutma "
 
     Private Sub BarkoddanStokGetir()
-        Dim strSQL As String
+        Dim strURL As String
         Dim strSonuc As String
 
         ' The previous item's fields are cleared before the lookup, so a failed lookup never
@@ -301,9 +301,9 @@ Partial Public Class frm_DepoSevkTlpTaslak
         dsBirim.Tables("value").Rows.Clear()
         ' Single quotes in the barcode are doubled as OData string literals require, so A'B is
         ' sent as 'A''B' and cannot end the filter early.
-        strSQL = pstrSLGETViewPath & "EBYS_CAL_ITEM_BARCODE?$filter=BARKOD eq '" & Replace(mstrStokBarkodu, "'", "''") & "'"
+        strURL = pstrSLGETViewPath & "EBYS_CAL_ITEM_BARCODE?$filter=BARKOD eq '" & Replace(mstrStokBarkodu, "'", "''") & "'"
 
-        strSonuc = WebServisSAPIslem(strSQL, "GET", dsBarkod, "", "", Nothing)
+        strSonuc = WebServisSAPIslem(strURL, "GET", dsBarkod, "", "", Nothing)
 
         ' A lookup counts as successful only when the result text starts with "OK". Any other text
         ' is shown as the error message.

@@ -276,7 +276,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
         Cursor.Current = Cursors.WaitCursor
 
         Dim rowHd, rowLn As DataRow
-        Dim strSQL As String
+        Dim strSelect As String
         Dim intSayac As Integer
         Dim SearchValues(2) As Object
 
@@ -287,16 +287,16 @@ Partial Public Class frm_DepoSevkTlpTaslak
             End If
 
             Cursor.Current = Cursors.WaitCursor
-            Dim dblMik1 As Double
+            Dim dblGirilen As Double
             Try
                 ' Text that is not a number becomes 0 and is then rejected by the zero check
                 ' below.
-                dblMik1 = Convert.ToDouble(txtMiktar.Text)
+                dblGirilen = Convert.ToDouble(txtMiktar.Text)
             Catch ex As Exception
-                dblMik1 = 0
+                dblGirilen = 0
             End Try
 
-            Dim dblMiktarKonductor As Double = dblMik1
+            Dim dblMiktar As Double = dblGirilen
 
             ' Unit 1 is the base unit and needs no conversion. Other units read the BIRIM_<n>_KTSY
             ' factor from the first row of dsBarkod, so that row must exist.
@@ -305,14 +305,14 @@ Partial Public Class frm_DepoSevkTlpTaslak
                     ' A negative factor is negated before multiplying, so either sign scales by
                     ' its magnitude. For example, 3 units at a factor of -12 or of 12 both give 36
                     ' in the base unit.
-                    dblMiktarKonductor = (dblMik1 * -1) * dsBarkod.Tables(0).Rows(0).Item("BIRIM_" + cmbBirim.SelectedValue.ToString() + "_KTSY")
+                    dblMiktar = (dblGirilen * -1) * dsBarkod.Tables(0).Rows(0).Item("BIRIM_" + cmbBirim.SelectedValue.ToString() + "_KTSY")
                 Else
-                    dblMiktarKonductor = dblMik1 * dsBarkod.Tables(0).Rows(0).Item("BIRIM_" + cmbBirim.SelectedValue.ToString() + "_KTSY")
+                    dblMiktar = dblGirilen * dsBarkod.Tables(0).Rows(0).Item("BIRIM_" + cmbBirim.SelectedValue.ToString() + "_KTSY")
 
                 End If
             End If
 
-            If dblMiktarKonductor = 0 Then
+            If dblMiktar = 0 Then
                 MsgBox("Miktar sıfır hesaplandı!", MsgBoxStyle.Exclamation, "UYARI")
                 Cursor.Current = Cursors.Default
                 ' Leaving here skips the grid refresh and barcode clear below, so the scan stays
@@ -320,42 +320,42 @@ Partial Public Class frm_DepoSevkTlpTaslak
                 Exit Sub
             End If
 
-            Dim blnKM1 As Boolean = True
+            Dim blnTamam As Boolean = True
 
             If mblnStokPartiLotTakip Then
-                blnKM1 = MiktarKontrolPartili(dblMiktarKonductor)
+                blnTamam = MiktarKontrolPartili(dblMiktar)
             Else
-                blnKM1 = MiktarKontrol(dblMiktarKonductor)
+                blnTamam = MiktarKontrol(dblMiktar)
             End If
 
             ' A failed quantity check adds nothing but still falls through to the grid refresh and
             ' barcode clear after the Try block.
-            If blnKM1 Then
+            If blnTamam Then
                 mblnDegisiklikVar = True
 
-                strSQL = ""
+                strSelect = ""
                 Dim strFilter As String = ""
                 Dim strSort As String = ""
                 Dim objHelper As New DataSetHelper(dsListe)
 
-                strSQL = "SATIR,KODU,SATIR_TALEP"
+                strSelect = "SATIR,KODU,SATIR_TALEP"
                 strFilter = "KODU='" & mstrStokKodu & "'"
                 strSort = "SATIR,KODU,SATIR_TALEP"
                 ' STOK holds the lines already listed for this item. Its row count decides whether
                 ' the scan is spread over existing lines or added as a new one.
-                objHelper.SelectGroupByInto("STOK", dsListe.Tables("value"), strSQL, strFilter, strSort, False)
+                objHelper.SelectGroupByInto("STOK", dsListe.Tables("value"), strSelect, strFilter, strSort, False)
 
-                Dim dblKonductor As Double = dblMiktarKonductor
+                Dim dblKalan As Double = dblMiktar
 
                 If dsListe.Tables("STOK").Rows.Count > 0 Then
 
                     'parti kodu olma ya da olmama durumlarını kontrol et
                     objHelper = New DataSetHelper(dsListe)
-                    strSQL = "SATIR,KODU,PARTI,SATIR_TALEP,SUM(PARTI_TALEP) PARTI_TALEP,MIKTAR"
+                    strSelect = "SATIR,KODU,PARTI,SATIR_TALEP,SUM(PARTI_TALEP) PARTI_TALEP,MIKTAR"
                     strFilter = "KODU='" & mstrStokKodu & "' AND PARTI='" & mstrPartiKodu & "'"
                     strSort = "SATIR,KODU,PARTI,SATIR_TALEP"
 
-                    objHelper.SelectGroupByInto("PARTI", dsListe.Tables("value"), strSQL, strFilter, strSort, False)
+                    objHelper.SelectGroupByInto("PARTI", dsListe.Tables("value"), strSelect, strFilter, strSort, False)
 
                     If dsListe.Tables("PARTI").Rows.Count > 0 Then
 
@@ -376,8 +376,8 @@ Partial Public Class frm_DepoSevkTlpTaslak
                                 ' its request, so nothing scanned is dropped. Earlier lines are
                                 ' only topped up to PARTI_TALEP.
                                 If intSayac = dsListe.Tables("PARTI").Rows.Count - 1 Then
-                                    rowLn("MIKTAR") += dblKonductor
-                                    dblKonductor = 0
+                                    rowLn("MIKTAR") += dblKalan
+                                    dblKalan = 0
                                 Else
 
                                     ' Lines already at or over their lot request are skipped.
@@ -385,12 +385,12 @@ Partial Public Class frm_DepoSevkTlpTaslak
                                     ' first, scanning 6 gives the first 3 (up to 5) and the second
                                     ' 3. Scanning 10 gives the second 7.
                                     If rowLn("PARTI_TALEP") - rowLn("MIKTAR") > 0 Then
-                                        If dblKonductor >= rowLn("PARTI_TALEP") - rowLn("MIKTAR") Then
-                                            dblKonductor -= (rowLn("PARTI_TALEP") - rowLn("MIKTAR"))
+                                        If dblKalan >= rowLn("PARTI_TALEP") - rowLn("MIKTAR") Then
+                                            dblKalan -= (rowLn("PARTI_TALEP") - rowLn("MIKTAR"))
                                             rowLn("MIKTAR") = rowLn("PARTI_TALEP")
                                         Else
-                                            rowLn("MIKTAR") += dblKonductor
-                                            dblKonductor = 0
+                                            rowLn("MIKTAR") += dblKalan
+                                            dblKalan = 0
                                         End If
                                     Else
                                     End If
@@ -408,7 +408,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
                                 If dsListe.Tables("value").Rows.Contains(SearchValues) Then
                                     rowLn = dsListe.Tables("value").Rows.Find(SearchValues)
                                     rowLn("PARTI") = mstrPartiKodu
-                                    rowLn("MIKTAR") += dblKonductor
+                                    rowLn("MIKTAR") += dblKalan
                                 Else
                                     rowLn = dsListe.Tables("value").NewRow
                                     rowLn("SATIR") = rowHd("SATIR")
@@ -419,7 +419,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
                                     rowLn("PARTI") = mstrPartiKodu
                                     rowLn("SATIR_TALEP") = rowHd("SATIR_TALEP")
                                     rowLn("PARTI_TALEP") = 0
-                                    rowLn("MIKTAR") = dblKonductor
+                                    rowLn("MIKTAR") = dblKalan
                                     dsListe.Tables("value").Rows.Add(rowLn)
                                 End If
 
@@ -427,7 +427,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
 
                             rowHd = Nothing
 
-                            If dblKonductor = 0 Then
+                            If dblKalan = 0 Then
                                 Exit For
                             End If
 
@@ -438,11 +438,11 @@ Partial Public Class frm_DepoSevkTlpTaslak
                         ' No line carries this lot yet, so the quantity goes onto the item's lines
                         ' without a lot, each filled up to SATIR_TALEP.
                         objHelper = New DataSetHelper(dsListe)
-                        strSQL = "SATIR,KODU,PARTI,SATIR_TALEP,SUM(PARTI_TALEP) PARTI_TALEP,MIKTAR"
+                        strSelect = "SATIR,KODU,PARTI,SATIR_TALEP,SUM(PARTI_TALEP) PARTI_TALEP,MIKTAR"
                         strFilter = "KODU='" & mstrStokKodu & "' AND PARTI=''"
                         strSort = "SATIR,KODU,PARTI,SATIR_TALEP"
 
-                        objHelper.SelectGroupByInto("PARTI", dsListe.Tables("value"), strSQL, strFilter, strSort, False)
+                        objHelper.SelectGroupByInto("PARTI", dsListe.Tables("value"), strSelect, strFilter, strSort, False)
 
                         'Partisiz kayıt var mı?
                         If dsListe.Tables("PARTI").Rows.Count > 0 Then
@@ -463,23 +463,23 @@ Partial Public Class frm_DepoSevkTlpTaslak
                                         ' lot-free, so a later scan with another lot cannot land
                                         ' on it.
                                         rowLn("PARTI") = mstrPartiKodu
-                                        rowLn("MIKTAR") += dblKonductor
-                                        dblKonductor = 0
+                                        rowLn("MIKTAR") += dblKalan
+                                        dblKalan = 0
                                     Else
 
                                         'diğer partili kayıt varsa
                                         If rowLn("SATIR_TALEP") - rowLn("MIKTAR") > 0 Then
                                             've dağıtılmayı bekleyen miktar varsa
-                                            If dblKonductor >= rowLn("SATIR_TALEP") - rowLn("MIKTAR") Then
+                                            If dblKalan >= rowLn("SATIR_TALEP") - rowLn("MIKTAR") Then
                                                 've dağıtılmayı bek miktar büyükse toplam satırın ihtiyacından öncelikle onu dağıt
-                                                dblKonductor -= (rowLn("SATIR_TALEP") - rowLn("MIKTAR"))
+                                                dblKalan -= (rowLn("SATIR_TALEP") - rowLn("MIKTAR"))
                                                 rowLn("PARTI") = mstrPartiKodu
                                                 rowLn("MIKTAR") = rowLn("SATIR_TALEP")
                                             Else
                                                 'değilse (dağıtılacak miktar küçükse tüm kalanı dağıt
                                                 rowLn("PARTI") = mstrPartiKodu
-                                                rowLn("MIKTAR") += dblKonductor
-                                                dblKonductor = 0
+                                                rowLn("MIKTAR") += dblKalan
+                                                dblKalan = 0
                                             End If
                                         Else
                                         End If
@@ -487,7 +487,7 @@ Partial Public Class frm_DepoSevkTlpTaslak
                                 Else
                                 End If
 
-                                If dblKonductor = 0 Then
+                                If dblKalan = 0 Then
                                     Exit For
                                 End If
 
@@ -507,9 +507,9 @@ Partial Public Class frm_DepoSevkTlpTaslak
                             rowLn("PARTI") = mstrPartiKodu
                             rowLn("SATIR_TALEP") = 0
                             rowLn("PARTI_TALEP") = 0
-                            rowLn("MIKTAR") = dblKonductor
+                            rowLn("MIKTAR") = dblKalan
                             dsListe.Tables("value").Rows.Add(rowLn)
-                            dblKonductor = 0
+                            dblKalan = 0
 
                         End If
 
@@ -528,9 +528,9 @@ Partial Public Class frm_DepoSevkTlpTaslak
                     rowLn("PARTI") = mstrPartiKodu
                     rowLn("SATIR_TALEP") = 0
                     rowLn("PARTI_TALEP") = 0
-                    rowLn("MIKTAR") = dblKonductor
+                    rowLn("MIKTAR") = dblKalan
                     dsListe.Tables("value").Rows.Add(rowLn)
-                    dblKonductor = 0
+                    dblKalan = 0
 
                 End If
 
