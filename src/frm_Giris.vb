@@ -112,12 +112,12 @@ Public Class frm_Giris
         pstrUserPwd = Sifrele(txtSifre.Text)
         frmStatusMessage.Show("Bağlanıyor...")
 
-        Dim strSQL As String = "", Params(1) As Object
+        Dim strParamName As String = "", Params(1) As Object
         pstrUserName = txtKullanici.Text
-        strSQL &= "@UName|@Company"
+        strParamName &= "@UName|@Company"
         Params(0) = pstrUserName : Params(1) = pstrIniFirma
         WebServiceTanimla()
-        Dim ds As DataSet = WebServisIslem(0, "sp_EB_Users_Authanticate", strSQL, Params)
+        Dim ds As DataSet = WebServisIslem(0, "sp_EB_Users_Authanticate", strParamName, Params)
         If ds Is Nothing = False Then
             If ds.Tables(0).Rows.Count > 0 Then
                 If pstrUserPwd = ds.Tables(0).Rows(0)("ŞİFRE") Then
@@ -177,20 +177,20 @@ Public Class frm_Giris
     End Sub
 
     Private Function Database_Kontrol() As Boolean
-        Dim strSQL As String = "", Params(0) As Object
+        Dim strParamName As String = "", Params(0) As Object
 
-        strSQL &= "@DB"
+        strParamName &= "@DB"
         Params(0) = pstrDb
-        Dim ds As DataSet = WebServisIslem(0, "sp_EB_DatabaseSec", strSQL, Params)
+        Dim ds As DataSet = WebServisIslem(0, "sp_EB_DatabaseSec", strParamName, Params)
         If ds Is Nothing = False Then
             If ds.Tables(0).Rows.Count = 0 Then
                 frmStatusMessage.Hide()
                 MsgBox("(" & pstrDb & ") veritabanı bulunamadı!", vbExclamation, "UYARI")
                 Database_Kontrol = False
             Else
-                strSQL = "@KOD"
+                strParamName = "@KOD"
                 Params(0) = pstrDb.Replace("MikroDB_V15_", "")
-                ds = WebServisIslem(0, "sp_EB_VeritabaniSec", strSQL, Params)
+                ds = WebServisIslem(0, "sp_EB_VeritabaniSec", strParamName, Params)
                 If ds Is Nothing = False Then
                     If ds.Tables(0).Rows.Count > 0 Then
                         txtKullanici.Tag = ds.Tables(0).Rows(0)("ID")
