@@ -445,7 +445,7 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
         End If
     End Sub
 
-    Private Sub txtSipBarkod_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTeslimatNo.KeyDown
+    Private Sub txtTeslimatNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTeslimatNo.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
         ' Text that is not a whole number is no delivery. The lines are loaded as the picker path
         ' does.
@@ -601,8 +601,6 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
 
                 ' The STOK table comes from BarkoddanStokGetir for the same scan.
                 If dsListe.Tables("STOK").Rows.Count > 0 Then
-                    Dim dblMiktar As Double = CDbl(DegerGetirDouble(dsListe.Tables("STOK").Compute("SUM(T_MIKTAR)", "")))
-                    Dim dblRapMiktar As Double = CDbl(DegerGetirDouble(dsListe.Tables("STOK").Compute("SUM(P_MIKTAR)", "")))
                     Dim dblPMiktar As Double = CDbl(DegerGetirDouble(dsListe.Tables("PARTI").Compute("SUM(P_MIKTAR)", "")))
                     lblOncekiMiktar.Text = dblPMiktar.ToString
                     ' Removing and deleting need something already picked from this batch.
@@ -689,8 +687,6 @@ Public Class frm_SiparisIrsaliyeHazirlaPL
                 ' Emptied before each action so the PATCH carries only the lines built here.
                 dsJson.Tables("teslimat").Rows.Clear()
 
-                Dim lnProje As Boolean = False
-                Dim intSTokKolon As Integer = -1
                 Dim dicYeniSatir As New Dictionary(Of Integer, DataRow)
                 If dsListe.Tables("STOK").Rows.Count > 0 Then
                     'Miktarı listede eklenmiş miktardan kontrol et.
